@@ -1,0 +1,4 @@
+Partial Class dlgMain
+    Inherits System.Windows.Forms.Form
+
+End Class

@@ -1,0 +1,485 @@
+Imports System.Drawing.Printing
+
+Public Class dlgPreview
+
+    Private dgv As DataGridView
+    ''' <summary>
+    ''' Kept as a field because DrawData reads its print range while pages are printed.
+    ''' </summary>
+    Private dlgPrint As New PrintDialog
+
+    ' Print Preview - Set Print Layout
+    ' --------------------------------------------------------
+    Protected Overrides Sub WndProc(ByRef m As System.Windows.Forms.Message)
+        ' WM_SYSCOMMAND with SC_MOVE is swallowed and never reaches the base handler, so the
+        ' dialog cannot be moved. The low four bits of WParam are masked because the system uses
+        ' them internally.
+        If m.Msg = &H112 AndAlso (m.WParam.ToInt32() And &HFFF0) = &HF010 Then
+            ' ウィンドウの移動を無効にする
+            m.Result = IntPtr.Zero
+        Else
+            MyBase.WndProc(m)
+        End If
+    End Sub
+
+    ' dlgPreviewインスタンスコンストラクタ
+    ' --------------------------------------------------------
+    Public Sub New()
+        Me.InitializeComponent()
+
+        ' This adds the PrintPage handler. Calling it a second time on the same document would
+        ' draw each page twice.
+        SetpdDocument()
+    End Sub
+
+    Public Sub New(ByVal dgvDateSchedule As DataGridView)
+        Me.InitializeComponent()
+
+        Me.dgv = dgvDateSchedule
+
+        SetpdDocument()
+    End Sub
+
+    ' Load Event
+    ' --------------------------------------------------------
+    Private Sub dlgPreview_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+
+        ' Fills the screen's working area. WndProc then keeps the dialog from being moved.
+        Me.Top = 0
+        Me.Left = 0
+        Me.Height = Screen.GetWorkingArea(Me).Height
+        Me.Width = Screen.GetWorkingArea(Me).Width
+
+        udViewMonth.Value = Settings.Instance.PrintViewMonth
+
+        Dim dtmWk As DateTime = Now
+
+        udTerm1.Value = dtmWk.Year
+        udTerm2.Value = dtmWk.Month
+        ' The end is PrintTerm - 1 months after now. A term of 12 starting in March ends in
+        ' February of the next year.
+        udTerm3.Value = dtmWk.AddMonths(Settings.Instance.PrintTerm - 1).Year
+        udTerm4.Value = dtmWk.AddMonths(Settings.Instance.PrintTerm - 1).Month
+
+        udPage.Select()
+
+        ppcPreview.Document = pdDocument
+        ppcPreview.AutoZoom = True
+        ' Tag True means the next click doubles the zoom. False means the next click halves it.
+        ppcPreview.Tag = True
+
+        CurrentPage = 1
+        udPage.Value = 1
+
+        ppcPreview.InvalidatePreview()
+
+    End Sub
+
+    ' NumericUpDown - Enter Event
+    ' --------------------------------------------------------
+    Private Sub udPage_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles udPage.Enter
+        ' Selects the whole value on entry so typing replaces it.
+        udPage.Select(0, udPage.Value.ToString.Length)
+    End Sub
+    Private Sub udTerm_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles udTerm1.Enter, udTerm2.Enter, udTerm3.Enter, udTerm4.Enter
+        Dim item As NumericUpDown = CType(sender, NumericUpDown)
+        item.Select(0, item.Value.ToString.Length)
+    End Sub
+    Private Sub udViewMonth_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles udViewMonth.Enter
+        udViewMonth.Select(0, udViewMonth.Value.ToString.Length)
+    End Sub
+
+    ' NumericUpDown - ValueChanged Event
+    ' --------------------------------------------------------
+    Private Sub udPage_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles udPage.ValueChanged
+        CurrentPage = udPage.Value
+        ppcPreview.InvalidatePreview()
+    End Sub
+
+    Private Sub udTerm12_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles udTerm1.ValueChanged, udTerm2.ValueChanged
+
+        ' The start year may not pass the end year.
+        udTerm3.Minimum = udTerm1.Value
+
+        ' In the same year, the end month is raised so it is never before the start month.
+        If udTerm1.Value = udTerm3.Value And udTerm2.Value > udTerm4.Value Then
+            udTerm4.Value = udTerm2.Value
+        End If
+
+        If udTerm1.Value = udTerm3.Value Then
+            udTerm4.Minimum = udTerm2.Value
+        Else
+            udTerm4.Minimum = 1
+        End If
+
+        SetPrintCount()
+        ppcPreview.InvalidatePreview()
+
+    End Sub
+
+    Private Sub udTerm34_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles udTerm3.ValueChanged, udTerm4.ValueChanged
+
+        ' The end year may not fall below the start year. In the same year, the start month is
+        ' capped at the end month.
+        udTerm1.Maximum = udTerm3.Value
+
+        If udTerm1.Value = udTerm3.Value And udTerm2.Value > udTerm4.Value Then
+            udTerm4.Value = udTerm2.Value
+        End If
+
+        If udTerm1.Value = udTerm3.Value Then
+            udTerm2.Maximum = udTerm4.Value
+        Else
+            udTerm2.Maximum = 12
+        End If
+
+        SetPrintCount()
+        ppcPreview.InvalidatePreview()
+
+    End Sub
+
+    Private Sub udViewMonth_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles udViewMonth.ValueChanged
+        SetPrintCount()
+        ppcPreview.InvalidatePreview()
+    End Sub
+
+    ' MouseClick Event
+    ' --------------------------------------------------------
+    Private Sub btnSetup_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSetup.Click
+
+        If PrintSetupDialogShow() = False Then
+            Exit Sub
+        End If
+
+        ' Resetting Tag makes the next click after setup zoom in.
+        ppcPreview.AutoZoom = True
+        ppcPreview.Tag = True
+
+        ppcPreview.InvalidatePreview()
+
+    End Sub
+
+    Private Sub btnPrint_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPrint.Click
+        Call Print()
+    End Sub
+
+    Private Sub btnExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnExit.Click
+        DialogResult = Windows.Forms.DialogResult.Cancel
+        Me.Close()
+    End Sub
+
+    Private Sub ppcPreview_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ppcPreview.Click
+        If CBool(ppcPreview.Tag) Then
+            ppcPreview.Zoom *= 2
+        Else
+            ppcPreview.Zoom /= 2
+        End If
+
+        ' Flips between zooming in and zooming out.
+        ppcPreview.Tag = Not ppcPreview.Tag
+    End Sub
+
+    ' Print Page(Draw Data)
+    ' --------------------------------------------------------
+    Private Sub pdDocument_PrintPage(ByVal sender As System.Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs)
+
+        ' The division by 0.254 treats PrintMargin values as millimetres and converts them to the
+        ' hundredths of an inch used by MarginBounds and PageBounds. For example, 5 mm becomes
+        ' 19.7, then 20.
+        Dim li As PrintMargin = GetPrtMargin(e)
+
+        ' 印刷範囲外に余白が設定されているか
+        If PreviewFlag = False And _
+            (CInt(li.Left / 0.254) > e.MarginBounds.Left Or _
+            CInt(li.Right / 0.254) > (e.PageBounds.Width - e.MarginBounds.Right) Or _
+            CInt(li.Top / 0.254) > e.MarginBounds.Top Or _
+            CInt(li.Bottom / 0.254) > (e.PageBounds.Height - e.MarginBounds.Bottom)) Then
+
+            ' This runs on every printed page, so the prompt can repeat. Answering No cancels the
+            ' whole job.
+            If MsgBox("余白が印刷可能なページ範囲外に設定されています。印刷を継続しますか？", MsgBoxStyle.YesNo Or MsgBoxStyle.Information, "印刷確認") = MsgBoxResult.No Then
+                e.Cancel = True
+                Exit Sub
+            End If
+        End If
+
+        DrawData(e)
+
+        If PreviewFlag = True Then
+
+            ' In preview only, this paints white over the unprintable strips after DrawData, so
+            ' the preview hides what the printer cannot reach.
+            If CInt(li.Left / 0.254) > e.MarginBounds.Left Then
+                e.Graphics.FillRectangle(Brushes.White, New RectangleF(0, 0, CSng(li.Left / 0.254), CSng(e.PageBounds.Height)))
+            End If
+
+            If CInt(li.Right / 0.254) > (e.PageBounds.Width - e.MarginBounds.Right) Then
+                e.Graphics.FillRectangle(Brushes.White, New RectangleF(CSng(e.PageBounds.Width - li.Right / 0.254), 0, CSng(li.Right / 0.254), CSng(e.PageBounds.Height)))
+            End If
+
+            If CInt(li.Top / 0.254) > e.MarginBounds.Top Then
+                e.Graphics.FillRectangle(Brushes.White, New RectangleF(0, 0, CSng(e.PageBounds.Width), CSng(li.Top / 0.254)))
+            End If
+
+            If CInt(li.Bottom / 0.254) > (e.PageBounds.Height - e.MarginBounds.Bottom) Then
+                e.Graphics.FillRectangle(Brushes.White, New RectangleF(0, CSng(e.PageBounds.Height - li.Bottom / 0.254), CSng(e.PageBounds.Width), CSng(li.Bottom / 0.254)))
+            End If
+
+        End If
+
+    End Sub
+
+    ' Set Print Info
+    ' --------------------------------------------------------
+    Private Sub SetpdDocument()
+
+        Dim PaperKind As Integer = Settings.Instance.PrintKind
+        Dim ps As System.Drawing.Printing.PaperSize = Nothing
+
+        For Each p As System.Drawing.Printing.PaperSize In pdDocument.PrinterSettings.PaperSizes
+            If CInt(p.Kind) = PaperKind Then
+                ps = p
+                Exit For
+            End If
+        Next
+
+        pdDocument.DefaultPageSettings.PaperSize = ps
+        pdDocument.DefaultPageSettings.Landscape = Settings.Instance.PrintLandscape
+        pdDocument.DefaultPageSettings.Margins = New Printing.Margins(Settings.Instance.PrintLeftMargin, Settings.Instance.PrintRightMargin, Settings.Instance.PrintTopMargin, Settings.Instance.PrintBottomMargin)
+
+        AddHandler pdDocument.PrintPage, AddressOf pdDocument_PrintPage
+
+    End Sub
+
+    Private Sub DrawData(ByVal e As PrintPageEventArgs)
+
+        Const ScheduleWidth As Integer = 31
+
+        If PreviewFlag = False AndAlso dlgPrint.PrinterSettings.PrintRange = System.Drawing.Printing.PrintRange.SomePages Then
+            CurrentPage = dlgPrint.PrinterSettings.FromPage
+        End If
+
+        Dim X As Single = e.MarginBounds.Left
+        Dim XR As Single = e.MarginBounds.Right
+        Dim Y As Single = e.MarginBounds.Top
+        Dim YB As Single = e.MarginBounds.Bottom
+
+        ' ｶｽﾀﾑ ﾍﾝｿｳ
+        Dim vsHenso As String = StrDup(10, " ")
+
+        Dim MonthWidth As Integer = CInt(CType(dgv.Columns("DateColumn"), DataGridViewColumn).Width + CType(dgv.Columns("ScheduleColumn"), DataGridViewColumn).Width) * udViewMonth.Value
+
+        ' Converts grid pixel width to page width, capped at 1 so output never enlarges. For
+        ' example, (80 + 200) * 6 = 1680 against a margin width of 1000 gives about 0.595.
+        Dim ScaleOld As Single = CSng((e.MarginBounds.Width / MonthWidth))
+        If ScaleOld > 1 Then
+            ScaleOld = 1
+        End If
+
+        Using baseFont As New Font("Arial", 10 * ScaleOld)
+
+            ' DataGridView - Column Info
+            ' --------------------------------------------------------
+            Dim sf As New StringFormat
+
+            Dim wkSchedule As Integer = ScheduleWidth
+
+            Dim dteStart As DateTime = New DateTime(CInt(udTerm1.Value), CInt(udTerm2.Value), 1)
+            ' This is the first month of the current page. Starting in January with 6 months per
+            ' page, page 2 begins in July.
+            Dim dteEnd As DateTime = dteStart.AddMonths(CInt((udPage.Value - 1) * udViewMonth.Value))
+
+            Dim dgvRow As New DataGridViewRow
+            For Each dgvRow In dgv.Rows
+                ' If no row matches, dgvRow is left on the last row that was enumerated.
+                If (dgvRow.Tag & CStr(dgvRow.Cells("DateColumn").Value)).ToString.Contains(dteEnd.ToString("yyyy年MM月")) Then
+                    Exit For
+                End If
+            Next
+
+            Dim dgvRowStart As DataGridViewRow = dgvRow
+
+            ' 最大スケジュール数を算出
+            For no As Integer = 0 To CInt(udViewMonth.Value - 1)
+
+                ' The scan continues from where the previous month stopped, counting rows until
+                ' the row with the next month's first day.
+                Dim dteTo As DateTime = dteEnd.AddMonths(no + 1)
+                Dim yo As Integer = 0
+
+                Do Until CStr(dgvRow.Cells("DateColumn").Value).Contains(dteTo.ToString("MM月dd日"))
+
+                    If dgv.Rows.Count = dgvRow.Index + 1 Then
+                        Exit Do
+                    End If
+
+                    yo += 1
+
+                    dgvRow = dgv.Rows(dgvRow.Index + 1)
+
+                Loop
+
+                ' Keeps the largest month's row count, never fewer than 31, so every month shares
+                ' one grid height.
+                If wkSchedule < yo Then
+                    wkSchedule = yo
+                End If
+
+            Next
+
+            ' One extra row is reserved for the heading. A margin height of 1000 with 31 rows
+            ' gives 31.25, capped at 2.5 font heights.
+            Dim RWidth As Single = CSng((e.MarginBounds.Height / (wkSchedule + 1)))
+            If RWidth > baseFont.Height * 2.5F Then
+                RWidth = baseFont.Height * 2.5F
+            End If
+
+            ' 横罫線
+            For no As Integer = 1 To wkSchedule + 1
+                e.Graphics.DrawLine(Pens.Black, New PointF(X, Y + no * RWidth), New PointF(X + MonthWidth * ScaleOld, Y + no * RWidth))
+            Next
+
+            ' 縦罫線
+            e.Graphics.DrawLine(Pens.Black, New PointF(X, Y + 1 * RWidth), New PointF(X, Y + (wkSchedule + 1) * RWidth))
+
+            For no As Integer = 1 To CInt(udViewMonth.Value)
+
+                ' This is the right edge of month no. Subtracting the schedule width gives the
+                ' divider between date and schedule.
+                Dim wkscheduleno As Integer = (CType(dgv.Columns("DateColumn"), DataGridViewColumn).Width + CType(dgv.Columns("ScheduleColumn"), DataGridViewColumn).Width) * no
+
+                e.Graphics.DrawLine(Pens.Black, New PointF(X + wkscheduleno * ScaleOld, Y + 1 * RWidth), New PointF(X + wkscheduleno * ScaleOld, Y + (wkSchedule + 1) * RWidth))
+                e.Graphics.DrawLine(Pens.Black, New PointF(X + (wkscheduleno - CType(dgv.Columns("ScheduleColumn"), DataGridViewColumn).Width) * ScaleOld, Y + 1 * RWidth), New PointF(X + (wkscheduleno - CType(dgv.Columns("ScheduleColumn"), DataGridViewColumn).Width) * ScaleOld, Y + (wkSchedule + 1) * RWidth))
+
+            Next
+
+            ' 見出し
+            e.Graphics.DrawString("DESKTOP SCHEDULER - " + udTerm1.Value.ToString + "年" + udTerm2.Value.ToString + "月 ～ " + udTerm3.Value.ToString + "年" + udTerm4.Value.ToString + "月", New Font("Arial", 10 * ScaleOld * 1.2F), Brushes.Black, X, Y)
+
+            sf.Alignment = StringAlignment.Far
+            e.Graphics.DrawString(CurrentPage.ToString + " / " + udPage.Maximum.ToString + " ページ", New Font("Arial", 10 * ScaleOld * 1.2F), Brushes.Black, XR, Y, sf)
+
+            sf.LineAlignment = StringAlignment.Center
+
+            ' Date - Draw Data
+            ' --------------------------------------------------------
+            dgvRow = dgvRowStart
+
+            For no As Integer = 0 To CInt(udViewMonth.Value - 1)
+
+                Dim dtlX As Integer = (CInt(CType(dgv.Columns("DateColumn"), DataGridViewColumn).Width + CType(dgv.Columns("ScheduleColumn"), DataGridViewColumn).Width)) * no
+                Dim dtlY As Integer = 1
+
+                Dim wkDate As DateTime = New DateTime(CInt(udTerm1.Value), CInt(udTerm2.Value), 1)
+                Dim wkDate2 As DateTime = wkDate.AddMonths(CInt(no + (udViewMonth.Value * (udPage.Value - 1))))
+
+                ' Months past the end month are not drawn, so the last page can be partly empty.
+                If wkDate2 > New DateTime(CInt(udTerm3.Value), CInt(udTerm4.Value), 1) Then
+                    Exit For
+                End If
+
+                ' Draws rows until the next month's first day or the grid's last row.
+                Do Until CStr(dgvRow.Cells("DateColumn").Value).Contains(wkDate2.AddMonths(1).ToString("MM月dd日"))
+
+                    If dgv.Rows.Count = dgvRow.Index + 1 Then
+                        Exit Do
+                    End If
+
+                    ' Date 
+                    Dim dgvc As DataGridViewCell = dgvRow.Cells("DateColumn")
+
+                    Dim drawColor As Color = dgvc.Style.ForeColor
+
+                    ' An unset style colour has the name "0", so it falls back to black.
+                    If drawColor.Name = "0" Then
+                        drawColor = Color.Black
+                    End If
+
+                    Dim wkFont As Font = GetFont(e, CStr(dgvc.Value), baseFont, (CInt(dgv.Columns("DateColumn").Width) * ScaleOld))
+                    sf.Alignment = StringAlignment.Center
+                    e.Graphics.DrawString(CStr(dgvc.Value), wkFont, New SolidBrush(drawColor), X + dtlX * ScaleOld + dgv.Columns("DateColumn").Width * ScaleOld / 2 + 3, Y + dtlY * RWidth + RWidth / 2, sf)
+
+                    ' Schedule
+                    dgvc = dgvRow.Cells("ScheduleColumn")
+
+                    drawColor = dgvc.Style.ForeColor
+
+                    If drawColor.Name = "0" Then
+                        drawColor = Color.Black
+                    End If
+
+                    wkFont = GetFont(e, CStr(dgvc.Value), baseFont, (CInt(dgv.Columns("ScheduleColumn").Width) * ScaleOld))
+                    sf.Alignment = StringAlignment.Near
+
+                    e.Graphics.DrawString(CStr(dgvc.Value), wkFont, New SolidBrush(drawColor), X + (dtlX + dgv.Columns("DateColumn").Width) * ScaleOld + 3, Y + dtlY * RWidth + RWidth / 2, sf)
+
+                    ' Next
+                    dgvRow = dgv.Rows(dgvRow.Index + 1)
+                    dtlY += 1
+
+                Loop
+
+            Next
+
+            ' Preview renders one page at a time, so only printing continues to further pages.
+            e.HasMorePages = False
+
+            If PreviewFlag = False Then
+
+                CurrentPage += 1
+
+                ' All pages stops after udPage.Maximum. Some pages stops after ToPage.
+                If (dlgPrint.PrinterSettings.PrintRange = System.Drawing.Printing.PrintRange.AllPages And (udPage.Maximum + 1) <> CurrentPage) Or _
+                   (dlgPrint.PrinterSettings.PrintRange = System.Drawing.Printing.PrintRange.SomePages And CurrentPage <= dlgPrint.PrinterSettings.ToPage) Then
+
+                    e.HasMorePages = True
+
+                End If
+
+            End If
+
+        End Using
+
+    End Sub
+
+    Private Sub Print()
+        dlgPrint.Document = pdDocument
+        dlgPrint.PrinterSettings = pdDocument.PrinterSettings
+        dlgPrint.AllowSomePages = True
+        dlgPrint.PrintToFile = False
+
+        ' Printing starts from page 1 unless a page range overrides it.
+        CurrentPage = 1
+
+        If dlgPrint.ShowDialog = DialogResult.Cancel Then
+            Exit Sub
+        End If
+
+        ' PreviewFlag is False only during Print, which enables the margin prompt and page
+        ' advancing in PrintPage.
+        PreviewFlag = False
+        pdDocument.Print()
+        PreviewFlag = True
+
+        ' Restores the page shown in the preview after printing has advanced CurrentPage.
+        CurrentPage = udPage.Value
+
+    End Sub
+
+    Private Sub SetPrintCount()
+        Try
+            Dim dteStart As DateTime = New DateTime(CInt(udTerm1.Value), CInt(udTerm2.Value), 1)
+            Dim dteEnd As DateTime = New DateTime(CInt(udTerm3.Value), CInt(udTerm4.Value), 1)
+
+            ' Rounds the inclusive month count up to whole pages. For example, Jan to Dec of one
+            ' year is a DateDiff of 11, so 12 months; at 6 per page, (12 - 1) \ 6 + 1 = 2 pages.
+            ' Any exception leaves the previous maximum unchanged.
+            udPage.Maximum = CDec((DateDiff(DateInterval.Month, dteStart, dteEnd) + 1 - 1) \ CLng(udViewMonth.Value) + 1)
+
+        Catch ex As Exception
+
+        End Try
+
+    End Sub
+
+End Class
