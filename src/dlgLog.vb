@@ -253,13 +253,13 @@ Public Class dlgLog
             dgvDateSchedule.Rows(intRow).Cells("DateColumn").ToolTipText = (dgvDateSchedule.Rows(intRow).Cells("DateColumn").ToolTipText & " " & strHolidayName).Trim()
 
             ' 曜日の色を置き換える
-            dgvDateSchedule.Rows(intRow).Cells("DateColumn").Style.ForeColor = Settings.Instance.DayOfTheWeekColor(intWeekOfDay - 1)
+            dgvDateSchedule.Rows(intRow).Cells("DateColumn").Style.ForeColor = Settings.Instance.WeekdayColor(intWeekOfDay - 1)
 
             ' 振り替え休日を検出する
             If intWeekOfDay <> 8 And blnTempHoliday = True Then
                 ' The flag is cleared only here, so it carries across consecutive holidays.
                 dgvDateSchedule.Rows(intRow).Cells("DateColumn").ToolTipText = (dgvDateSchedule.Rows(intRow).Cells("DateColumn").ToolTipText & " " & "振替休日").Trim()
-                dgvDateSchedule.Rows(intRow).Cells("DateColumn").Style.ForeColor = Settings.Instance.DayOfTheWeekColor(7)
+                dgvDateSchedule.Rows(intRow).Cells("DateColumn").Style.ForeColor = Settings.Instance.WeekdayColor(7)
                 blnTempHoliday = False
             End If
             ' 当日が祝日で、前日が日曜・祝日でなく、前々日が祝日の場合に前日のToolTipに「国民の休日」を追加する
@@ -273,7 +273,7 @@ Public Class dlgLog
                 strHolidayName = GetHolidayName(strHoliday, strMonth, intWeekOfDay, CInt(strYear))
                 If strHolidayName <> "" Then
                     dgvDateSchedule.Rows(intRow - 1).Cells("DateColumn").ToolTipText = (dgvDateSchedule.Rows(intRow - 1).Cells("DateColumn").ToolTipText & " " & "国民の休日").Trim()
-                    dgvDateSchedule.Rows(intRow - 1).Cells("DateColumn").Style.ForeColor = Settings.Instance.DayOfTheWeekColor(7)
+                    dgvDateSchedule.Rows(intRow - 1).Cells("DateColumn").Style.ForeColor = Settings.Instance.WeekdayColor(7)
                 End If
             End If
 

@@ -652,16 +652,16 @@ Partial Public Class dlgMain
          ' Trim removes the leading space when the tooltip was empty before.
          dgvDateSchedule.Rows(iRow).Cells("DateColumn").ToolTipText += " " + strHolidayName
          dgvDateSchedule.Rows(iRow).Cells("DateColumn").ToolTipText = dgvDateSchedule.Rows(iRow).Cells("DateColumn").ToolTipText.Trim()
-         ' The default indexer holds one colour per label, 0 to 7, and index 7 is the holiday
+         ' WeekdayColor holds one colour per label, 0 to 7, and index 7 is the holiday
          ' colour.
-         dgvDateSchedule.Rows(iRow).Cells("DateColumn").Style.ForeColor = Settings.Instance(iWeek - 1)
+         dgvDateSchedule.Rows(iRow).Cells("DateColumn").Style.ForeColor = Settings.Instance.WeekdayColor(iWeek - 1)
 
          ' bln is used only by a day that is not a holiday, and it is cleared here so that one
          ' Sunday holiday yields exactly one substitute day.
          If iWeek <> 8 And bln = True Then
             dgvDateSchedule.Rows(iRow).Cells("DateColumn").ToolTipText += " 振替休日"
             dgvDateSchedule.Rows(iRow).Cells("DateColumn").ToolTipText = dgvDateSchedule.Rows(iRow).Cells("DateColumn").ToolTipText.Trim()
-            dgvDateSchedule.Rows(iRow).Cells("DateColumn").Style.ForeColor = Settings.Instance(7)
+            dgvDateSchedule.Rows(iRow).Cells("DateColumn").Style.ForeColor = Settings.Instance.WeekdayColor(7)
             bln = False
          End If
 
@@ -682,7 +682,7 @@ Partial Public Class dlgMain
             If strFormatHolidayName <> "" Then
                dgvDateSchedule.Rows(iRow - 1).Cells("DateColumn").ToolTipText += " 国民の休日"
                dgvDateSchedule.Rows(iRow - 1).Cells("DateColumn").ToolTipText = dgvDateSchedule.Rows(iRow - 1).Cells("DateColumn").ToolTipText.Trim()
-               dgvDateSchedule.Rows(iRow - 1).Cells("DateColumn").Style.ForeColor = Settings.Instance(7)
+               dgvDateSchedule.Rows(iRow - 1).Cells("DateColumn").Style.ForeColor = Settings.Instance.WeekdayColor(7)
             End If
 
          End If

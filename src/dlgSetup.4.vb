@@ -3,14 +3,6 @@ Imports System.IO
 Partial Public Class dlgSetup
     Inherits System.Windows.Forms.Form
 
-    ''' <summary>
-    ''' Tooltip for the date column, listing the four formats CellValidating accepts.
-    ''' </summary>
-    Private Const REGULARSCHEDULE_TOOLTIP As String = "(例)" & vbCrLf & _
-                                                   "土曜日　…　毎週土曜日" & vbCrLf & _
-                                                   "第2火曜日　…　毎月第2火曜日" & vbCrLf & _
-                                                   "3日　…　毎月3日" & vbCrLf & _
-                                                   "12月6日　…　毎年12月6日"
 
 
 #Region "定例スケジュール設定"

@@ -3,15 +3,6 @@ Option Strict On
 Partial Public Class dlgSetup
     Inherits System.Windows.Forms.Form
 
-    ''' <summary>
-    ''' Tooltip for the date cell: a weekday name repeats every week, and a month and day gives one
-    ''' date.
-    ''' </summary>
-    Private Const ALARM_TOOLTIP1 As String = "(例)" & vbNewLine & "土曜日　 …　毎週土曜日" & vbNewLine & "12月6日　…　12月6日"
-    ''' <summary>
-    ''' Tooltip for the time cell: times are written in 24-hour form.
-    ''' </summary>
-    Private Const ALARM_TOOLTIP2 As String = "(例)" & vbNewLine & "17:00　…　PM5時00分"
 
 #Region "アラーム設定"
     Private Sub btnAlarmAdd_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnAlarmAdd.Click

@@ -1,0 +1,158 @@
+''' <summary>
+''' 日付入力列。セルは DateTime または Nothing（空欄）を保持し、編集は DateTimePicker で行う。
+''' </summary>
+Public Class DataGridViewDateTimePickerColumn
+    Inherits DataGridViewColumn
+
+    Public Sub New()
+        MyBase.New(New DataGridViewDateTimePickerCell())
+    End Sub
+
+    Public Overrides Property CellTemplate() As DataGridViewCell
+        Get
+            Return MyBase.CellTemplate
+        End Get
+        Set(ByVal value As DataGridViewCell)
+            If value IsNot Nothing AndAlso Not TypeOf value Is DataGridViewDateTimePickerCell Then
+                Throw New InvalidCastException("DataGridViewDateTimePickerCell")
+            End If
+            MyBase.CellTemplate = value
+        End Set
+    End Property
+
+End Class
+
+''' <summary>
+''' 日付セル。空欄の行は空欄のまま表示する。
+''' </summary>
+Public Class DataGridViewDateTimePickerCell
+    Inherits DataGridViewTextBoxCell
+
+    Public Sub New()
+        Me.Style.Format = "d"
+    End Sub
+
+    Public Overrides Sub InitializeEditingControl(ByVal rowIndex As Integer, ByVal initialFormattedValue As Object, ByVal dataGridViewCellStyle As DataGridViewCellStyle)
+        MyBase.InitializeEditingControl(rowIndex, initialFormattedValue, dataGridViewCellStyle)
+        Dim ctl As DataGridViewDateTimePickerEditingControl = CType(DataGridView.EditingControl, DataGridViewDateTimePickerEditingControl)
+        If TypeOf Me.Value Is DateTime Then
+            ctl.Value = CDate(Me.Value)
+        Else
+            ctl.Value = DateTime.Now
+        End If
+    End Sub
+
+    Public Overrides ReadOnly Property EditType() As Type
+        Get
+            Return GetType(DataGridViewDateTimePickerEditingControl)
+        End Get
+    End Property
+
+    Public Overrides ReadOnly Property ValueType() As Type
+        Get
+            Return GetType(DateTime)
+        End Get
+    End Property
+
+    Public Overrides ReadOnly Property DefaultNewRowValue() As Object
+        Get
+            Return Nothing
+        End Get
+    End Property
+
+End Class
+
+''' <summary>
+''' 日付セルの編集コントロール。
+''' </summary>
+Public Class DataGridViewDateTimePickerEditingControl
+    Inherits DateTimePicker
+    Implements IDataGridViewEditingControl
+
+    Private dataGridViewControl As DataGridView
+    Private valueIsChanged As Boolean = False
+    Private rowIndexNum As Integer
+
+    Public Sub New()
+        Me.Format = DateTimePickerFormat.Short
+    End Sub
+
+    Public Property EditingControlFormattedValue() As Object Implements IDataGridViewEditingControl.EditingControlFormattedValue
+        Get
+            Return Me.Value.ToShortDateString()
+        End Get
+        Set(ByVal value As Object)
+            If TypeOf value Is String Then
+                Me.Value = DateTime.Parse(CStr(value))
+            End If
+        End Set
+    End Property
+
+    Public Function GetEditingControlFormattedValue(ByVal context As DataGridViewDataErrorContexts) As Object Implements IDataGridViewEditingControl.GetEditingControlFormattedValue
+        Return EditingControlFormattedValue
+    End Function
+
+    Public Sub ApplyCellStyleToEditingControl(ByVal dataGridViewCellStyle As DataGridViewCellStyle) Implements IDataGridViewEditingControl.ApplyCellStyleToEditingControl
+        Me.Font = dataGridViewCellStyle.Font
+        Me.CalendarForeColor = dataGridViewCellStyle.ForeColor
+        Me.CalendarMonthBackground = dataGridViewCellStyle.BackColor
+    End Sub
+
+    Public Property EditingControlRowIndex() As Integer Implements IDataGridViewEditingControl.EditingControlRowIndex
+        Get
+            Return rowIndexNum
+        End Get
+        Set(ByVal value As Integer)
+            rowIndexNum = value
+        End Set
+    End Property
+
+    Public Function EditingControlWantsInputKey(ByVal key As Keys, ByVal dataGridViewWantsInputKey As Boolean) As Boolean Implements IDataGridViewEditingControl.EditingControlWantsInputKey
+        Select Case key And Keys.KeyCode
+            Case Keys.Left, Keys.Up, Keys.Down, Keys.Right, Keys.Home, Keys.End, Keys.PageDown, Keys.PageUp
+                Return True
+            Case Else
+                Return Not dataGridViewWantsInputKey
+        End Select
+    End Function
+
+    Public Sub PrepareEditingControlForEdit(ByVal selectAll As Boolean) Implements IDataGridViewEditingControl.PrepareEditingControlForEdit
+    End Sub
+
+    Public ReadOnly Property RepositionEditingControlOnValueChange() As Boolean Implements IDataGridViewEditingControl.RepositionEditingControlOnValueChange
+        Get
+            Return False
+        End Get
+    End Property
+
+    Public Property EditingControlDataGridView() As DataGridView Implements IDataGridViewEditingControl.EditingControlDataGridView
+        Get
+            Return dataGridViewControl
+        End Get
+        Set(ByVal value As DataGridView)
+            dataGridViewControl = value
+        End Set
+    End Property
+
+    Public Property EditingControlValueChanged() As Boolean Implements IDataGridViewEditingControl.EditingControlValueChanged
+        Get
+            Return valueIsChanged
+        End Get
+        Set(ByVal value As Boolean)
+            valueIsChanged = value
+        End Set
+    End Property
+
+    Public ReadOnly Property EditingPanelCursor() As Cursor Implements IDataGridViewEditingControl.EditingPanelCursor
+        Get
+            Return MyBase.Cursor
+        End Get
+    End Property
+
+    Protected Overrides Sub OnValueChanged(ByVal eventargs As EventArgs)
+        valueIsChanged = True
+        If dataGridViewControl IsNot Nothing Then dataGridViewControl.NotifyCurrentCellDirty(True)
+        MyBase.OnValueChanged(eventargs)
+    End Sub
+
+End Class
