@@ -139,6 +139,9 @@ Partial Public Class frmMain
 		Dim dlg As New dlgMain()
 		' ShowDialog blocks until the main dialog closes.
 		dlg.ShowDialog(Me)
+		' dlgMain closes this form on its way out; Mono ignores that while this form is still the
+		' disabled owner of the dialog, so it is closed again here.
+		Me.Close()
 	End Sub
 
 	''' <summary>
