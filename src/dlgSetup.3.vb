@@ -158,6 +158,7 @@ Partial Public Class dlgSetup
         ' Defaults are saved before DialogInitialized, so the controls reload from the new
         ' settings.
         Settings.SaveToBinaryFile()         'ユーザー情報に追記および初期設定をファイルに書き出し
+        InitializedFlag = True
         DialogInitialized()
         ResetFlag = True  'リセットされたため、終了時（キャンセル時）に保存してはいけない
     End Sub
@@ -325,7 +326,7 @@ Partial Public Class dlgSetup
         chkShowDialog.Checked = Settings.Instance.ShowDialog
 
         '[色設定]
-        WeekdayColor = Settings.Instance.WeekdayColor
+        WeekdayColor = Settings.Instance.WeekdayColor.Clone()
         cbColor.Items.Clear()
         For Each m As System.Reflection.MemberInfo In GetType(System.Drawing.Color).GetProperties()
             Dim c As Color = Color.FromName(m.Name)
@@ -525,13 +526,14 @@ Partial Public Class dlgSetup
 
         btnLimitAdd.Enabled = False
         btnLimitDelete.Enabled = False
+        dgvLimit.Rows.Clear()
         ' LimitColor is read at each LimitDay index, so it must be at least as long as LimitDay.
         For i As Integer = 0 To Settings.Instance.LimitDay.Length - 1
             dgvLimit.Rows.Add(Settings.Instance.LimitDay(i), "日", Settings.Instance.LimitColor(i).Name)
         Next i
     End Sub
 
-    Private Sub chkDiary_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub chkDiary_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkDiary.CheckedChanged
         ' Turning the diary off also clears its check option, so a disabled box cannot stay
         ' checked.
         If chkDiary.Checked = False Then chkDiaryCheckVisible.Checked = False
@@ -562,7 +564,7 @@ Partial Public Class dlgSetup
         r.Inflate(-2, -2)
         ' Row numbers start at 1 and are right-aligned in the row header.
         TextRenderer.DrawText(e.Graphics, (e.RowIndex + 1).ToString(), _
-            e.InheritedRowStyle.Font, r, _
+            If(e.InheritedRowStyle.Font, dgvRegularSchedule.Font), r, _
             e.InheritedRowStyle.ForeColor, _
             TextFormatFlags.Right Or TextFormatFlags.VerticalCenter)
 

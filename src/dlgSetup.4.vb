@@ -208,7 +208,7 @@ Partial Public Class dlgSetup
                             ' that dated line is about to be blanked, its date moves down so the
                             ' following entries keep their day.
                             strSchedule(CheckCount + 1) = strSchedule(CheckCount).Split(vbTab)(0) _
-                            & vbTab & strSchedule(CheckCount + 1).Split(vbTab)(1)                   '(6)
+                            & strSchedule(CheckCount + 1)                                           '(6)
                         End If
                         strSchedule(CheckCount) = ""                                               '(3)
                     End If
@@ -254,13 +254,13 @@ Partial Public Class dlgSetup
                     ' an entry with this rule's name already exists, so nothing is added.
                     AddStyleFlag = 0                                    '予定追加時のスタイル設定のフラグ
                     ' Takes every line for the day being walked, including date-less continuation
-                    ' lines. Lines are taken only while their date matches, so Schedule.dat must
-                    ' be in ascending date order within the window.
+                    ' lines and lines older than the window's first day. Schedule.dat must be in
+                    ' ascending date order.
                     While strSchedule2.Length > CheckCount AndAlso _
-                        (strSchedule2(CheckCount).Split(vbTab)(0) = strBuf OrElse strSchedule2(CheckCount).Split(vbTab)(0) = "")
+                        (strSchedule2(CheckCount).Split(vbTab)(0) <= strBuf OrElse strSchedule2(CheckCount).Split(vbTab)(0) = "")
 
                         '既存のスケジュールを出力
-                        outputSchedule += strSchedule2(CheckCount).Split(vbTab)(0) & vbTab & strSchedule2(CheckCount).Split(vbTab)(1) & vbCrLf
+                        outputSchedule += strSchedule2(CheckCount) & vbCrLf
 
                         ' Matches by name only, so any entry that day with the same name stops the
                         ' addition.
@@ -280,12 +280,12 @@ Partial Public Class dlgSetup
 
                         If AddStyleFlag = 1 Then    '同日に他のスケジュールがある場合
                             Dim RemoveOrNot As String
-                            ' A line holding only the date and a tab, with no name.
-                            RemoveOrNot = strBuf & vbTab & vbCrLf
+                            ' A line holding only the date and a tab (and its colour), with no name.
+                            RemoveOrNot = System.Text.RegularExpressions.Regex.Match(outputSchedule, "(?<=^|\n)" & strBuf & "\t(\t[^\t\r\n]*)?\r\n$").Value
                             ' With AddStyle 2, when the day's output ends in a line with a date
                             ' and an empty name, the new entry goes ahead of it so that blank line
                             ' stays last for the day.
-                            If Settings.Instance.AddStyle = 2 And outputSchedule.Substring(outputSchedule.Length - RemoveOrNot.Length) = RemoveOrNot Then
+                            If Settings.Instance.AddStyle = 2 And RemoveOrNot <> "" Then
                                 outputSchedule = outputSchedule.Substring(0, _
                                                                          outputSchedule.Length - RemoveOrNot.Length) & _
                                                                                              strBuf & vbTab & _
@@ -340,10 +340,10 @@ Partial Public Class dlgSetup
             strHoliday = File.ReadAllLines(Path.Combine(strPath, "Holiday.dat"))
         End If
         ' The last line is not a holiday but the text for lblHolidayInfo, so the file needs at
-        ' least one line. Each other line's second field goes to the first column.
+        ' least one line. Each other line's date goes to the date column, its name to the name column.
         For i As Integer = 0 To strHoliday.Length - 2
             Dim strHolidayTxt() As String = strHoliday(i).Split(vbTab)
-            dgvHoliday.Rows.Add(strHolidayTxt(1), strHolidayTxt(0))
+            dgvHoliday.Rows.Add(strHolidayTxt(0), strHolidayTxt(1))
         Next
         lblHolidayInfo.Text = strHoliday(strHoliday.Length - 1)
         dgvHoliday.DefaultCellStyle.SelectionForeColor = GetForeColor()
@@ -429,7 +429,7 @@ Partial Public Class dlgSetup
     Private Sub SettpJapaneseLunisolar()
         Dim strJapaneseLunisolar() As String
 
-        JapaneseLunisolarColor = Settings.Instance.JapaneseLunisolarColor
+        JapaneseLunisolarColor = Settings.Instance.JapaneseLunisolarColor.Clone()
         cbJapaneseLunisolarColor.Items.Clear()
 
         '六曜表示色コンボボックスへ色名をセットする
@@ -502,7 +502,7 @@ Partial Public Class dlgSetup
             rect.Inflate(-2, -2)
             '行番号を描画する
             TextRenderer.DrawText(e.Graphics, (e.RowIndex + 1).ToString(), _
-                e.InheritedRowStyle.Font, rect, _
+                If(e.InheritedRowStyle.Font, dgvAlarm.Font), rect, _
                 e.InheritedRowStyle.ForeColor, _
                 TextFormatFlags.Right Or TextFormatFlags.VerticalCenter)
         End If

@@ -216,12 +216,8 @@ Partial Public Class dlgSetup
         If lbColor.SelectedIndex = -1 Then Exit Sub
         If lbStringColor.SelectedIndex = -1 Then Exit Sub
 
-        lbStringColor.Items.Insert(lbStringColor.SelectedIndex, lbColor.SelectedItem)
-        ' Replaces the selected text color in place: the new color is inserted above it, the
-        ' selection moves onto the new entry, and the old entry, now one row below, is removed.
-        ' The list keeps its length and order.
-        lbStringColor.SetSelected(lbStringColor.SelectedIndex - 1, True)
-        lbStringColor.Items.RemoveAt(lbStringColor.SelectedIndex + 1)
+        ' Replaces the selected text color in place. The list keeps its length, order and selection.
+        lbStringColor.Items(lbStringColor.SelectedIndex) = lbColor.SelectedItem
     End Sub
 
     Private Sub SettpStringColor()
