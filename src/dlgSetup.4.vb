@@ -11,7 +11,7 @@ Partial Public Class dlgSetup
     Private Sub dgvRegularSchedule_CellValidating(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellValidatingEventArgs) Handles dgvRegularSchedule.CellValidating
 
         'セル内のデータが変更されていなければ終了
-        If dgvRegularSchedule.IsCurrentCellDirty = False Then
+        If Convert.ToString(e.FormattedValue) = Convert.ToString(dgvRegularSchedule(e.ColumnIndex, e.RowIndex).Value) Then
             ' Unchanged cells skip validation, so values loaded from file are not rechecked here.
             Exit Sub
         End If
@@ -538,7 +538,7 @@ Partial Public Class dlgSetup
     Private Sub dgvAlarm_CellValidating(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellValidatingEventArgs) Handles dgvAlarm.CellValidating
 
         'セル内のデータが変更されていなければ終了
-        If dgvAlarm.IsCurrentCellDirty = False Then
+        If Convert.ToString(e.FormattedValue) = Convert.ToString(dgvAlarm(e.ColumnIndex, e.RowIndex).Value) Then
             Exit Sub
         End If
 
@@ -609,6 +609,22 @@ Partial Public Class dlgSetup
         '編集したセルの背景色を戻す
 
         dgvAlarm.CurrentCell.Style.BackColor = Color.White
+    End Sub
+
+    ' Mono raises no CellParsing, so there the grids' CellParsing handlers run here, while the cell
+    ' still holds its value from before the edit, and their result is stored at CellEndEdit.
+    Private Sub Grid_CellValidated(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvRegularSchedule.CellValidated, dgvAlarm.CellValidated
+        Dim dgv As DataGridView = DirectCast(sender, DataGridView)
+        If Type.GetType("Mono.Runtime") Is Nothing OrElse dgv.EditingControl Is Nothing OrElse dgv.EditingControl.Text = Convert.ToString(dgv(e.ColumnIndex, e.RowIndex).Value) Then Exit Sub
+        Dim pe As New DataGridViewCellParsingEventArgs(e.RowIndex, e.ColumnIndex, dgv.EditingControl.Text, GetType(String), dgv(e.ColumnIndex, e.RowIndex).InheritedStyle)
+        If dgv Is dgvAlarm Then dgvAlarm_CellParsing(dgv, pe) Else dgvRegularSchedule_CellParsing(dgv, pe)
+        MonoParsedValue = pe.Value
+    End Sub
+
+    Private Sub Grid_CellEndEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvRegularSchedule.CellEndEdit, dgvAlarm.CellEndEdit
+        If MonoParsedValue Is Nothing Then Exit Sub
+        DirectCast(sender, DataGridView)(e.ColumnIndex, e.RowIndex).Value = MonoParsedValue
+        MonoParsedValue = Nothing
     End Sub
 
 #End Region

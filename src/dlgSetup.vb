@@ -96,6 +96,8 @@ Partial Public Class dlgSetup
     Private RestoreFlag As Boolean
     ' 初期処理済みフラグ
     Private InitializedFlag As Boolean
+    ' Mono で CellParsing の代わりに求めた値
+    Private MonoParsedValue As Object
 
 #End Region
 
