@@ -565,7 +565,7 @@ Partial Public Class dlgSetup
         ' Row numbers start at 1 and are right-aligned in the row header.
         TextRenderer.DrawText(e.Graphics, (e.RowIndex + 1).ToString(), _
             If(e.InheritedRowStyle.Font, dgvRegularSchedule.Font), r, _
-            e.InheritedRowStyle.ForeColor, _
+            If(e.InheritedRowStyle.ForeColor.IsEmpty, dgvRegularSchedule.ForeColor, e.InheritedRowStyle.ForeColor), _
             TextFormatFlags.Right Or TextFormatFlags.VerticalCenter)
 
     End Sub

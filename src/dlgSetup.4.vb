@@ -503,7 +503,7 @@ Partial Public Class dlgSetup
             '行番号を描画する
             TextRenderer.DrawText(e.Graphics, (e.RowIndex + 1).ToString(), _
                 If(e.InheritedRowStyle.Font, dgvAlarm.Font), rect, _
-                e.InheritedRowStyle.ForeColor, _
+                If(e.InheritedRowStyle.ForeColor.IsEmpty, dgvAlarm.ForeColor, e.InheritedRowStyle.ForeColor), _
                 TextFormatFlags.Right Or TextFormatFlags.VerticalCenter)
         End If
 
