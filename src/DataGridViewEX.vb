@@ -191,8 +191,9 @@ Public Class DataGridViewEX
                 Me.Rows(e.RowIndex).Cells(e.ColumnIndex).Value = System.Convert.ToDateTime(Me.Rows(e.RowIndex).Cells(e.ColumnIndex).Value)
             End If
         Else
-            ' Tabs are stripped because they separate columns in copied clipboard text.
-            Me.Rows(e.RowIndex).Cells(e.ColumnIndex).Value = System.Convert.ToString(Me.Rows(e.RowIndex).Cells(e.ColumnIndex).Value).Replace(vbTab, "")
+            ' Tabs are stripped because they separate columns in copied clipboard text. Check
+            ' marks stay Boolean, since the text "True" is drawn unchecked.
+            If Not TypeOf Me.Rows(e.RowIndex).Cells(e.ColumnIndex).Value Is Boolean Then Me.Rows(e.RowIndex).Cells(e.ColumnIndex).Value = System.Convert.ToString(Me.Rows(e.RowIndex).Cells(e.ColumnIndex).Value).Replace(vbTab, "")
         End If
 
         ' Only a cell left empty gets its text colour reset to black.

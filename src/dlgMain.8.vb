@@ -189,6 +189,8 @@ Partial Public Class dlgMain
         Do While intCntA < srcBuf.Length
 
             srcLine = srcBuf(intCntA).Split(vbTab)
+            ' A blank date field continues the date of the line before.
+            If srcLine(0) = "" Then srcLine(0) = strPrevDate
 
             ' At the first Schedule.dat line on or after the first shown date, later log lines go
             ' back into the grid and are cut from the log text. Exit Do skips the increment, so
@@ -230,8 +232,10 @@ Partial Public Class dlgMain
 
             Else
                 ' Lines dated before the first shown row move to the log text and leave
-                ' Schedule.dat when it is rewritten.
-                strLog = strLog & srcBuf(intCntA) & vbCrLf
+                ' Schedule.dat when it is rewritten. They carry their date, as the log scan above
+                ' parses every date field.
+                strLog = strLog & String.Join(vbTab, srcLine) & vbCrLf
+                strPrevDate = srcLine(0)
                 fLog = True
 
             End If
@@ -408,14 +412,19 @@ Partial Public Class dlgMain
         Dim intCnt As Integer = CInt(Me.dgvTimeSchedule.Rows.Count / 24)
 
         For i As Integer = 0 To Me.dgvTimeSchedule.Rows.Count - 1 Step intCnt
+            ' An unset color has Name "0" and is saved as Black, as in WriteDateSchedule.
+            Dim strColor As String = Me.dgvTimeSchedule.Rows(i).Cells("ScheduleColumn").Style.ForeColor.Name
+            If strColor = "0" Then strColor = "Black"
 
             If Settings.Instance.ViewTimeIndex = 1 Then
+                Dim strColor2 As String = Me.dgvTimeSchedule.Rows(i + 1).Cells("ScheduleColumn").Style.ForeColor.Name
+                If strColor2 = "0" Then strColor2 = "Black"
                 If Convert.ToString(Me.dgvTimeSchedule.Rows(i).Cells("ScheduleColumn").Value) & Convert.ToString(Me.dgvTimeSchedule.Rows(i + 1).Cells("ScheduleColumn").Value) <> "" Then
-                    strLog = strLog & Convert.ToString(Me.dgvTimeSchedule.Rows(i).Cells("ScheduleColumn").Value) & vbTab & Me.dgvTimeSchedule.Rows(i).Cells("ScheduleColumn").Style.ForeColor.Name & vbTab & Convert.ToString(Me.dgvTimeSchedule.Rows(i + 1).Cells("ScheduleColumn").Value) & vbTab & Me.dgvTimeSchedule.Rows(i + 1).Cells("ScheduleColumn").Style.ForeColor.Name
+                    strLog = strLog & Convert.ToString(Me.dgvTimeSchedule.Rows(i).Cells("ScheduleColumn").Value) & vbTab & strColor & vbTab & Convert.ToString(Me.dgvTimeSchedule.Rows(i + 1).Cells("ScheduleColumn").Value) & vbTab & strColor2
                 End If
             Else
                 If Convert.ToString(Me.dgvTimeSchedule.Rows(i).Cells("ScheduleColumn").Value) <> "" Then
-                    strLog = strLog & Convert.ToString(Me.dgvTimeSchedule.Rows(i).Cells("ScheduleColumn").Value) & vbTab & Me.dgvTimeSchedule.Rows(i).Cells("ScheduleColumn").Style.ForeColor.Name
+                    strLog = strLog & Convert.ToString(Me.dgvTimeSchedule.Rows(i).Cells("ScheduleColumn").Value) & vbTab & strColor
                 End If
             End If
 
