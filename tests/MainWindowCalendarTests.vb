@@ -71,6 +71,9 @@ Public Class MainWindowCalendarTests
                      AnswerDialogs(Sub() dlg.cmsRowInsert.PerformClick(), DialogResult.Cancel))
         Settings.Instance.ShowDialog = True
         Assert.Empty(AnswerDialogs(Sub() dlg.cmsRowInsert.PerformClick()))
+        dlg.cmsRowInsert.PerformClick()
+        Assert.Empty(AnswerDialogs(Sub() dlg.cmsRowDelete.PerformClick()))
+        Assert.Equal(4, File.ReadAllLines(DataFile("Schedule.dat")).Length)
         TypeIn(dlg.dgvDateSchedule, RowOf(dlg, day.AddDays(1)) + 1, "二行目")
         ' Autocomplete offers the entries typed before.
         dlg.dgvDateSchedule.CurrentCell = dlg.dgvDateSchedule.Rows(RowOf(dlg, day.AddDays(2))).Cells("ScheduleColumn")
