@@ -97,14 +97,17 @@ Public Class MainWindowCalendarTests
         NewHome()
         StartProgram()
         Dim dlg As dlgMain = LoadMain()
-        Dim steps As New List(Of Tuple(Of ToolStripButton, Date)) From {
-            Tuple.Create(dlg.tsbtnPrevYear, Now.Date.AddYears(-1)), Tuple.Create(dlg.tsbtnNextMonth, Now.Date.AddYears(-1).AddMonths(1)),
-            Tuple.Create(dlg.tsbtnNextWeek, Now.Date.AddYears(-1).AddMonths(1).AddDays(7)), Tuple.Create(dlg.tsbtnPrevWeek, Now.Date.AddYears(-1).AddMonths(1)),
-            Tuple.Create(dlg.tsbtnPrevMonth, Now.Date.AddYears(-1)), Tuple.Create(dlg.tsbtnNextYear, Now.Date), Tuple.Create(dlg.tsbtnToday, Now.Date)}
+        Dim expected As Date = Now.Date
+        Dim steps As New List(Of Tuple(Of ToolStripButton, Func(Of Date, Date))) From {
+            Tuple.Create(dlg.tsbtnPrevYear, New Func(Of Date, Date)(Function(d) d.AddYears(-1))), Tuple.Create(dlg.tsbtnNextMonth, New Func(Of Date, Date)(Function(d) d.AddMonths(1))),
+            Tuple.Create(dlg.tsbtnNextWeek, New Func(Of Date, Date)(Function(d) d.AddDays(7))), Tuple.Create(dlg.tsbtnPrevWeek, New Func(Of Date, Date)(Function(d) d.AddDays(-7))),
+            Tuple.Create(dlg.tsbtnPrevMonth, New Func(Of Date, Date)(Function(d) d.AddMonths(-1))), Tuple.Create(dlg.tsbtnToday, New Func(Of Date, Date)(Function(d) Now.Date)),
+            Tuple.Create(dlg.tsbtnPrevWeek, New Func(Of Date, Date)(Function(d) d.AddDays(-7))), Tuple.Create(dlg.tsbtnNextYear, New Func(Of Date, Date)(Function(d) d.AddYears(1)))}
         For Each s In steps
             s.Item1.PerformClick()
-            Assert.Equal(RowOf(dlg, s.Item2), dlg.dgvDateSchedule.CurrentRow.Index)
-            Assert.Equal(s.Item2.Year & "年", dlg.tstxtYear.Text)
+            expected = s.Item2(expected)
+            Assert.Equal(RowOf(dlg, expected), dlg.dgvDateSchedule.CurrentRow.Index)
+            Assert.Equal(expected.Year & "年", dlg.tstxtYear.Text)
         Next
         dlg.Dispose()
     End Sub
