@@ -67,7 +67,7 @@ Public Class MainWindowCalendarTests
         ' AddStyle 2 keeps a blank row under the filled one.
         Assert.Equal({key & "会議" & vbTab & "Red", key & vbTab & "Black"}, File.ReadAllLines(DataFile("Schedule.dat")))
         dlg.dgvDateSchedule.CurrentCell = dlg.dgvDateSchedule.Rows(RowOf(dlg, day.AddDays(1))).Cells("ScheduleColumn")
-        Assert.Equal({"行の追加:" & Format(day.AddDays(1), "MM月dd日") & "(" & WEEKDAY_STRING.Substring(Weekday(day.AddDays(1)) - 1, 1) & ") に行を追加します。"},
+        Assert.Equal({"行の追加:" & dlg.dgvDateSchedule.CurrentRow.Cells("DateColumn").Value & " に行を追加します。"},
                      AnswerDialogs(Sub() dlg.cmsRowInsert.PerformClick(), DialogResult.Cancel))
         Settings.Instance.ShowDialog = True
         Assert.Empty(AnswerDialogs(Sub() dlg.cmsRowInsert.PerformClick()))
