@@ -246,7 +246,9 @@ Partial Public Class dlgMain
          Me.Height = System.Windows.Forms.Screen.AllScreens(0).WorkingArea.Height
       End If
 
-      Me.Width = Settings.Instance.FormWidth
+      ' Mono does not hold a form to its MinimumSize as Windows does, so the width is kept to it
+      ' here; narrower, the navigation toolbar pushes the year box out of sight.
+      Me.Width = Math.Max(Settings.Instance.FormWidth, Me.MinimumSize.Width)
       ' The setting is a transparency percentage, so 20 gives an Opacity of 0.8.
       Me.Opacity = (100 - Settings.Instance.FormOpacity) / 100.0
 

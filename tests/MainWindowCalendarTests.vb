@@ -97,6 +97,8 @@ Public Class MainWindowCalendarTests
         NewHome()
         StartProgram()
         Dim dlg As dlgMain = LoadMain()
+        dlg.tsInfo1.PerformLayout()
+        Assert.All(dlg.tsInfo1.Items.Cast(Of ToolStripItem), Sub(i) Assert.Equal(ToolStripItemPlacement.Main, i.Placement))
         Dim expected As Date = Now.Date
         Dim steps As New List(Of Tuple(Of ToolStripButton, Func(Of Date, Date))) From {
             Tuple.Create(dlg.tsbtnPrevYear, New Func(Of Date, Date)(Function(d) d.AddYears(-1))), Tuple.Create(dlg.tsbtnNextMonth, New Func(Of Date, Date)(Function(d) d.AddMonths(1))),
