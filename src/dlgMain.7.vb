@@ -247,7 +247,7 @@ Partial Public Class dlgMain
       End If
 
       ' Mono does not hold a form to its MinimumSize as Windows does, so the width is kept to it
-      ' here; narrower, the navigation toolbar pushes the year box out of sight.
+      ' here; narrower, the navigation toolbar overflows.
       Me.Width = Math.Max(Settings.Instance.FormWidth, Me.MinimumSize.Width)
       ' The setting is a transparency percentage, so 20 gives an Opacity of 0.8.
       Me.Opacity = (100 - Settings.Instance.FormOpacity) / 100.0
