@@ -63,6 +63,8 @@ Module MainModule
 	End Sub
 	Public Sub SetStartup()
 		Dim startup As String = Environment.GetFolderPath(Environment.SpecialFolder.Startup)
+		' Mono には Startup フォルダがないため、デスクトップの autostart フォルダを使う
+		If startup = "" Then startup = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "autostart")
 		Dim lnkFile As String = My.Application.Info.ProductName & ".lnk"
 		Dim exeFile As String = My.Application.Info.ProductName & ".exe"
 		Dim objShortCut As Object

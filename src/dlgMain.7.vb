@@ -175,7 +175,7 @@ Partial Public Class dlgMain
       End If
 
       ' お知らせ表示
-      MessageBox.Show(dtAlarm.ToString(), "アラーム")
+      MessageBox.Show(strAlarm, "アラーム")
 
       ' The message box above is modal, so the sound keeps playing until it is dismissed and is
       ' stopped only here.
