@@ -1,4 +1,3 @@
-Imports System.IO.Compression
 Imports System.Reflection
 
 Public Class AlarmBackupTests
@@ -56,6 +55,62 @@ Public Class AlarmBackupTests
         dlg.Dispose()
         Settings.Instance.AlarmFilePath = wav & ".none"
         Assert.Empty(RingAlarm({line}, dlg))
+        dlg.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub Backup_HoldsEveryFileAndFolders_RestorePutsItBack()
+        NewHome()
+        StartProgram()
+        Dim day As String = Now.ToString("yyyyMMdd")
+        Dim ts As String = DataFile(Path.Combine("TimeSchedule", day & ".dat"))
+        Dim diary As String = DataFile(Path.Combine("Diary", day & ".dat"))
+        File.WriteAllText(DataFile("Schedule.dat"), Now.ToString("yyyy年MM月dd日") & vbTab & "会議" & vbTab & "0" & vbCrLf)
+        File.WriteAllLines(ts, {"朝会" & vbTab & "0"}.Concat(Enumerable.Repeat("", 23)))
+        File.WriteAllText(diary, "日記")
+        Dim names = Directory.GetFiles(MainModule.strPath).Select(Function(f) Path.GetFileName(f)).Concat({"TimeSchedule.dat", "Diary.dat"})
+        ' The span has passed: the backup is made as the main window loads.
+        Settings.Instance.BackupDate = Now.AddDays(-4)
+        Dim dlg As dlgMain = LoadMain()
+        Dim backup As String = Directory.GetFiles(DataFile("Backup")).Single()
+        Assert.True(Settings.Instance.BackupDate > Now.AddMinutes(-1))
+        Dim unzip As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N"))
+        Dim zip As New ZipFile(backup)
+        zip.ExtractAll(unzip)
+        zip.Close()
+        Assert.Equal(names.OrderBy(Function(n) n), Directory.GetFiles(unzip).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(n) n))
+        For Each folder In {"TimeSchedule", "Diary"}
+            zip = New ZipFile(Path.Combine(unzip, folder & ".dat"))
+            zip.ExtractAll(Path.Combine(unzip, folder))
+            zip.Close()
+            Assert.Equal({day & ".dat"}, Directory.GetFiles(Path.Combine(unzip, folder)).Select(Function(f) Path.GetFileName(f)))
+        Next
+        File.WriteAllText(DataFile("Schedule.dat"), "")
+        File.WriteAllText(ts, "変更")
+        File.WriteAllText(diary, "変更")
+        File.WriteAllText(ts.Replace(day, "20000101"), "後から")
+        Threading.Thread.Sleep(1000)
+        ' Setup's restore: confirm, pick the backup in the file dialog, then Cancel, which still reloads.
+        Dim seen As List(Of String) = Nothing
+        Dim t As New Timer() With {.Interval = 300}
+        AddHandler t.Tick, Sub()
+                               t.Stop()
+                               Dim setup As dlgSetup = Application.OpenForms.OfType(Of dlgSetup).Single()
+                               seen = AnswerDialogs(Sub() setup.btnRestore.PerformClick(), DialogResult.OK,
+                                                    Sub(f)
+                                                        f.Controls.OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = backup
+                                                        CType(f.AcceptButton, Button).PerformClick()
+                                                    End Sub)
+                               setup.btnCancel.PerformClick()
+                           End Sub
+        t.Start()
+        dlg.tsbtnSetup.PerformClick()
+        Assert.Equal("リストア:バックアップデータの復元に成功しました。", seen.Last())
+        Assert.Equal("朝会" & vbTab & "0", File.ReadAllLines(ts)(0))
+        Assert.Equal("日記", File.ReadAllText(diary))
+        Assert.False(File.Exists(ts.Replace(day, "20000101")))
+        Assert.Equal(2, Directory.GetFiles(DataFile("Backup")).Length)
+        Assert.Contains(dlg.dgvDateSchedule.Rows.Cast(Of DataGridViewRow), Function(r) CStr(r.Cells("ScheduleColumn").Value) = "会議")
         dlg.Dispose()
     End Sub
 
