@@ -9,7 +9,7 @@ Public Class AlarmBackupTests
     ' Loads the main window with the given Alarm.dat, lets the alarm's minute come (dtAlarm is moved to
     ' now, as no test can wait for it) and pumps messages until tmAlarm's message has been answered.
     Private Shared Function RingAlarm(ByVal lines As String(), ByRef dlg As dlgMain, Optional ByVal check As Action(Of Date) = Nothing) As List(Of String)
-        If Now.Second > 55 Then Threading.Thread.Sleep((61 - Now.Second) * 1000)
+        If Now.Second > 50 Then Threading.Thread.Sleep((61 - Now.Second) * 1000)
         File.WriteAllLines(DataFile("Alarm.dat"), lines)
         Dim d As dlgMain = LoadMain()
         dlg = d
