@@ -201,6 +201,9 @@ Partial Public Class dlgMain
         If CheckPrinter() Then PreviewDialog.ShowDialog()
         DialogFlag = False
     End Sub
+    Private Sub cmsLog_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmsLog.Click
+        tsbtnLog.PerformClick()
+    End Sub
     Private Sub cmsHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmsHelp.Click
         tsbtnHelp.PerformClick()
     End Sub
@@ -211,11 +214,11 @@ Partial Public Class dlgMain
 
 #Region "DATAGRIDVIEWEX EVENT"
     Private Sub DataGridViewEX_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles dgvDateSchedule.KeyDown, dgvTimeSchedule.KeyDown, dgvMemo.KeyDown
-        ' KeyValue 90 is Z. Ctrl+Shift+Z has to be tested first, because the Ctrl+Z test also
+        ' KeyCode 90 is Z. Ctrl+Shift+Z has to be tested first, because the Ctrl+Z test also
         ' matches when Shift is held.
-        If (e.Modifiers And Keys.Shift) = Keys.Shift And (e.Modifiers And Keys.Control) = Keys.Control And e.KeyValue = 90 Then
+        If (e.Modifiers And Keys.Shift) = Keys.Shift And (e.Modifiers And Keys.Control) = Keys.Control And e.KeyCode = 90 Then
             tsbtnRedo.PerformClick()
-        ElseIf (e.Modifiers And Keys.Control) = Keys.Control And e.KeyValue = 90 Then
+        ElseIf (e.Modifiers And Keys.Control) = Keys.Control And e.KeyCode = 90 Then
             tsbtnUndo.PerformClick()
         End If
     End Sub

@@ -1,0 +1,218 @@
+Imports System.Reflection
+
+''' <summary>
+''' Editing with undo/redo, search, day counter, side panel, tray menu and help of the main window.
+''' </summary>
+Public Class MainWindowToolsTests
+
+    Private Shared Function Day(ByVal offset As Integer) As String
+        Return Format(Now.Date.AddDays(offset), "yyyy年MM月dd日")
+    End Function
+
+    ' dlgMain loaded with the given Schedule.dat lines.
+    Private Shared Function LoadWith(ByVal ParamArray lines() As String) As dlgMain
+        StartProgram()
+        File.WriteAllLines(DataFile("Schedule.dat"), lines)
+        Return LoadMain()
+    End Function
+
+    Private Shared Function Cell(ByVal dlg As dlgMain, ByVal offset As Integer) As DataGridViewCell
+        Dim g As DataGridView = dlg.dgvDateSchedule
+        Return g.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Tag & Convert.ToString(r.Cells("DateColumn").Value).Split("("c)(0) = Day(offset)).Cells("ScheduleColumn")
+    End Function
+
+    Private Shared Function Saved() As String
+        Return File.ReadAllText(DataFile("Schedule.dat"))
+    End Function
+
+    Private Shared Sub Key(ByVal dlg As dlgMain, ByVal k As Keys)
+        Raise(dlg.dgvDateSchedule, "OnKeyDown", New KeyEventArgs(k))
+    End Sub
+
+    <Fact>
+    Public Sub Edit_CutCopyPasteClearColour_UndoRedoRewriteScheduleDat()
+        NewHome()
+        Dim dlg As dlgMain = LoadWith(Day(0) & vbTab & "会議" & vbTab & "Black")
+        Dim g As DataGridView = dlg.dgvDateSchedule
+        g.CurrentCell = Cell(dlg, 0)
+        dlg.cmsCopy.PerformClick()
+        g.CurrentCell = Cell(dlg, 1)
+        dlg.cmsPaste.PerformClick()
+        Assert.Contains(Day(1) & vbTab & "会議" & vbTab & "Black", Saved())
+        Dim red As ToolStripItem = dlg.cmsColor.DropDownItems.Cast(Of ToolStripItem).First(Function(i) i.Text = "Red")
+        red.PerformClick()
+        Assert.Contains(Day(1) & vbTab & "会議" & vbTab & "Red", Saved())
+        g.CurrentCell = Cell(dlg, 0)
+        dlg.cmsCut.PerformClick()
+        Assert.DoesNotContain(Day(0), Saved())
+        Assert.Equal("会議", Clipboard.GetText())
+        dlg.tsbtnUndo.PerformClick()
+        Assert.Contains(Day(0) & vbTab & "会議", Saved())
+        Key(dlg, Keys.Control Or Keys.Z)
+        Assert.Contains(Day(1) & vbTab & "会議" & vbTab & "Black", Saved())
+        Key(dlg, Keys.Control Or Keys.Shift Or Keys.Z)
+        Assert.Contains(Day(1) & vbTab & "会議" & vbTab & "Red", Saved())
+        dlg.tsbtnRedo.PerformClick()
+        Assert.DoesNotContain(Day(0), Saved())
+        g.CurrentCell = Cell(dlg, 1)
+        dlg.cmsClear.PerformClick()
+        Assert.Equal("", Saved())
+        dlg.tsbtnUndo.PerformClick()
+        Assert.Equal(Color.Red, Cell(dlg, 1).Style.ForeColor)
+        Assert.Contains(Day(1) & vbTab & "会議" & vbTab & "Red", Saved())
+        dlg.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub Search_NextAndPrevious_MoveToEntry_AndSayWhenNoMore()
+        NewHome()
+        Dim dlg As dlgMain = LoadWith(Day(-3) & vbTab & "歯医者", Day(2) & vbTab & "歯医者に行く", Day(5) & vbTab & "買い物")
+        Dim g As DataGridView = dlg.dgvDateSchedule
+        Dim found As New List(Of DataGridViewCell)
+        Dim said As New List(Of String)
+        AnswerDialogs(Sub() dlg.cmsSearch.PerformClick(), DialogResult.Cancel,
+                      Sub(f)
+                          Dim s As dlgSearch = CType(f, dlgSearch)
+                          s.txtSearch.Text = "歯医者"
+                          s.btnNextSearch.PerformClick()
+                          found.Add(g.CurrentCell)
+                          said.AddRange(AnswerDialogs(Sub() s.btnNextSearch.PerformClick()))
+                          s.btnLastSearch.PerformClick()
+                          found.Add(g.CurrentCell)
+                          said.AddRange(AnswerDialogs(Sub() s.btnLastSearch.PerformClick()))
+                          f.Close()
+                      End Sub)
+        Assert.Equal({Cell(dlg, 2), Cell(dlg, -3)}, found)
+        Assert.Equal({"検索:すべての検索が終了しました。", "検索:すべての検索が終了しました。"}, said)
+        dlg.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub DayCounter_ToolbarAndTray_ShowTextAsMessageOrBalloon()
+        NewHome()
+        Dim dlg As dlgMain = LoadWith()
+        Dim s As Settings = Settings.Instance
+        s.FrontText = "開始から"
+        s.BackText = "日目"
+        s.StartDate = Now.Date.AddDays(-10)
+        s.FirstDayCount = True
+        Assert.Equal({"DAYカウンター:開始から 11 日目"}, AnswerDialogs(Sub() dlg.tsbtnDayCount.PerformClick()))
+        s.ViewStyle = 1
+        s.WindowTitleFlag = True
+        s.WindowTitle = "記念日"
+        Assert.Empty(AnswerDialogs(Sub() dlg.cmsDayCount.PerformClick()))
+        Assert.Equal("記念日", Notice.BalloonTipTitle)
+        Assert.Equal("開始から 11 日目", Notice.BalloonTipText)
+        dlg.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub SidePanel_HidesToStrip_ShowsOnHoverOrActivation_ResizesAndPins()
+        NewHome()
+        Dim dlg As dlgMain = LoadWith()
+        Dim s As Settings = Settings.Instance
+        Dim screenW As Integer = Screen.AllScreens.Sum(Function(x) x.Bounds.Width)
+        Assert.Equal(screenW - 261, dlg.Left)
+        Assert.Null(dlg.Region)
+        ' 右端: 離れると FormStickOut の幅だけ残る
+        Raise(dlg, "OnMouseLeave", EventArgs.Empty)
+        Assert.Equal(screenW - 3, dlg.Left)
+        Assert.Equal(3.0F, dlg.Region.GetBounds(dlg.CreateGraphics()).Width)
+        Raise(dlg, "OnMouseEnter", EventArgs.Empty)
+        Assert.Equal(screenW - 261, dlg.Left)
+        Assert.Null(dlg.Region)
+        ' 非アクティブで隠れ、既定 (ShowWay 0) のアクティブ化では隠れたまま
+        Raise(dlg, "OnDeactivate", EventArgs.Empty)
+        Raise(dlg, "OnActivated", EventArgs.Empty)
+        Assert.NotNull(dlg.Region)
+        s.ShowWay = 1
+        Raise(dlg, "OnActivated", EventArgs.Empty)
+        Assert.Null(dlg.Region)
+        ' 待ち時間のあるホバー
+        s.ShowWay = 0
+        s.ShowIdleTime = 0.3D
+        Raise(dlg, "OnMouseLeave", EventArgs.Empty)
+        dlg.tsbtnSetup.GetType()
+        Raise(dlg, "OnMouseEnter", EventArgs.Empty)
+        Dim until As Date = Now.AddSeconds(3)
+        While dlg.Region IsNot Nothing AndAlso Now < until
+            Application.DoEvents()
+        End While
+        Assert.Null(dlg.Region)
+        ' 左端
+        s.AppPlace = 1
+        Raise(dlg, "OnMouseLeave", EventArgs.Empty)
+        Assert.Equal(-1, dlg.Left)
+        Assert.Equal(4.0F, dlg.Region.GetBounds(dlg.CreateGraphics()).Width)
+        Raise(dlg, "OnMouseEnter", EventArgs.Empty)
+        ' 内側の端をドラッグして幅を変える
+        dlg.Cursor = Cursors.SizeWE
+        Raise(dlg, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, dlg.Width - 2, 10, 0))
+        Raise(dlg, "OnMouseMove", New MouseEventArgs(MouseButtons.Left, 0, 349, 10, 0))
+        Raise(dlg, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 349, 10, 0))
+        Assert.Equal(349, dlg.Width)
+        ' ピンで自動で隠すを切り替え
+        dlg.tsbtnPin.PerformClick()
+        Raise(dlg, "OnMouseLeave", EventArgs.Empty)
+        Assert.Null(dlg.Region)
+        dlg.scView1.SplitterDistance = 200
+        Settings.LoadFromBinaryFile()
+        Assert.Equal(349, Settings.Instance.FormWidth)
+        Assert.False(Settings.Instance.AppHide)
+        Assert.Equal(200, Settings.Instance.SplitterDistance1)
+        dlg.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub TrayLog_OpensLogViewer()
+        NewHome()
+        Dim dlg As dlgMain = LoadWith()
+        Dim opened As New List(Of String)
+        AnswerDialogs(Sub() dlg.cmsLog.PerformClick(), DialogResult.Cancel, Sub(f)
+                                                                                opened.Add(f.GetType().Name)
+                                                                                f.Close()
+                                                                            End Sub)
+        Assert.Equal({"dlgLog"}, opened)
+        dlg.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub Help_F1ToolbarTray_OpenHelpPageInBrowser()
+        Dim home As String = NewHome()
+        Dim bin As String = Path.Combine(home, "bin")
+        Dim log As String = Path.Combine(home, "opened.txt")
+        Directory.CreateDirectory(bin)
+        File.WriteAllText(Path.Combine(bin, "xdg-open"), "#!/bin/sh" & vbLf & "echo ""$1"" >> '" & log & "'" & vbLf)
+        Diagnostics.Process.Start("chmod", "+x """ & Path.Combine(bin, "xdg-open") & """").WaitForExit()
+        Dim oldPath As String = Environment.GetEnvironmentVariable("PATH")
+        Environment.SetEnvironmentVariable("PATH", bin & ":" & oldPath)
+        Try
+            Dim dlg As dlgMain = LoadWith()
+            Key(dlg, Keys.F1)
+            dlg.tsbtnHelp.PerformClick()
+            dlg.cmsHelp.PerformClick()
+            Dim until As Date = Now.AddSeconds(5)
+            While (Not File.Exists(log) OrElse File.ReadAllLines(log).Length < 3) AndAlso Now < until
+                Threading.Thread.Sleep(100)
+            End While
+            Dim url As String = "http://sellanor-plus.net/windows/DS/Help" & Settings.Instance.MajorVersionNo & "/Help.html"
+            Assert.Equal({url, url, url}, File.ReadAllLines(log))
+            dlg.Dispose()
+        Finally
+            Environment.SetEnvironmentVariable("PATH", oldPath)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub GetDayCount_PastFutureMinusAndFirstDay()
+        NewHome()
+        Assert.Equal("3", GetDayCount(Now.Date.AddDays(-3), False, False))
+        Assert.Equal("4", GetDayCount(Now.Date.AddDays(-3), True, True))
+        Assert.Equal("5", GetDayCount(Now.Date.AddDays(5), False, False))
+        Assert.Equal("-5", GetDayCount(Now.Date.AddDays(5), True, True))
+        Assert.Equal("6", GetDayCount(Now.Date.AddDays(5), False, True))
+        Assert.Equal("1", GetDayCount(Now.Date, True, True))
+        Assert.Equal("0", GetDayCount(Now.Date, True, False))
+    End Sub
+
+End Class
