@@ -204,6 +204,48 @@ Public Class MainWindowToolsTests
     End Sub
 
     <Fact>
+    Public Sub UndoRedo_UndoesWholeGroups_AndNewEditDropsRedo()
+        NewHome()
+        Dim dlg As dlgMain = LoadWith(Day(0) & vbTab & "A" & vbTab & "Black")
+        Settings.Instance.ShowDialog = True
+        Dim g As DataGridView = dlg.dgvDateSchedule
+        Dim m As DataGridView = dlg.dgvMemo
+        Dim today As Func(Of Integer) = Function() Saved().Split({Day(0)}, StringSplitOptions.None).Length - 1
+        g.CurrentCell = Cell(dlg, 0)
+        dlg.cmsRowInsert.PerformClick()
+        Assert.Equal(2, today())
+        g.CurrentCell = g.Rows(g.CurrentRow.Index + 1).Cells("ScheduleColumn")
+        Clipboard.SetText("B")
+        dlg.cmsPaste.PerformClick()
+        Assert.Contains(Day(0) & vbTab & "B", Saved())
+        ' 上へ移動は1行すべてのセルを1グループで記録する
+        m.Rows(0).Cells("MemoColumn1").Value = "M1"
+        m.Rows(1).Cells("MemoColumn1").Value = "M2"
+        m.CurrentCell = m.Rows(1).Cells("MemoColumn1")
+        dlg.cmsUp.PerformClick()
+        Assert.StartsWith("False" & vbTab & vbTab & "M2", File.ReadAllText(DataFile("Memo.dat")))
+        dlg.tsbtnUndo.PerformClick()
+        Assert.Equal({"M1", "M2"}, {m.Rows(0).Cells("MemoColumn1").Value, m.Rows(1).Cells("MemoColumn1").Value})
+        Assert.Contains(Day(0) & vbTab & "B", Saved())
+        dlg.tsbtnUndo.PerformClick()
+        Assert.DoesNotContain(vbTab & "B" & vbTab, Saved())
+        dlg.tsbtnUndo.PerformClick()
+        Assert.Equal(1, today())
+        dlg.tsbtnUndo.PerformClick()
+        dlg.tsbtnRedo.PerformClick()
+        Assert.Equal(2, today())
+        dlg.tsbtnRedo.PerformClick()
+        Assert.Contains(Day(0) & vbTab & "B", Saved())
+        dlg.tsbtnUndo.PerformClick()
+        g.CurrentCell = Cell(dlg, 0)
+        dlg.cmsClear.PerformClick()
+        dlg.tsbtnRedo.PerformClick()
+        Assert.DoesNotContain(vbTab & "B" & vbTab, Saved())
+        Assert.Equal(Day(0) & vbTab & vbTab & "Black" & vbCrLf & Day(0) & vbTab & vbTab & "Black" & vbCrLf, Saved())
+        dlg.Dispose()
+    End Sub
+
+    <Fact>
     Public Sub GetDayCount_PastFutureMinusAndFirstDay()
         NewHome()
         Assert.Equal("3", GetDayCount(Now.Date.AddDays(-3), False, False))
