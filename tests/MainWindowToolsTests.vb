@@ -36,8 +36,14 @@ Public Class MainWindowToolsTests
         Dim g As DataGridView = dlg.dgvDateSchedule
         g.CurrentCell = Cell(dlg, 0)
         dlg.cmsCopy.PerformClick()
-        g.CurrentCell = Cell(dlg, 1)
+        ' 右クリックしたセルがメニューの対象になる
+        Dim r As Rectangle = g.GetCellDisplayRectangle(2, Cell(dlg, 1).RowIndex, False)
+        Cursor.Position = g.PointToScreen(New Point(r.X + 5, r.Y + 5))
+        Dim pt As Point = Cursor.Position
+        GetType(Control).GetMethod("WndProc", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(g, {Message.Create(g.Handle, &H7B, g.Handle, New IntPtr(pt.Y << 16 Or pt.X))})
+        Assert.Same(Cell(dlg, 1), g.CurrentCell)
         dlg.cmsPaste.PerformClick()
+        dlg.cmsMenu.Close()
         Assert.Contains(Day(1) & vbTab & "会議" & vbTab & "Black", Saved())
         Dim red As ToolStripItem = dlg.cmsColor.DropDownItems.Cast(Of ToolStripItem).First(Function(i) i.Text = "Red")
         red.PerformClick()
