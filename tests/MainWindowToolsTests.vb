@@ -118,6 +118,7 @@ Public Class MainWindowToolsTests
         Dim dlg As dlgMain = LoadWith()
         Dim s As Settings = Settings.Instance
         Dim screenW As Integer = Screen.AllScreens.Sum(Function(x) x.Bounds.Width)
+        Cursor.Position = New Point(screenW \ 2, 500)
         Assert.Equal(screenW - 261, dlg.Left)
         Assert.Null(dlg.Region)
         ' 右端: 離れると FormStickOut の幅だけ残る
@@ -138,7 +139,6 @@ Public Class MainWindowToolsTests
         s.ShowWay = 0
         s.ShowIdleTime = 0.3D
         Raise(dlg, "OnMouseLeave", EventArgs.Empty)
-        dlg.tsbtnSetup.GetType()
         Raise(dlg, "OnMouseEnter", EventArgs.Empty)
         Dim until As Date = Now.AddSeconds(3)
         While dlg.Region IsNot Nothing AndAlso Now < until
@@ -150,7 +150,9 @@ Public Class MainWindowToolsTests
         Raise(dlg, "OnMouseLeave", EventArgs.Empty)
         Assert.Equal(-1, dlg.Left)
         Assert.Equal(4.0F, dlg.Region.GetBounds(dlg.CreateGraphics()).Width)
-        Raise(dlg, "OnMouseEnter", EventArgs.Empty)
+        ' 通知アイコンの「表示」
+        dlg.cmsShow.PerformClick()
+        Assert.Null(dlg.Region)
         ' 内側の端をドラッグして幅を変える
         dlg.Cursor = Cursors.SizeWE
         Raise(dlg, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, dlg.Width - 2, 10, 0))
