@@ -266,8 +266,7 @@ Partial Public Class dlgMain
         'フォームオーナー取得
         Dim mainForm As frmMain = CType(Me.Owner, frmMain)
 
-        'フォームを破棄（モーダルループが終わってから。Mono は閉じた直後にハンドルを参照する）
-        Me.BeginInvoke(New MethodInvoker(AddressOf Me.Dispose))
+        'フォームは ShowDialog から戻った frmMain が破棄する（Mono は閉じた直後にハンドルを参照する）
 
         'メインフォームを閉じる
         mainForm.Close()

@@ -139,8 +139,10 @@ Partial Public Class frmMain
 		Dim dlg As New dlgMain()
 		' ShowDialog blocks until the main dialog closes.
 		dlg.ShowDialog(Me)
-		' dlgMain closes this form on its way out; Mono ignores that while this form is still the
-		' disabled owner of the dialog, so it is closed again here.
+		' dlgMain is disposed here, after its modal loop, and closes this form on its way out;
+		' Mono ignores that close while this form is still the disabled owner of the dialog, so it
+		' is closed again here.
+		dlg.Dispose()
 		Me.Close()
 	End Sub
 

@@ -119,14 +119,14 @@ Public Class MainWindowToolsTests
         Dim s As Settings = Settings.Instance
         Dim screenW As Integer = Screen.AllScreens.Sum(Function(x) x.Bounds.Width)
         Cursor.Position = New Point(screenW \ 2, 500)
-        Assert.Equal(screenW - 261, dlg.Left)
+        Assert.Equal(screenW - dlg.Width, dlg.Left)
         Assert.Null(dlg.Region)
         ' 右端: 離れると FormStickOut の幅だけ残る
         Raise(dlg, "OnMouseLeave", EventArgs.Empty)
         Assert.Equal(screenW - 3, dlg.Left)
         Assert.Equal(3.0F, dlg.Region.GetBounds(dlg.CreateGraphics()).Width)
         Raise(dlg, "OnMouseEnter", EventArgs.Empty)
-        Assert.Equal(screenW - 261, dlg.Left)
+        Assert.Equal(screenW - dlg.Width, dlg.Left)
         Assert.Null(dlg.Region)
         ' 非アクティブで隠れ、既定 (ShowWay 0) のアクティブ化では隠れたまま
         Raise(dlg, "OnDeactivate", EventArgs.Empty)
