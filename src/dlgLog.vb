@@ -116,8 +116,8 @@ Public Class dlgLog
     Private Sub cmsCopy_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmsCopy.Click
         ' セルの内容を文字列にしてクリップボードに設定する
         If Convert.ToString(dgvDateSchedule.CurrentCell.Value) = "" Then Exit Sub
-        ' Index 2 is ScheduleColumn, by the order the constructor adds the columns.
-        If dgvDateSchedule.CurrentCell.ColumnIndex = 2 Then Exit Sub
+        ' Index 3 is CheckColumn, by the order the constructor adds the columns.
+        If dgvDateSchedule.CurrentCell.ColumnIndex = 3 Then Exit Sub
 
         Clipboard.SetDataObject(Convert.ToString(dgvDateSchedule.CurrentCell.Value))
     End Sub
@@ -194,12 +194,12 @@ Public Class dlgLog
         ' 先頭行の日付を取得
         Dim dtmTarget As Date = Date.Parse(strLogs(0).Split(vbTab)(0))    ' 日付を取得
 
-        ' Rows run from the first log date to two days before today minus ViewTerm1 years. For
-        ' example, if the first log date is 128 days before dtmViewEnd, 128 rows are added and the
-        ' last is the day before dtmViewEnd.
+        ' Rows run from the first log date to dtmViewEnd, the day before the main calendar's first
+        ' row (today minus ViewTerm1 years). For example, if the first log date is 128 days before
+        ' dtmViewEnd, 129 rows are added and the last is dtmViewEnd.
         Dim dtmViewStart As DateTime = Now.AddYears(Settings.Instance.ViewTerm1 * -1)
         Dim dtmViewEnd As DateTime = dtmViewStart.AddDays(-1)
-        Dim intRows As Integer = CInt(DateDiff(DateInterval.Day, dtmTarget, dtmViewEnd))
+        Dim intRows As Integer = CInt(DateDiff(DateInterval.Day, dtmTarget, dtmViewEnd)) + 1
 
         Dim strYear As String
         Dim strMonth As String

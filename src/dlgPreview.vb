@@ -27,8 +27,7 @@ Public Class dlgPreview
     Public Sub New()
         Me.InitializeComponent()
 
-        ' This adds the PrintPage handler. Calling it a second time on the same document would
-        ' draw each page twice.
+        ' This adds the PrintPage handler to the shared document. FormClosed removes it again.
         SetpdDocument()
     End Sub
 
@@ -163,6 +162,10 @@ Public Class dlgPreview
         Call Print()
     End Sub
 
+    Private Sub dlgPreview_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
+        RemoveHandler pdDocument.PrintPage, AddressOf pdDocument_PrintPage
+    End Sub
+
     Private Sub btnExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnExit.Click
         DialogResult = Windows.Forms.DialogResult.Cancel
         Me.Close()
@@ -255,10 +258,6 @@ Public Class dlgPreview
 
         Const ScheduleWidth As Integer = 31
 
-        If PreviewFlag = False AndAlso dlgPrint.PrinterSettings.PrintRange = System.Drawing.Printing.PrintRange.SomePages Then
-            CurrentPage = dlgPrint.PrinterSettings.FromPage
-        End If
-
         Dim X As Single = e.MarginBounds.Left
         Dim XR As Single = e.MarginBounds.Right
         Dim Y As Single = e.MarginBounds.Top
@@ -287,7 +286,7 @@ Public Class dlgPreview
             Dim dteStart As DateTime = New DateTime(CInt(udTerm1.Value), CInt(udTerm2.Value), 1)
             ' This is the first month of the current page. Starting in January with 6 months per
             ' page, page 2 begins in July.
-            Dim dteEnd As DateTime = dteStart.AddMonths(CInt((udPage.Value - 1) * udViewMonth.Value))
+            Dim dteEnd As DateTime = dteStart.AddMonths(CInt((CurrentPage - 1) * udViewMonth.Value))
 
             Dim dgvRow As New DataGridViewRow
             For Each dgvRow In dgv.Rows
@@ -371,7 +370,7 @@ Public Class dlgPreview
                 Dim dtlY As Integer = 1
 
                 Dim wkDate As DateTime = New DateTime(CInt(udTerm1.Value), CInt(udTerm2.Value), 1)
-                Dim wkDate2 As DateTime = wkDate.AddMonths(CInt(no + (udViewMonth.Value * (udPage.Value - 1))))
+                Dim wkDate2 As DateTime = wkDate.AddMonths(CInt(no + (udViewMonth.Value * (CurrentPage - 1))))
 
                 ' Months past the end month are not drawn, so the last page can be partly empty.
                 If wkDate2 > New DateTime(CInt(udTerm3.Value), CInt(udTerm4.Value), 1) Then
@@ -453,6 +452,10 @@ Public Class dlgPreview
 
         If dlgPrint.ShowDialog = DialogResult.Cancel Then
             Exit Sub
+        End If
+
+        If dlgPrint.PrinterSettings.PrintRange = System.Drawing.Printing.PrintRange.SomePages Then
+            CurrentPage = dlgPrint.PrinterSettings.FromPage
         End If
 
         ' PreviewFlag is False only during Print, which enables the margin prompt and page
