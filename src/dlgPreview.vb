@@ -62,6 +62,9 @@ Public Class dlgPreview
 
         udPage.Select()
 
+        ' The preview control puts its own controller on the shared document and keeps it there, so
+        ' each preview starts from the printer's.
+        pdDocument.PrintController = New StandardPrintController
         ppcPreview.Document = pdDocument
         ppcPreview.AutoZoom = True
         ' Tag True means the next click doubles the zoom. False means the next click halves it.
@@ -446,6 +449,8 @@ Public Class dlgPreview
         dlgPrint.PrinterSettings = pdDocument.PrinterSettings
         dlgPrint.AllowSomePages = True
         dlgPrint.PrintToFile = False
+        ' Pages go to the printer, not to the preview's controller.
+        pdDocument.PrintController = New StandardPrintController
 
         ' Printing starts from page 1 unless a page range overrides it.
         CurrentPage = 1

@@ -4,7 +4,7 @@ Imports System.Security.Cryptography
 Public Class PrintLogTests
 
     ''' <summary>The sheets pdDocument gives while work runs, caught by a preview controller, as image hashes.</summary>
-    Private Shared Function Sheets(ByVal work As Action) As List(Of String)
+    Private Shared Function Sheets(ByVal work As Action(Of PrintController)) As List(Of String)
         Dim c As New PreviewPrintController()
         pdDocument.PrintController = c
         ' A print that never ends is stopped after 10 sheets.
@@ -15,7 +15,7 @@ Public Class PrintLogTests
                                              End Sub
         AddHandler pdDocument.PrintPage, guard
         Try
-            work()
+            work(c)
         Finally
             RemoveHandler pdDocument.PrintPage, guard
         End Try
@@ -29,20 +29,19 @@ Public Class PrintLogTests
         End Using
     End Function
 
-    ''' <summary>Clicks the preview's print button with the range set, answering the print dialog with OK.</summary>
+    ''' <summary>
+    ''' Clicks the preview's print button with the range set and answers the print dialog with OK;
+    ''' the sheets go to a preview controller instead of the printer.
+    ''' </summary>
     Private Shared Function Print(ByVal dlg As dlgPreview, ByVal range As PrintRange) As List(Of String)
         pdDocument.PrinterSettings.PrintRange = range
         pdDocument.PrinterSettings.FromPage = 2
         pdDocument.PrinterSettings.ToPage = 3
-        Dim c As PrintController = Nothing
-        Dim result As List(Of String) = Sheets(Sub() AnswerDialogs(Sub() dlg.btnPrint.PerformClick(), DialogResult.OK,
-                                                                  Sub(f)
-                                                                      ' The sheets go to the preview controller, not to the printer.
-                                                                      c = pdDocument.PrintController
-                                                                      pdDocument.PrintController = New PreviewPrintController()
-                                                                      f.AcceptButton.PerformClick()
-                                                                  End Sub))
-        Return result
+        Return Sheets(Sub(c) AnswerDialogs(Sub() dlg.btnPrint.PerformClick(), DialogResult.OK,
+                                           Sub(f)
+                                               pdDocument.PrintController = c
+                                               f.AcceptButton.PerformClick()
+                                           End Sub))
     End Function
 
     Private Shared Function ShowPreview(ByVal main As dlgMain, ByVal work As Action(Of dlgPreview)) As List(Of String)
@@ -69,18 +68,42 @@ Public Class PrintLogTests
         Dim shown As List(Of String) = Nothing, cleared As List(Of String) = Nothing, page2 As List(Of String) = Nothing
         Dim msgs = ShowPreview(main, Sub(dlg)
                               maxPage = dlg.udPage.Maximum
-                              shown = Sheets(Sub() pdDocument.Print())
+                              shown = Sheets(Sub(c) pdDocument.Print())
                               dlg.udPage.Value = 2
-                              page2 = Sheets(Sub() pdDocument.Print())
+                              page2 = Sheets(Sub(c) pdDocument.Print())
                               dlg.udPage.Value = 1
                               cell.Value = ""
-                              cleared = Sheets(Sub() pdDocument.Print())
+                              cleared = Sheets(Sub(c) pdDocument.Print())
                           End Sub)
         Assert.Single(msgs)
         Assert.Equal(3D, maxPage)
         Assert.Single(shown)
         Assert.NotEqual(shown(0), cleared(0))
         Assert.NotEqual(shown(0), page2(0))
+        main.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub Print_FromSecondPreview_AllPagesAndRange_GiveTheirPagesAndEnd()
+        NewHome()
+        StartProgram()
+        Settings.Instance.PrintTerm = 12
+        Settings.Instance.PrintViewMonth = 4
+        Settings.Instance.PrintLandscape = False
+        Dim main As dlgMain = LoadMain()
+        ShowPreview(main, Sub(dlg) dlg.udPage.Value = 2)
+        Dim previewed As New List(Of String), all As List(Of String) = Nothing, range As List(Of String) = Nothing
+        ShowPreview(main, Sub(dlg)
+                              For page As Integer = 1 To 3
+                                  dlg.udPage.Value = page
+                                  previewed.AddRange(Sheets(Sub(c) pdDocument.Print()))
+                              Next
+                              all = Print(dlg, PrintRange.AllPages)
+                              range = Print(dlg, PrintRange.SomePages)
+                          End Sub)
+        Assert.Equal(3, previewed.Distinct().Count())
+        Assert.Equal(previewed, all)
+        Assert.Equal(previewed.Skip(1), range)
         main.Dispose()
     End Sub
 
