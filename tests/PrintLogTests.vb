@@ -44,15 +44,24 @@ Public Class PrintLogTests
                                            End Sub))
     End Function
 
-    Private Shared Function ShowPreview(ByVal main As dlgMain, ByVal work As Action(Of dlgPreview)) As List(Of String)
-        Return AnswerDialogs(Sub() main.tsbtnPreview.PerformClick(), DialogResult.Cancel,
-                             Sub(f)
-                                 Try
-                                     work(DirectCast(f, dlgPreview))
-                                 Finally
-                                     DirectCast(f, dlgPreview).btnExit.PerformClick()
-                                 End Try
-                             End Sub)
+    ''' <summary>
+    ''' Clicks a toolbar button of the main window and runs work on the dialog it opens, then closes
+    ''' it; returns the caption and text of each dialog that opened. An exception in work is thrown
+    ''' here, after the dialog has closed.
+    ''' </summary>
+    Private Shared Function Open(Of T As Form)(ByVal button As ToolStripItem, ByVal work As Action(Of T)) As List(Of String)
+        Dim err As Exception = Nothing
+        Dim seen As List(Of String) = AnswerDialogs(Sub() button.PerformClick(), DialogResult.Cancel,
+                                                    Sub(f)
+                                                        Try
+                                                            work(DirectCast(f, T))
+                                                        Catch ex As Exception
+                                                            err = ex
+                                                        End Try
+                                                        f.Close()
+                                                    End Sub)
+        If err IsNot Nothing Then Throw err
+        Return seen
     End Function
 
     <Fact>
@@ -66,7 +75,7 @@ Public Class PrintLogTests
         cell.Value = "会議"
         Dim maxPage As Decimal
         Dim shown As List(Of String) = Nothing, cleared As List(Of String) = Nothing, page2 As List(Of String) = Nothing
-        Dim msgs = ShowPreview(main, Sub(dlg)
+        Dim seen As List(Of String) = Open(Of dlgPreview)(main.tsbtnPreview, Sub(dlg)
                               maxPage = dlg.udPage.Maximum
                               shown = Sheets(Sub(c) pdDocument.Print())
                               dlg.udPage.Value = 2
@@ -75,7 +84,7 @@ Public Class PrintLogTests
                               cell.Value = ""
                               cleared = Sheets(Sub(c) pdDocument.Print())
                           End Sub)
-        Assert.Single(msgs)
+        Assert.Single(seen)
         Assert.Equal(3D, maxPage)
         Assert.Single(shown)
         Assert.NotEqual(shown(0), cleared(0))
@@ -91,9 +100,9 @@ Public Class PrintLogTests
         Settings.Instance.PrintViewMonth = 4
         Settings.Instance.PrintLandscape = False
         Dim main As dlgMain = LoadMain()
-        ShowPreview(main, Sub(dlg) dlg.udPage.Value = 2)
+        Open(Of dlgPreview)(main.tsbtnPreview, Sub(dlg) dlg.udPage.Value = 2)
         Dim previewed As New List(Of String), all As List(Of String) = Nothing, range As List(Of String) = Nothing
-        ShowPreview(main, Sub(dlg)
+        Open(Of dlgPreview)(main.tsbtnPreview, Sub(dlg)
                               For page As Integer = 1 To 3
                                   dlg.udPage.Value = page
                                   previewed.AddRange(Sheets(Sub(c) pdDocument.Print()))
@@ -104,6 +113,65 @@ Public Class PrintLogTests
         Assert.Equal(3, previewed.Distinct().Count())
         Assert.Equal(previewed, all)
         Assert.Equal(previewed.Skip(1), range)
+        main.Dispose()
+    End Sub
+
+    ''' <summary>The day before the main calendar's first row, the newest day the log viewer shows.</summary>
+    Private Shared Function NewestLogDay() As Date
+        Return Today.AddYears(-Settings.Instance.ViewTerm1).AddDays(-1)
+    End Function
+
+    <Fact>
+    Public Sub LogViewer_ShowsEntriesUpToNewestDay_WithItsScheduleAndDiary_AndCopiesAnEntry()
+        NewHome()
+        StartProgram()
+        Dim newest As Date = NewestLogDay()
+        File.WriteAllLines(DataFile("Log.dat"), {Format(newest.AddDays(-2), "yyyy/MM/dd") & vbTab & "古い予定",
+                                                 Format(newest, "yyyy/MM/dd") & vbTab & "最後の予定" & vbTab & "Red", vbTab & "二つ目"})
+        Dim name As String = Format(newest, "yyyyMMdd") & ".dat"
+        File.WriteAllLines(Path.Combine(DataFile("TimeSchedule"), name), Enumerable.Range(0, 24).Select(Function(h) If(h = 10, "打合せ", "")))
+        File.WriteAllText(Path.Combine(DataFile("Diary"), name), "日記の本文")
+        Dim main As dlgMain = LoadMain()
+        Dim rows As New List(Of String), color As Color, time As String = "", diary As String = "", copied As String = ""
+        Open(Of dlgLog)(main.tsbtnLog, Sub(dlg)
+                    For Each r As DataGridViewRow In dlg.dgvDateSchedule.Rows
+                        rows.Add(CStr(r.Cells("DateColumn").Value).Substring(0, 6) & CStr(r.Cells("ScheduleColumn").Value) & If(CBool(r.Cells("CheckColumn").Value), "*", ""))
+                    Next
+                    Dim cell As DataGridViewCell = dlg.dgvDateSchedule.Rows(2).Cells("ScheduleColumn")
+                    color = cell.Style.ForeColor
+                    dlg.dgvDateSchedule.CurrentCell = cell
+                    time = CStr(dlg.dgvTimeSchedule.Rows(10).Cells("ScheduleColumn").Value)
+                    diary = dlg.txtDiary.Text
+                    dlg.cmsCopy.PerformClick()
+                    copied = Clipboard.GetText()
+                End Sub)
+        Dim day As Func(Of Integer, String) = Function(n) Format(newest.AddDays(n), "MM月dd日")
+        Assert.Equal({day(-2) & "古い予定", day(-1), day(0) & "最後の予定*", day(0) & "二つ目*"}, rows)
+        Assert.Equal(Drawing.Color.Red, color)
+        Assert.Equal("打合せ", time)
+        Assert.Equal("日記の本文", diary)
+        Assert.Equal("最後の予定", copied)
+        main.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub LogViewer_LogOfNewestDayOnly_ShowsOneRow_AndDoesNotCopyTheCheckMark()
+        NewHome()
+        StartProgram()
+        Dim newest As Date = NewestLogDay()
+        File.WriteAllText(DataFile("Log.dat"), Format(newest, "yyyy/MM/dd") & vbTab & "予定" & vbCrLf)
+        File.WriteAllText(Path.Combine(DataFile("Diary"), Format(newest, "yyyyMMdd") & ".dat"), "日記")
+        Dim main As dlgMain = LoadMain()
+        Dim count As Integer, copied As String = ""
+        Open(Of dlgLog)(main.tsbtnLog, Sub(dlg)
+                    count = dlg.dgvDateSchedule.Rows.Count
+                    Clipboard.SetText("前")
+                    dlg.dgvDateSchedule.CurrentCell = dlg.dgvDateSchedule.Rows(0).Cells("CheckColumn")
+                    dlg.cmsCopy.PerformClick()
+                    copied = Clipboard.GetText()
+                End Sub)
+        Assert.Equal(1, count)
+        Assert.Equal("前", copied)
         main.Dispose()
     End Sub
 
