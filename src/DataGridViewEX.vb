@@ -151,14 +151,14 @@ Public Class DataGridViewEX
 
     Private Sub DataGridViewEX_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Me.KeyPress
         ' Backspace clears Schedule and Memo cells through the editor. For LimitColumn it puts in
-        ' the current date and time.
+        ' today's date (in the picker's short format, which Mono's picker requires).
         If e.KeyChar <> ChrW(Keys.Back) Then Exit Sub
         If Me.Columns(Me.CurrentCell.ColumnIndex).Name = "ScheduleColumn" Or Me.Columns(Me.CurrentCell.ColumnIndex).Name.Contains("MemoColumn") Then
             Me.BeginEdit(True)
             Me.EditingControl.Text = ""
         ElseIf Me.Columns(Me.CurrentCell.ColumnIndex).Name = "LimitColumn" Then
             Me.BeginEdit(True)
-            Me.EditingControl.Text = System.DateTime.Now
+            Me.EditingControl.Text = System.DateTime.Now.ToShortDateString()
         End If
 
     End Sub
@@ -180,14 +180,19 @@ Public Class DataGridViewEX
 
     Private Sub DataGridViewEX_CellValueChanged(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles Me.CellValueChanged
         If e.RowIndex = -1 Then Exit Sub
+        ' Row moves and undo write check values as the text "True" or "False"; Mono's check box
+        ' shows text as unchecked, so it is turned back into a Boolean.
+        If Me.Columns(e.ColumnIndex).Name = "TodoCheckColumn" AndAlso TypeOf Me.Rows(e.RowIndex).Cells(e.ColumnIndex).Value Is String Then Me.Rows(e.RowIndex).Cells(e.ColumnIndex).Value = (Me.Rows(e.RowIndex).Cells(e.ColumnIndex).Value = "True")
         If Me.Columns(e.ColumnIndex).Name = "TodoCheckColumn" Or Me.Columns(e.ColumnIndex).Name = "IconColumn" Then Exit Sub
 
         If Me.Columns(e.ColumnIndex).Name = "LimitColumn" Then
             ' Empty text becomes Nothing. Other text must parse as a date, or ToDateTime throws.
+            ' A value that is already a date is left as it is, so the assignment does not raise
+            ' this event again.
             Dim s As String = Me.Rows(e.RowIndex).Cells(e.ColumnIndex).Value
             If s = "" Then
                 Me.Rows(e.RowIndex).Cells(e.ColumnIndex).Value = Nothing
-            Else
+            ElseIf Not TypeOf Me.Rows(e.RowIndex).Cells(e.ColumnIndex).Value Is DateTime Then
                 Me.Rows(e.RowIndex).Cells(e.ColumnIndex).Value = System.Convert.ToDateTime(Me.Rows(e.RowIndex).Cells(e.ColumnIndex).Value)
             End If
         Else

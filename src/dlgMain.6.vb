@@ -127,7 +127,7 @@ Partial Public Class dlgMain
         ' A blank deadline leaves today as the dialog's starting date.
         If dgvMemo.Rows(dgvMemo.CurrentCell.RowIndex).Cells("LimitColumn").FormattedValue.ToString <> "" Then TargetDate = CDate(dgvMemo.Rows(dgvMemo.CurrentCell.RowIndex).Cells("LimitColumn").Value)
 
-        Dim NewIconFile As String = CStr(dgvMemo.Rows(dgvMemo.CurrentCell.RowIndex).Cells("IconColumn").Value)
+        Dim NewIconFile As String = Convert.ToString(dgvMemo.Rows(dgvMemo.CurrentCell.RowIndex).Cells("IconColumn").Value)
         ' The add-in path goes to the dialog after a "|" separator behind the row's icon string.
         If strAddPath <> "" Then NewIconFile &= "|" & strAddPath
 

@@ -11,6 +11,9 @@ Partial Public Class dlgMain
       ' A click on the header row gives -1.
       If e.RowIndex = -1 Then Exit Sub
 
+      ' Mono never raises CurrentCellDirtyStateChanged, so a tick not taken in yet is taken in here.
+      If dgvMemo.Columns(e.ColumnIndex).Name = "TodoCheckColumn" Then dgvMemo_CurrentCellDirtyStateChanged(sender, e)
+
       'アイコン列以外クリックならリターン
       If dgvMemo.Columns(e.ColumnIndex).Name <> "IconColumn" Then Exit Sub
 
@@ -45,7 +48,9 @@ Partial Public Class dlgMain
    Private Sub dgvMemo_CurrentCellDirtyStateChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles dgvMemo.CurrentCellDirtyStateChanged
 
       ' ToDoチェックボックス列の変更時
-      Dim blnToDo As Boolean = (dgvMemo.CurrentCell.ColumnIndex = dgvMemo.Columns("TodoCheckColumn").Index AndAlso dgvMemo.IsCurrentCellDirty)
+      ' The tick is taken in while the edited value still differs from the stored one (Mono never
+      ' marks the cell dirty, so IsCurrentCellDirty cannot tell).
+      Dim blnToDo As Boolean = (dgvMemo.CurrentCell.ColumnIndex = dgvMemo.Columns("TodoCheckColumn").Index AndAlso CBool(dgvMemo.CurrentCell.EditedFormattedValue) <> CBool(dgvMemo.CurrentCell.FormattedValue))
       If blnToDo = False Then Exit Sub
 
       ' ToDoチェックボックス変更をコミット

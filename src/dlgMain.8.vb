@@ -468,9 +468,8 @@ Partial Public Class dlgMain
                     Me.dgvMemo.Rows(i).Cells("MemoColumn2").Style.ForeColor = Color.FromName(srcLine(3))
                 End If
             Else
-                ' Entries whose finish date is not later than the start of today are skipped, and
-                ' their row stays blank.
-                If srcLine(7) = "" OrElse Date.Parse(srcLine(7)) > Date.Now.Date Then
+                ' Entries whose finish date is before today are skipped, and their row stays blank.
+                If srcLine(7) = "" OrElse Date.Parse(srcLine(7)) >= Date.Now.Date Then
                     ' Check and limit values load only in to-do mode.
                     If Settings.Instance.TodoMode Then
                         If srcLine(0) <> "" Then Me.dgvMemo.Rows(i).Cells("TodoCheckColumn").Value = Convert.ToBoolean(srcLine(0))

@@ -18,13 +18,13 @@ Partial Public Class dlgMain
 				' Empty fields keep every later field in the same position whatever the mode.
 				strMemo &= vbTab & vbTab
 			End If
-			strMemo = strMemo & Convert.ToString(dgvMemo.Rows(i).Cells("MemoColumn1").Value) & vbTab & dgvMemo.Rows(i).Cells("MemoColumn1").Style.ForeColor.Name
+			strMemo = strMemo & Convert.ToString(dgvMemo.Rows(i).Cells("MemoColumn1").Value) & vbTab & If(dgvMemo.Rows(i).Cells("MemoColumn1").Style.ForeColor.Name = "0", "Black", dgvMemo.Rows(i).Cells("MemoColumn1").Style.ForeColor.Name)
 			If Settings.Instance.MultiColumns Then
-				strMemo = strMemo & vbTab & Convert.ToString(dgvMemo.Rows(i).Cells("MemoColumn2").Value) & vbTab & dgvMemo.Rows(i).Cells("MemoColumn2").Style.ForeColor.Name
+				strMemo = strMemo & vbTab & Convert.ToString(dgvMemo.Rows(i).Cells("MemoColumn2").Value) & vbTab & If(dgvMemo.Rows(i).Cells("MemoColumn2").Style.ForeColor.Name = "0", "Black", dgvMemo.Rows(i).Cells("MemoColumn2").Style.ForeColor.Name)
 			Else
-				' A single-column memo stores an empty second text and "0" in the second colour
+				' A single-column memo stores an empty second text and "Black" in the second colour
 				' field.
-				strMemo &= vbTab & vbTab & "0"
+				strMemo &= vbTab & vbTab & "Black"
 			End If
 			strMemo &= vbTab
 			If Settings.Instance.ShowTarget Then strMemo &= Convert.ToString(dgvMemo.Rows(i).Cells("IconColumn").Value)
