@@ -26,11 +26,12 @@ Partial Public Class dlgMain
       End If
 
       ' Several paths can be joined with "|". Each is opened in turn, and a missing one is
-      ' reported without stopping the rest.
+      ' reported without stopping the rest. The full path is handed on, so a folder stored with a
+      ' trailing "\" reaches the desktop as a real folder under Mono (MONO_IOMAP=all).
       For Each strOpen As String In strFile.Split("|"c)
 
          If File.Exists(strOpen) Or Directory.Exists(strOpen) Then
-            System.Diagnostics.Process.Start(strOpen)
+            System.Diagnostics.Process.Start(Path.GetFullPath(strOpen))
          Else
             MessageBox.Show(strOpen + ControlChars.CrLf + ControlChars.CrLf + "上記ファイルは見つかりませんでした。", _
             "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)

@@ -178,18 +178,19 @@ Public Class MemoTests
         Dim dlg As dlgMain = Open(True, True)
         Type(dlg, 0, "MemoColumn1", "資料")
         Pick(dlg, 0, Date.Today.AddDays(5))
-        Dim steps As Integer = 0
+        Dim dropped As Boolean = False
         Dim answer = Sub(f As Form)
                          Dim todo As dlgTodo = CType(f, dlgTodo)
-                         steps += 1
-                         If steps = 1 Then
+                         If Not dropped Then
+                             dropped = True
                              Assert.Equal("資料", todo.txtTodo.Text)
                              Assert.Equal(Date.Today.AddDays(5), todo.dtpLimit.Value.Date)
                              Dim data As New DataObject(DataFormats.FileDrop, New String() {doc, folder & "\", "/gone"})
                              Raise(todo.lvTarget, "OnDragDrop", New DragEventArgs(data, 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy))
                              todo.lvTarget.SelectedIndex = 2
+                             ' Delete asks first; the question is answered by the next tick.
                              todo.BeginInvoke(New Action(Sub() todo.btnDelete.PerformClick()))
-                         ElseIf steps = 2 Then
+                         ElseIf todo.lvTarget.Items.Count = 2 Then
                              todo.txtTodo.Text = "資料作成"
                              todo.chkLimit.Checked = True
                              todo.btnOK.PerformClick()
@@ -197,17 +198,21 @@ Public Class MemoTests
                      End Sub
         ' The empty icon cell opens the edit.
         Dim seen = AnswerDialogs(Sub() Click(dlg, 0, "IconColumn"), DialogResult.OK, answer)
-        Assert.Equal(3, seen.Count)
+        Assert.Single(seen, Function(m) m.StartsWith("削除確認:/gone"))
         Assert.Equal("資料作成", Cell(dlg, 0, "MemoColumn1"))
         Assert.Null(dlg.dgvMemo.Rows(0).Cells("LimitColumn").Value)
         dlg.Dispose()
         dlg = Open(True, True)
         Assert.Equal(doc & "|" & folder & "\", dlg.dgvMemo.Rows(0).Cells("IconColumn").Value)
-        ' A target that is gone is reported; the rest open.
+        ' shell32 is not here: the icon cell falls back to its error image instead of failing.
+        Assert.IsAssignableFrom(Of Image)(dlg.dgvMemo.Rows(0).Cells("IconColumn").FormattedValue)
+        ' Targets that are gone are reported, each on its own.
         File.Delete(doc)
+        Directory.Delete(folder)
         seen = AnswerDialogs(Sub() Click(dlg, 0, "IconColumn"))
-        Assert.Single(seen)
+        Assert.Equal(2, seen.Count)
         Assert.Contains(doc, seen(0))
+        Assert.Contains(folder, seen(1))
         dlg.Dispose()
     End Sub
 
