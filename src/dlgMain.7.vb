@@ -11,6 +11,9 @@ Partial Public Class dlgMain
       ' A click on the header row gives -1.
       If e.RowIndex = -1 Then Exit Sub
 
+      ' Mono never raises CurrentCellDirtyStateChanged, so a tick not taken in yet is taken in here.
+      If dgvMemo.Columns(e.ColumnIndex).Name = "TodoCheckColumn" Then dgvMemo_CurrentCellDirtyStateChanged(sender, e)
+
       'アイコン列以外クリックならリターン
       If dgvMemo.Columns(e.ColumnIndex).Name <> "IconColumn" Then Exit Sub
 
@@ -23,11 +26,12 @@ Partial Public Class dlgMain
       End If
 
       ' Several paths can be joined with "|". Each is opened in turn, and a missing one is
-      ' reported without stopping the rest.
+      ' reported without stopping the rest. The full path is handed on, so a folder stored with a
+      ' trailing "\" reaches the desktop as a real folder under Mono (MONO_IOMAP=all).
       For Each strOpen As String In strFile.Split("|"c)
 
          If File.Exists(strOpen) Or Directory.Exists(strOpen) Then
-            System.Diagnostics.Process.Start(strOpen)
+            System.Diagnostics.Process.Start(Path.GetFullPath(strOpen))
          Else
             MessageBox.Show(strOpen + ControlChars.CrLf + ControlChars.CrLf + "上記ファイルは見つかりませんでした。", _
             "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -45,7 +49,9 @@ Partial Public Class dlgMain
    Private Sub dgvMemo_CurrentCellDirtyStateChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles dgvMemo.CurrentCellDirtyStateChanged
 
       ' ToDoチェックボックス列の変更時
-      Dim blnToDo As Boolean = (dgvMemo.CurrentCell.ColumnIndex = dgvMemo.Columns("TodoCheckColumn").Index AndAlso dgvMemo.IsCurrentCellDirty)
+      ' The tick is taken in while the edited value still differs from the stored one (Mono never
+      ' marks the cell dirty, so IsCurrentCellDirty cannot tell).
+      Dim blnToDo As Boolean = (dgvMemo.CurrentCell.ColumnIndex = dgvMemo.Columns("TodoCheckColumn").Index AndAlso CBool(dgvMemo.CurrentCell.EditedFormattedValue) <> CBool(dgvMemo.CurrentCell.FormattedValue))
       If blnToDo = False Then Exit Sub
 
       ' ToDoチェックボックス変更をコミット
