@@ -1,7 +1,7 @@
 /*
  * Stand-in for gdi32.dll's GetDeviceCaps under Mono (PrintModule.GetPrtMargin), built by
  * src/DESKTOPSCHEDULER.vbproj as libgdi32.so beside the exe and mapped by the dllmap in
- * src/App.config; a Windows build uses the real gdi32.dll.
+ * stubs/App.config; a Windows build uses the real gdi32.dll.
  *
  * What Mono passes as the hdc: Graphics.GetHdc under libgdiplus hands back the GpGraphics
  * itself, whose first members are the backend and the cairo context (libgdiplus reads them

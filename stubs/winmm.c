@@ -1,5 +1,5 @@
 /*
- * Stand-in for winmm.dll's mciSendString under Mono (mapped in src/App.config, built by
+ * Stand-in for winmm.dll's mciSendString under Mono (mapped in stubs/App.config, built by
  * src/DESKTOPSCHEDULER.vbproj with gcc). It takes the MCI command strings the alarm sends:
  *   open "file" [type x] alias name   -> checks the file, keeps it under the alias
  *   play name / stop name / close name
