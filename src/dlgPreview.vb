@@ -167,6 +167,15 @@ Public Class dlgPreview
 
     Private Sub dlgPreview_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
         RemoveHandler pdDocument.PrintPage, AddressOf pdDocument_PrintPage
+        RemoveHandler pdDocument.QueryPageSettings, AddressOf pdDocument_QueryPageSettings
+    End Sub
+
+    ' Mono はプレビューの画像と PageBounds を用紙の縦向きの寸法で作るので、横向きは用紙を回して渡す
+    Private Sub pdDocument_QueryPageSettings(ByVal sender As Object, ByVal e As QueryPageSettingsEventArgs)
+        If e.PageSettings.Landscape And Type.GetType("Mono.Runtime") IsNot Nothing Then
+            e.PageSettings.PaperSize = New PaperSize(e.PageSettings.PaperSize.PaperName, e.PageSettings.PaperSize.Height, e.PageSettings.PaperSize.Width)
+            e.PageSettings.Landscape = False
+        End If
     End Sub
 
     Private Sub btnExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnExit.Click
@@ -254,6 +263,7 @@ Public Class dlgPreview
         pdDocument.DefaultPageSettings.Margins = New Printing.Margins(Settings.Instance.PrintLeftMargin, Settings.Instance.PrintRightMargin, Settings.Instance.PrintTopMargin, Settings.Instance.PrintBottomMargin)
 
         AddHandler pdDocument.PrintPage, AddressOf pdDocument_PrintPage
+        AddHandler pdDocument.QueryPageSettings, AddressOf pdDocument_QueryPageSettings
 
     End Sub
 

@@ -3,7 +3,7 @@ Imports System.Security.Cryptography
 
 Public Class PrintLogTests
 
-    ''' <summary>The sheets pdDocument gives while work runs, caught by a preview controller, as image hashes.</summary>
+    ''' <summary>The sheets pdDocument gives while work runs, caught by a preview controller, as image hashes after 横 or 縦.</summary>
     Private Shared Function Sheets(ByVal work As Action(Of PrintController)) As List(Of String)
         Dim c As New PreviewPrintController()
         pdDocument.PrintController = c
@@ -25,23 +25,23 @@ Public Class PrintLogTests
     Private Shared Function Hash(ByVal img As Image) As String
         Using ms As New MemoryStream()
             img.Save(ms, Imaging.ImageFormat.Png)
-            Return Convert.ToBase64String(SHA1.Create().ComputeHash(ms.ToArray()))
+            Return If(img.Width > img.Height, "横", "縦") & Convert.ToBase64String(SHA1.Create().ComputeHash(ms.ToArray()))
         End Using
     End Function
 
     ''' <summary>
     ''' Clicks the preview's print button with the range set and answers the print dialog with OK;
-    ''' the sheets go to a preview controller instead of the printer.
+    ''' the sheets go to a preview controller instead of the printer, and no other dialog may open.
     ''' </summary>
     Private Shared Function Print(ByVal dlg As dlgPreview, ByVal range As PrintRange) As List(Of String)
         pdDocument.PrinterSettings.PrintRange = range
         pdDocument.PrinterSettings.FromPage = 2
         pdDocument.PrinterSettings.ToPage = 3
-        Return Sheets(Sub(c) AnswerDialogs(Sub() dlg.btnPrint.PerformClick(), DialogResult.OK,
+        Return Sheets(Sub(c) Assert.Single(AnswerDialogs(Sub() dlg.btnPrint.PerformClick(), DialogResult.OK,
                                            Sub(f)
                                                pdDocument.PrintController = c
                                                f.AcceptButton.PerformClick()
-                                           End Sub))
+                                           End Sub)))
     End Function
 
     ''' <summary>
@@ -98,7 +98,6 @@ Public Class PrintLogTests
         StartProgram()
         Settings.Instance.PrintTerm = 12
         Settings.Instance.PrintViewMonth = 4
-        Settings.Instance.PrintLandscape = False
         Dim main As dlgMain = LoadMain()
         Open(Of dlgPreview)(main.tsbtnPreview, Sub(dlg) dlg.udPage.Value = 2)
         Dim previewed As New List(Of String), all As List(Of String) = Nothing, range As List(Of String) = Nothing
@@ -111,6 +110,7 @@ Public Class PrintLogTests
                               range = Print(dlg, PrintRange.SomePages)
                           End Sub)
         Assert.Equal(3, previewed.Distinct().Count())
+        Assert.All(previewed, Sub(h) Assert.StartsWith("横", h))
         Assert.Equal(previewed, all)
         Assert.Equal(previewed.Skip(1), range)
         main.Dispose()
