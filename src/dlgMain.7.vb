@@ -356,6 +356,8 @@ Partial Public Class dlgMain
       End If
 
       tsInfo1.Items.AddRange(items1)
+      ' Mono's Items.Clear takes the year TextBox off tsInfo1 and AddRange does not put it back.
+      tstxtYear.Control.Parent = tsInfo1
 
       ' ツールストリップのセット
       tsInfo2.Items.Clear()
@@ -439,6 +441,8 @@ Partial Public Class dlgMain
       Next
 
       tsbtnToday.PerformClick()
+      ' Mono sizes the year box by its text, so laid out empty it shrank to width 0; now it has the year.
+      tstxtYear.Control.Width = tstxtYear.GetPreferredSize(Size.Empty).Width
 
       If Settings.Instance.MemoVisible = True Then
          rbMemo.Checked = True

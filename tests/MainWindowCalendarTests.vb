@@ -99,6 +99,10 @@ Public Class MainWindowCalendarTests
         Dim dlg As dlgMain = LoadMain()
         dlg.tsInfo1.PerformLayout()
         Assert.All(dlg.tsInfo1.Items.Cast(Of ToolStripItem), Sub(i) Assert.Equal(ToolStripItemPlacement.Main, i.Placement))
+        ' The year box is drawn on the strip: its TextBox sits inside tsInfo1 with a width.
+        Dim box As Control = dlg.tstxtYear.Control
+        Assert.Same(dlg.tsInfo1, box.Parent)
+        Assert.True(box.Width > 0 AndAlso box.Left >= 0 AndAlso box.Right <= dlg.tsInfo1.ClientSize.Width, box.Bounds.ToString())
         Dim expected As Date = Now.Date
         Dim steps As New List(Of Tuple(Of ToolStripButton, Func(Of Date, Date))) From {
             Tuple.Create(dlg.tsbtnPrevYear, New Func(Of Date, Date)(Function(d) d.AddYears(-1))), Tuple.Create(dlg.tsbtnNextMonth, New Func(Of Date, Date)(Function(d) d.AddMonths(1))),
