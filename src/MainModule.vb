@@ -214,6 +214,14 @@ Module MainModule
 			Notice.ShowBalloonTip(500)
 		End If
 	End Sub
+	''' <summary>
+	''' The colour name written to the data files. An unset colour has Name "0" and is saved as
+	''' Black (Color.FromName("0") reads back transparent under Mono).
+	''' </summary>
+	Public Function GetColorName(ByVal col As Color) As String
+		If col.Name = "0" Then Return "Black"
+		Return col.Name
+	End Function
 	Public Function GetForeColor() As Color
 		Dim forecolor As Color = Settings.Instance.SelectionColor
 		Dim scalar As Integer = CInt(forecolor.R) + CInt(forecolor.G) + CInt(forecolor.B)

@@ -356,12 +356,7 @@ Partial Public Class dlgMain
             End If
 
             If fWriteDefault Then
-                strColor = dr.Cells("ScheduleColumn").Style.ForeColor.Name
-
-                ' An unset color has Name "0" and is saved as Black.
-                If strColor = "0" Then
-                    strColor = "Black"
-                End If
+                strColor = GetColorName(dr.Cells("ScheduleColumn").Style.ForeColor)
 
                 strLog = strLog & strDate & vbTab & strSchedule & vbTab & strColor & vbCrLf
             End If
@@ -412,13 +407,10 @@ Partial Public Class dlgMain
         Dim intCnt As Integer = CInt(Me.dgvTimeSchedule.Rows.Count / 24)
 
         For i As Integer = 0 To Me.dgvTimeSchedule.Rows.Count - 1 Step intCnt
-            ' An unset color has Name "0" and is saved as Black, as in WriteDateSchedule.
-            Dim strColor As String = Me.dgvTimeSchedule.Rows(i).Cells("ScheduleColumn").Style.ForeColor.Name
-            If strColor = "0" Then strColor = "Black"
+            Dim strColor As String = GetColorName(Me.dgvTimeSchedule.Rows(i).Cells("ScheduleColumn").Style.ForeColor)
 
             If Settings.Instance.ViewTimeIndex = 1 Then
-                Dim strColor2 As String = Me.dgvTimeSchedule.Rows(i + 1).Cells("ScheduleColumn").Style.ForeColor.Name
-                If strColor2 = "0" Then strColor2 = "Black"
+                Dim strColor2 As String = GetColorName(Me.dgvTimeSchedule.Rows(i + 1).Cells("ScheduleColumn").Style.ForeColor)
                 If Convert.ToString(Me.dgvTimeSchedule.Rows(i).Cells("ScheduleColumn").Value) & Convert.ToString(Me.dgvTimeSchedule.Rows(i + 1).Cells("ScheduleColumn").Value) <> "" Then
                     strLog = strLog & Convert.ToString(Me.dgvTimeSchedule.Rows(i).Cells("ScheduleColumn").Value) & vbTab & strColor & vbTab & Convert.ToString(Me.dgvTimeSchedule.Rows(i + 1).Cells("ScheduleColumn").Value) & vbTab & strColor2
                 End If

@@ -18,9 +18,9 @@ Partial Public Class dlgMain
 				' Empty fields keep every later field in the same position whatever the mode.
 				strMemo &= vbTab & vbTab
 			End If
-			strMemo = strMemo & Convert.ToString(dgvMemo.Rows(i).Cells("MemoColumn1").Value) & vbTab & If(dgvMemo.Rows(i).Cells("MemoColumn1").Style.ForeColor.Name = "0", "Black", dgvMemo.Rows(i).Cells("MemoColumn1").Style.ForeColor.Name)
+			strMemo = strMemo & Convert.ToString(dgvMemo.Rows(i).Cells("MemoColumn1").Value) & vbTab & GetColorName(dgvMemo.Rows(i).Cells("MemoColumn1").Style.ForeColor)
 			If Settings.Instance.MultiColumns Then
-				strMemo = strMemo & vbTab & Convert.ToString(dgvMemo.Rows(i).Cells("MemoColumn2").Value) & vbTab & If(dgvMemo.Rows(i).Cells("MemoColumn2").Style.ForeColor.Name = "0", "Black", dgvMemo.Rows(i).Cells("MemoColumn2").Style.ForeColor.Name)
+				strMemo = strMemo & vbTab & Convert.ToString(dgvMemo.Rows(i).Cells("MemoColumn2").Value) & vbTab & GetColorName(dgvMemo.Rows(i).Cells("MemoColumn2").Style.ForeColor)
 			Else
 				' A single-column memo stores an empty second text and "Black" in the second colour
 				' field.
