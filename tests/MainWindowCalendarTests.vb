@@ -2,19 +2,6 @@ Imports System.ComponentModel
 
 Public Class MainWindowCalendarTests
 
-    ''' <summary>Index of the first calendar row of the day.</summary>
-    Private Shared Function RowOf(ByVal dlg As dlgMain, ByVal day As Date) As Integer
-        Return dlg.dgvDateSchedule.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Tag) & Convert.ToString(r.Cells("DateColumn").Value).Split("("c)(0) = Format(day, "yyyy年MM月dd日")).Index
-    End Function
-
-    ''' <summary>Types text into a cell as a user does: select, edit, leave.</summary>
-    Private Shared Sub TypeIn(ByVal dgv As DataGridView, ByVal row As Integer, ByVal text As String)
-        dgv.CurrentCell = dgv.Rows(row).Cells("ScheduleColumn")
-        dgv.BeginEdit(True)
-        dgv.EditingControl.Text = text
-        dgv.EndEdit()
-    End Sub
-
     Private Shared Function Tip(ByVal dlg As dlgMain, ByVal day As Date) As String
         Return dlg.dgvDateSchedule.Rows(RowOf(dlg, day)).Cells("DateColumn").ToolTipText
     End Function
@@ -62,7 +49,7 @@ Public Class MainWindowCalendarTests
         Dim day As Date = Now.Date.AddDays(3)
         Dim key As String = Format(day, "yyyy年MM月dd日") & vbTab
         Dim dlg As dlgMain = LoadMain()
-        TypeIn(dlg.dgvDateSchedule, RowOf(dlg, day), "会議")
+        TypeIn(dlg.dgvDateSchedule, RowOf(dlg, day), "ScheduleColumn", "会議")
         dlg.cmsColor.DropDownItems(1).PerformClick()
         ' AddStyle 2 keeps a blank row under the filled one.
         Assert.Equal({key & "会議" & vbTab & "Red", key & vbTab & "Black"}, File.ReadAllLines(DataFile("Schedule.dat")))
@@ -74,7 +61,7 @@ Public Class MainWindowCalendarTests
         dlg.cmsRowInsert.PerformClick()
         Assert.Empty(AnswerDialogs(Sub() dlg.cmsRowDelete.PerformClick()))
         Assert.Equal(4, File.ReadAllLines(DataFile("Schedule.dat")).Length)
-        TypeIn(dlg.dgvDateSchedule, RowOf(dlg, day.AddDays(1)) + 1, "二行目")
+        TypeIn(dlg.dgvDateSchedule, RowOf(dlg, day.AddDays(1)) + 1, "ScheduleColumn", "二行目")
         ' Autocomplete offers the entries typed before.
         dlg.dgvDateSchedule.CurrentCell = dlg.dgvDateSchedule.Rows(RowOf(dlg, day.AddDays(2))).Cells("ScheduleColumn")
         dlg.dgvDateSchedule.BeginEdit(True)
@@ -127,7 +114,7 @@ Public Class MainWindowCalendarTests
         Dim dlg As dlgMain = LoadMain()
         Dim pick = Sub(d As Date) dlg.dgvDateSchedule.CurrentCell = dlg.dgvDateSchedule.Rows(RowOf(dlg, d)).Cells("ScheduleColumn")
         pick(day)
-        TypeIn(dlg.dgvTimeSchedule, 9, "歯医者")
+        TypeIn(dlg.dgvTimeSchedule, 9, "ScheduleColumn", "歯医者")
         Dim lines As String() = IO.File.ReadAllLines(file)
         Assert.Equal(24, lines.Length)
         Assert.Equal("歯医者" & vbTab & "Black", lines(9))
@@ -150,7 +137,7 @@ Public Class MainWindowCalendarTests
         Assert.Equal(Enumerable.Range(16, 24), dlg.dgvTimeSchedule.Rows.Cast(Of DataGridViewRow).Where(Function(r) r.Visible).Select(Function(r) r.Index))
         pick(day)
         Assert.Equal("歯医者", dlg.dgvTimeSchedule.Rows(18).Cells("ScheduleColumn").Value)
-        TypeIn(dlg.dgvTimeSchedule, 19, "会計")
+        TypeIn(dlg.dgvTimeSchedule, 19, "ScheduleColumn", "会計")
         Assert.Equal("歯医者" & vbTab & "Black" & vbTab & "会計" & vbTab & "Black", IO.File.ReadAllLines(file)(9))
         dlg.Dispose()
     End Sub

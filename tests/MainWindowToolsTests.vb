@@ -17,8 +17,7 @@ Public Class MainWindowToolsTests
     End Function
 
     Private Shared Function Cell(ByVal dlg As dlgMain, ByVal offset As Integer) As DataGridViewCell
-        Dim g As DataGridView = dlg.dgvDateSchedule
-        Return g.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Tag & Convert.ToString(r.Cells("DateColumn").Value).Split("("c)(0) = Day(offset)).Cells("ScheduleColumn")
+        Return dlg.dgvDateSchedule.Rows(RowOf(dlg, Now.Date.AddDays(offset))).Cells("ScheduleColumn")
     End Function
 
     Private Shared Function Saved() As String

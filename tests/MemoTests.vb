@@ -8,14 +8,6 @@ Public Class MemoTests
         Return LoadMain()
     End Function
 
-    ''' <summary>Types text into a memo cell through the grid's editor, as a user does.</summary>
-    Private Shared Sub Type(ByVal dlg As dlgMain, ByVal row As Integer, ByVal col As String, ByVal text As String)
-        dlg.dgvMemo.CurrentCell = dlg.dgvMemo.Rows(row).Cells(col)
-        dlg.dgvMemo.BeginEdit(True)
-        dlg.dgvMemo.EditingControl.Text = text
-        dlg.dgvMemo.EndEdit()
-    End Sub
-
     ''' <summary>Picks a due date in the grid's date picker.</summary>
     Private Shared Sub Pick(ByVal dlg As dlgMain, ByVal row As Integer, ByVal d As Date)
         dlg.dgvMemo.CurrentCell = dlg.dgvMemo.Rows(row).Cells("LimitColumn")
@@ -49,8 +41,8 @@ Public Class MemoTests
         StartProgram()
         Settings.Instance.MultiColumns = True
         Dim dlg As dlgMain = Open(False, False)
-        Type(dlg, 0, "MemoColumn1", "買い物")
-        Type(dlg, 1, "MemoColumn2", "電話")
+        TypeIn(dlg.dgvMemo, 0, "MemoColumn1", "買い物")
+        TypeIn(dlg.dgvMemo, 1, "MemoColumn2", "電話")
         dlg.dgvMemo.CurrentCell = dlg.dgvMemo.Rows(0).Cells("MemoColumn1")
         dlg.cmsColor.DropDownItems.Cast(Of ToolStripItem).First(Function(m) m.Text = "Red").PerformClick()
         dlg.Dispose()
@@ -67,8 +59,8 @@ Public Class MemoTests
         NewHome()
         StartProgram()
         Dim dlg As dlgMain = Open(True, False)
-        Type(dlg, 0, "MemoColumn1", "報告書")
-        Type(dlg, 1, "MemoColumn1", "会議")
+        TypeIn(dlg.dgvMemo, 0, "MemoColumn1", "報告書")
+        TypeIn(dlg.dgvMemo, 1, "MemoColumn1", "会議")
         Click(dlg, 1, "TodoCheckColumn")
         Click(dlg, 1, "TodoCheckColumn")
         Assert.False(Ticked(dlg, 1))
@@ -100,12 +92,12 @@ Public Class MemoTests
         NewHome()
         StartProgram()
         Dim dlg As dlgMain = Open(True, False)
-        Type(dlg, 0, "MemoColumn1", "遠い")
+        TypeIn(dlg.dgvMemo, 0, "MemoColumn1", "遠い")
         Pick(dlg, 0, Date.Today.AddDays(10))
-        Type(dlg, 2, "MemoColumn1", "期限なし")
-        Type(dlg, 3, "MemoColumn1", "近い")
+        TypeIn(dlg.dgvMemo, 2, "MemoColumn1", "期限なし")
+        TypeIn(dlg.dgvMemo, 3, "MemoColumn1", "近い")
         Pick(dlg, 3, Date.Today.AddDays(2))
-        Type(dlg, 4, "MemoColumn1", "過ぎた")
+        TypeIn(dlg.dgvMemo, 4, "MemoColumn1", "過ぎた")
         ' Backspace puts now in the due date.
         dlg.dgvMemo.CurrentCell = dlg.dgvMemo.Rows(4).Cells("LimitColumn")
         Raise(dlg.dgvMemo, "OnKeyPress", New KeyPressEventArgs(ChrW(Keys.Back)))
@@ -133,8 +125,8 @@ Public Class MemoTests
         NewHome()
         StartProgram()
         Dim dlg As dlgMain = Open(True, False)
-        Type(dlg, 0, "MemoColumn1", "A")
-        Type(dlg, 1, "MemoColumn1", "B")
+        TypeIn(dlg.dgvMemo, 0, "MemoColumn1", "A")
+        TypeIn(dlg.dgvMemo, 1, "MemoColumn1", "B")
         Click(dlg, 0, "TodoCheckColumn")
         dlg.dgvMemo.CurrentCell = dlg.dgvMemo.Rows(0).Cells("MemoColumn1")
         dlg.cmsDown.PerformClick()
@@ -159,7 +151,7 @@ Public Class MemoTests
         ' Plain memo: one cell moves, the cell beside it stays.
         Settings.Instance.MultiColumns = True
         dlg = Open(False, False)
-        Type(dlg, 1, "MemoColumn2", "C")
+        TypeIn(dlg.dgvMemo, 1, "MemoColumn2", "C")
         dlg.cmsUp.PerformClick()
         Assert.Equal({"C", "B", "A"}, {Cell(dlg, 0, "MemoColumn2"), Cell(dlg, 0, "MemoColumn1"), Cell(dlg, 1, "MemoColumn1")})
         dlg.tsbtnUndo.PerformClick()
@@ -176,7 +168,7 @@ Public Class MemoTests
         Dim folder As String = Path.Combine(home, "work")
         Directory.CreateDirectory(folder)
         Dim dlg As dlgMain = Open(True, True)
-        Type(dlg, 0, "MemoColumn1", "資料")
+        TypeIn(dlg.dgvMemo, 0, "MemoColumn1", "資料")
         Pick(dlg, 0, Date.Today.AddDays(5))
         Dim dropped As Boolean = False
         Dim answer = Sub(f As Form)
@@ -222,8 +214,8 @@ Public Class MemoTests
         StartProgram()
         Dim dlg As dlgMain = Open(True, False)
         Dim rows = dlg.dgvMemo.Rows
-        Type(dlg, 0, "MemoColumn1", "a")
-        Type(dlg, 1, "MemoColumn1", "b")
+        TypeIn(dlg.dgvMemo, 0, "MemoColumn1", "a")
+        TypeIn(dlg.dgvMemo, 1, "MemoColumn1", "b")
         Pick(dlg, 2, Date.Today.AddDays(3))
         Pick(dlg, 3, Date.Today)
         Dim asc As New LimitComparer(SortOrder.Ascending)

@@ -69,6 +69,19 @@ Friend Module TestHelper
         Return seen
     End Function
 
+    ''' <summary>Index of the first calendar row of the day.</summary>
+    Friend Function RowOf(ByVal dlg As dlgMain, ByVal day As Date) As Integer
+        Return dlg.dgvDateSchedule.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Tag) & Convert.ToString(r.Cells("DateColumn").Value).Split("("c)(0) = Format(day, "yyyy年MM月dd日")).Index
+    End Function
+
+    ''' <summary>Types text into a cell through the grid's editor, as a user does: select, edit, leave.</summary>
+    Friend Sub TypeIn(ByVal dgv As DataGridView, ByVal row As Integer, ByVal col As String, ByVal text As String)
+        dgv.CurrentCell = dgv.Rows(row).Cells(col)
+        dgv.BeginEdit(True)
+        dgv.EditingControl.Text = text
+        dgv.EndEdit()
+    End Sub
+
     Friend Function DataFile(ByVal name As String) As String
         Return Path.Combine(MainModule.strPath, name)
     End Function
