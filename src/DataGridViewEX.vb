@@ -28,6 +28,11 @@ Public Class DataGridViewEX
         Me.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.Fill
         Me.MultiSelect = False
     End Sub
+
+    ' Mono raises CellContentClick, which ticks a check box, for any button; Windows for the left one only.
+    Protected Overrides Sub OnMouseClick(ByVal e As MouseEventArgs)
+        If e.Button = MouseButtons.Left OrElse Type.GetType("Mono.Runtime") Is Nothing Then MyBase.OnMouseClick(e)
+    End Sub
     ''' <summary>
     ''' In edit mode, Right at the end of the text and Left at its start return False, so the grid
     ''' does not move to the next cell. Any exception, including one from a missing current cell or

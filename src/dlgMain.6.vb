@@ -70,7 +70,10 @@ Partial Public Class dlgMain
             Next
 
             '期限付きの場合は期限順に並びなおす
+            Dim cell As DataGridViewCell = dgvMemo.CurrentCell
             If Settings.Instance.TodoMode Then dgvMemo.Sort(New LimitComparer(SortOrder.Ascending))
+            ' Mono's Sort leaves no current cell (Windows keeps it on its row), which the grid's painting reads.
+            If dgvMemo.CurrentCell Is Nothing Then dgvMemo.CurrentCell = cell
             '日付インデックスを設定する
             SetdgvMemoIndex()
             'undo情報をセットする

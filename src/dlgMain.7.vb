@@ -31,7 +31,7 @@ Partial Public Class dlgMain
       For Each strOpen As String In strFile.Split("|"c)
 
          If File.Exists(strOpen) Or Directory.Exists(strOpen) Then
-            System.Diagnostics.Process.Start(Path.GetFullPath(strOpen))
+            Process.Start(Path.GetFullPath(strOpen))
          Else
             MessageBox.Show(strOpen + ControlChars.CrLf + ControlChars.CrLf + "上記ファイルは見つかりませんでした。", _
             "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)

@@ -528,8 +528,10 @@ Partial Public Class dlgSetup
         btnLimitDelete.Enabled = False
         dgvLimit.Rows.Clear()
         ' LimitColor is read at each LimitDay index, so it must be at least as long as LimitDay.
+        ' The day goes in as text: Mono converts typed text to the type of the cell's value before
+        ' dgvLimit_CellValidating runs, so an Integer refused a non-number without the message.
         For i As Integer = 0 To Settings.Instance.LimitDay.Length - 1
-            dgvLimit.Rows.Add(Settings.Instance.LimitDay(i), "日", Settings.Instance.LimitColor(i).Name)
+            dgvLimit.Rows.Add(CStr(Settings.Instance.LimitDay(i)), "日", Settings.Instance.LimitColor(i).Name)
         Next i
     End Sub
 

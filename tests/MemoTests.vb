@@ -106,6 +106,8 @@ Public Class MemoTests
         Pick(dlg, 4, Date.Today.AddDays(-1))
         dlg.dgvMemo.CurrentCell = dlg.dgvMemo.Rows(0).Cells("MemoColumn1")
         dlg.cmsMemoOrder.PerformClick()
+        ' The grid is drawn again after the order, as on screen, without failing.
+        dlg.dgvMemo.DrawToBitmap(New Bitmap(300, 200), New Rectangle(0, 0, 300, 200))
         Dim texts = Enumerable.Range(0, 5).Select(Function(r) Cell(dlg, r, "MemoColumn1")).ToArray()
         Assert.Equal({"過ぎた", "近い", "遠い", "期限なし", ""}, texts)
         ' Colour by how near the due date is (LimitDay 0, 3, 7 → Red, Yellow, GreenYellow).
@@ -117,6 +119,27 @@ Public Class MemoTests
         dlg.Dispose()
         dlg = Open(True, False)
         Assert.Equal(Date.Today.AddDays(-1), CDate(dlg.dgvMemo.Rows(0).Cells("LimitColumn").Value))
+        dlg.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub Todo_RightClickOnCheckBox_DoesNotTick()
+        NewHome()
+        StartProgram()
+        Dim dlg As dlgMain = Open(True, False)
+        Dim rc As Rectangle = dlg.dgvMemo.GetCellDisplayRectangle(dlg.dgvMemo.Columns("TodoCheckColumn").Index, 0, False)
+        Dim mouse = Sub(b As MouseButtons)
+                        Dim e As New MouseEventArgs(b, 1, rc.X + rc.Width \ 2, rc.Y + rc.Height \ 2, 0)
+                        For Each m As String In {"OnMouseDown", "OnMouseUp", "OnMouseClick"}
+                            Raise(dlg.dgvMemo, m, e)
+                        Next
+                    End Sub
+        mouse(MouseButtons.Right)
+        dlg.dgvMemo.EndEdit()
+        Assert.False(Ticked(dlg, 0))
+        Assert.Equal("", Cell(dlg, 0, "FinishColumn"))
+        mouse(MouseButtons.Left)
+        Assert.True(Ticked(dlg, 0))
         dlg.Dispose()
     End Sub
 
