@@ -222,6 +222,14 @@ Module MainModule
 		If col.Name = "0" Then Return "Black"
 		Return col.Name
 	End Function
+	''' <summary>
+	''' The colour read from the data files, the reverse of GetColorName: an unset colour "0" reads
+	''' as Black.
+	''' </summary>
+	Public Function GetColor(ByVal strName As String) As Color
+		If strName = "0" Then Return Color.Black
+		Return Color.FromName(strName)
+	End Function
 	Public Function GetForeColor() As Color
 		Dim forecolor As Color = Settings.Instance.SelectionColor
 		Dim scalar As Integer = CInt(forecolor.R) + CInt(forecolor.G) + CInt(forecolor.B)

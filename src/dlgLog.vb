@@ -488,7 +488,7 @@ Public Class dlgLog
 
             '色指定がある場合
             If strSeparate.Length = 3 Then
-                dgvDateSchedule.Rows(intRow).Cells("ScheduleColumn").Style.ForeColor = Color.FromName(strSeparate(2))
+                dgvDateSchedule.Rows(intRow).Cells("ScheduleColumn").Style.ForeColor = GetColor(strSeparate(2))
             End If
 
             ' Remembers the date for blank-date lines and for duplicate detection. The comparison
@@ -530,15 +530,15 @@ Public Class dlgLog
             If strDataArray.Length <= 2 Then
                 dgvTimeSchedule.Rows(Row).Cells("ScheduleColumn").Value = strDataArray(0)
                 If strDataArray.Length = 2 Then
-                    dgvTimeSchedule.Rows(Row).Cells("ScheduleColumn").Style.ForeColor = Color.FromName(strDataArray(1))
+                    dgvTimeSchedule.Rows(Row).Cells("ScheduleColumn").Style.ForeColor = GetColor(strDataArray(1))
                 End If
             Else
                 dgvTimeSchedule.Rows(Row).Cells("ScheduleColumn").Value = strDataArray(0)
-                dgvTimeSchedule.Rows(Row).Cells("ScheduleColumn").Style.ForeColor = Color.FromName(strDataArray(1))
+                dgvTimeSchedule.Rows(Row).Cells("ScheduleColumn").Style.ForeColor = GetColor(strDataArray(1))
                 ' In hourly mode the second half-hour fields are ignored.
                 If Settings.Instance.ViewTimeIndex = 1 Then
                     dgvTimeSchedule.Rows(Row + 1).Cells("ScheduleColumn").Value = strDataArray(2)
-                    dgvTimeSchedule.Rows(Row + 1).Cells("ScheduleColumn").Style.ForeColor = Color.FromName(strDataArray(3))
+                    dgvTimeSchedule.Rows(Row + 1).Cells("ScheduleColumn").Style.ForeColor = GetColor(strDataArray(3))
                 End If
             End If
 

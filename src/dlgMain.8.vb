@@ -317,7 +317,7 @@ Partial Public Class dlgMain
         Me.dgvDateSchedule.Rows(RowIndex).Cells("ScheduleColumn").Value = buf(1)
 
         If buf.Length = 3 Then
-            Me.dgvDateSchedule.Rows(RowIndex).Cells("ScheduleColumn").Style.ForeColor = Color.FromName(buf(2))
+            Me.dgvDateSchedule.Rows(RowIndex).Cells("ScheduleColumn").Style.ForeColor = GetColor(buf(2))
         End If
 
         If Settings.Instance.AutoSelect And buf(1) <> "" Then
@@ -386,15 +386,15 @@ Partial Public Class dlgMain
                 Me.dgvTimeSchedule.Rows(i).Cells("ScheduleColumn").Value = srcLine(0)
 
                 If srcLine.Length = 2 Then
-                    Me.dgvTimeSchedule.Rows(i).Cells("ScheduleColumn").Style.ForeColor = Color.FromName(srcLine(1))
+                    Me.dgvTimeSchedule.Rows(i).Cells("ScheduleColumn").Style.ForeColor = GetColor(srcLine(1))
                 End If
             Else
                 Me.dgvTimeSchedule.Rows(i).Cells("ScheduleColumn").Value = srcLine(0)
-                Me.dgvTimeSchedule.Rows(i).Cells("ScheduleColumn").Style.ForeColor = Color.FromName(srcLine(1))
+                Me.dgvTimeSchedule.Rows(i).Cells("ScheduleColumn").Style.ForeColor = GetColor(srcLine(1))
 
                 If Settings.Instance.ViewTimeIndex = 1 Then
                     Me.dgvTimeSchedule.Rows(i + 1).Cells("ScheduleColumn").Value = srcLine(2)
-                    Me.dgvTimeSchedule.Rows(i + 1).Cells("ScheduleColumn").Style.ForeColor = Color.FromName(srcLine(3))
+                    Me.dgvTimeSchedule.Rows(i + 1).Cells("ScheduleColumn").Style.ForeColor = GetColor(srcLine(3))
                 End If
             End If
 
@@ -462,11 +462,11 @@ Partial Public Class dlgMain
 
             ElseIf srcLine.Length <= 4 Then
                 Me.dgvMemo.Rows(i).Cells("MemoColumn1").Value = srcLine(0)
-                Me.dgvMemo.Rows(i).Cells("MemoColumn1").Style.ForeColor = Color.FromName(srcLine(1))
+                Me.dgvMemo.Rows(i).Cells("MemoColumn1").Style.ForeColor = GetColor(srcLine(1))
 
                 If Me.dgvMemo.Columns("MemoColumn2").Visible Then
                     Me.dgvMemo.Rows(i).Cells("MemoColumn2").Value = srcLine(2)
-                    Me.dgvMemo.Rows(i).Cells("MemoColumn2").Style.ForeColor = Color.FromName(srcLine(3))
+                    Me.dgvMemo.Rows(i).Cells("MemoColumn2").Style.ForeColor = GetColor(srcLine(3))
                 End If
             Else
                 ' Entries whose finish date is before today are skipped, and their row stays blank.
@@ -478,11 +478,11 @@ Partial Public Class dlgMain
                     End If
 
                     Me.dgvMemo.Rows(i).Cells("MemoColumn1").Value = srcLine(2)
-                    Me.dgvMemo.Rows(i).Cells("MemoColumn1").Style.ForeColor = Color.FromName(srcLine(3))
+                    Me.dgvMemo.Rows(i).Cells("MemoColumn1").Style.ForeColor = GetColor(srcLine(3))
 
                     If Me.dgvMemo.Columns("MemoColumn2").Visible Then
                         Me.dgvMemo.Rows(i).Cells("MemoColumn2").Value = srcLine(4)
-                        Me.dgvMemo.Rows(i).Cells("MemoColumn2").Style.ForeColor = Color.FromName(srcLine(5))
+                        Me.dgvMemo.Rows(i).Cells("MemoColumn2").Style.ForeColor = GetColor(srcLine(5))
                     End If
 
                     If Settings.Instance.ShowTarget Then Me.dgvMemo.Rows(i).Cells("IconColumn").Value = srcLine(6)

@@ -143,6 +143,19 @@ Public Class MainWindowCalendarTests
     End Sub
 
     <Fact>
+    Public Sub Entries_WithUnsetColour0_ReadAsBlack()
+        NewHome()
+        StartProgram()
+        File.WriteAllText(DataFile("Schedule.dat"), Format(Now, "yyyy年MM月dd日") & vbTab & "資料送付" & vbTab & "0" & vbCrLf)
+        File.WriteAllLines(Path.Combine(DataFile("TimeSchedule"), Format(Now, "yyyyMMdd") & ".dat"), Enumerable.Range(0, 24).Select(Function(h) If(h = 16, "資料送付" & vbTab & "0", "")))
+        File.WriteAllText(DataFile("Memo.dat"), String.Join(vbTab, {"", "", "メモ", "0", "", "0", "", ""}) & vbCrLf)
+        Dim dlg As dlgMain = LoadMain()
+        Assert.All({dlg.dgvDateSchedule.Rows(RowOf(dlg, Now.Date)).Cells("ScheduleColumn"), dlg.dgvTimeSchedule.Rows(16).Cells("ScheduleColumn"), dlg.dgvMemo.Rows(0).Cells("MemoColumn1")},
+                   Sub(c) Assert.Equal(Color.Black, c.Style.ForeColor))
+        dlg.Dispose()
+    End Sub
+
+    <Fact>
     Public Sub Diary_SavedMarkedAndRemovedWhenCleared()
         NewHome()
         StartProgram()

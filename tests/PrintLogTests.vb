@@ -126,13 +126,13 @@ Public Class PrintLogTests
         NewHome()
         StartProgram()
         Dim newest As Date = NewestLogDay()
-        File.WriteAllLines(DataFile("Log.dat"), {Format(newest.AddDays(-2), "yyyy/MM/dd") & vbTab & "古い予定",
+        File.WriteAllLines(DataFile("Log.dat"), {Format(newest.AddDays(-2), "yyyy/MM/dd") & vbTab & "古い予定" & vbTab & "0",
                                                  Format(newest, "yyyy/MM/dd") & vbTab & "最後の予定" & vbTab & "Red", vbTab & "二つ目"})
         Dim name As String = Format(newest, "yyyyMMdd") & ".dat"
-        File.WriteAllLines(Path.Combine(DataFile("TimeSchedule"), name), Enumerable.Range(0, 24).Select(Function(h) If(h = 10, "打合せ", "")))
+        File.WriteAllLines(Path.Combine(DataFile("TimeSchedule"), name), Enumerable.Range(0, 24).Select(Function(h) If(h = 10, "打合せ" & vbTab & "0", "")))
         File.WriteAllText(Path.Combine(DataFile("Diary"), name), "日記の本文")
         Dim main As dlgMain = LoadMain()
-        Dim rows As New List(Of String), color As Color, time As String = "", diary As String = "", copied As String = ""
+        Dim rows As New List(Of String), color As Color, zero As Drawing.Color() = {}, time As String = "", diary As String = "", copied As String = ""
         Open(Of dlgLog)(main.tsbtnLog, Sub(dlg)
                     For Each r As DataGridViewRow In dlg.dgvDateSchedule.Rows
                         rows.Add(CStr(r.Cells("DateColumn").Value).Substring(0, 6) & CStr(r.Cells("ScheduleColumn").Value) & If(CBool(r.Cells("CheckColumn").Value), "*", ""))
@@ -141,6 +141,7 @@ Public Class PrintLogTests
                     color = cell.Style.ForeColor
                     dlg.dgvDateSchedule.CurrentCell = cell
                     time = CStr(dlg.dgvTimeSchedule.Rows(10).Cells("ScheduleColumn").Value)
+                    zero = {dlg.dgvDateSchedule.Rows(0).Cells("ScheduleColumn").Style.ForeColor, dlg.dgvTimeSchedule.Rows(10).Cells("ScheduleColumn").Style.ForeColor}
                     diary = dlg.txtDiary.Text
                     dlg.cmsCopy.PerformClick()
                     copied = Clipboard.GetText()
@@ -148,6 +149,8 @@ Public Class PrintLogTests
         Dim day As Func(Of Integer, String) = Function(n) Format(newest.AddDays(n), "MM月dd日")
         Assert.Equal({day(-2) & "古い予定", day(-1), day(0) & "最後の予定*", day(0) & "二つ目*"}, rows)
         Assert.Equal(Drawing.Color.Red, color)
+        ' An unset colour, 0, reads as black.
+        Assert.Equal({Drawing.Color.Black, Drawing.Color.Black}, zero)
         Assert.Equal("打合せ", time)
         Assert.Equal("日記の本文", diary)
         Assert.Equal("最後の予定", copied)
