@@ -49,6 +49,9 @@ Partial Public Class dlgMain
 	''' 日記を書き込む
 	''' </summary>
 	Private Sub WriteDiary()
+		' The box holds the day's diary only while the diary is shown, as only then ReadDiary runs
+		' (closing, which Mono validates the hidden box on too, must not delete the file).
+		If Not Settings.Instance.DiaryVisible Then Exit Sub
 		Dim strText As String = txtDiary.Text
 		Dim strDiaryFile As String = Path.Combine(Path.Combine(strPath, "Diary"), strFileName)
 		' An empty diary removes the file instead of saving it, so ReadDiary then shows an empty

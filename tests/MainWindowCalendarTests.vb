@@ -158,7 +158,7 @@ Public Class MainWindowCalendarTests
     <Fact>
     Public Sub Diary_SavedMarkedAndRemovedWhenCleared()
         NewHome()
-        StartProgram()
+        Dim frm As frmMain = StartProgram()
         Settings.Instance.DiaryVisible = True
         Settings.Instance.DiaryCheckVisible = True
         Dim day As Date = Now.Date.AddDays(-1)
@@ -182,6 +182,16 @@ Public Class MainWindowCalendarTests
         Raise(dlg.txtDiary, "OnValidating", New CancelEventArgs())
         Assert.False(IO.File.Exists(file))
         Assert.Equal(Of Object)(False, dlg.dgvDateSchedule.CurrentRow.Cells("DiaryColumn").Value)
+        dlg.Dispose()
+        ' With the diary not shown, closing (children validated first, as Mono does) keeps the file.
+        Settings.Instance.DiaryVisible = False
+        IO.File.WriteAllText(file, "晴れ")
+        dlg = LoadMain()
+        pick(day)
+        dlg.Owner = frm
+        dlg.ValidateChildren()
+        Raise(dlg, "OnFormClosed", New FormClosedEventArgs(CloseReason.UserClosing))
+        Assert.Equal("晴れ", IO.File.ReadAllText(file))
         dlg.Dispose()
     End Sub
 
