@@ -59,6 +59,12 @@ Public Class MainWindowToolsTests
         Assert.Contains(Day(1) & vbTab & "会議" & vbTab & "Red", Saved())
         dlg.tsbtnRedo.PerformClick()
         Assert.DoesNotContain(Day(0), Saved())
+        ' Clear on a date cell changes nothing.
+        Dim before As String = Saved()
+        g.CurrentCell = g.Rows(Cell(dlg, 1).RowIndex).Cells("DateColumn")
+        dlg.tsbtnClear.PerformClick()
+        Assert.Equal(before, Saved())
+        Assert.StartsWith(Format(Now.Date.AddDays(1), "MM月dd日"), CStr(g.CurrentCell.Value))
         g.CurrentCell = Cell(dlg, 1)
         dlg.cmsClear.PerformClick()
         Assert.Equal("", Saved())
