@@ -452,7 +452,9 @@ Partial Public Class dlgMain
         Next
 
         ' The edit handler runs while strAddPath is filled. It is cleared afterwards so a later
-        ' edit opened from the menu sees no paths.
+        ' edit opened from the menu sees no paths. The edit acts on the grid in the menu's Tag,
+        ' which CellEnter does not set when the dropped-on cell was already current.
+        cmsMenu.Tag = dgvMemo
         cmsEdit.PerformClick()
 
         strAddPath = ""
