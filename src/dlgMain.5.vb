@@ -212,7 +212,7 @@ Partial Public Class dlgMain
         dgv = CType(cmsMenu.Tag, DataGridView)
         If dgv Is dgvDateSchedule Then
             If Settings.Instance.ShowDialog = False Then
-                If MessageBox.Show(Convert.ToString(dgv.CurrentRow.Cells("DateColumn").Value) & " の行を削除します。", "行の追加", MessageBoxButtons.OKCancel, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Cancel Then
+                If MessageBox.Show(Convert.ToString(dgv.CurrentRow.Cells("DateColumn").Value) & " の行を削除します。", "行の削除", MessageBoxButtons.OKCancel, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Cancel Then
                     Exit Sub
                 End If
             End If
