@@ -143,9 +143,22 @@ Public Class MainWindowCalendarTests
     End Sub
 
     <Fact>
-    Public Sub Diary_SavedMarkedAndRemovedWhenCleared()
+    Public Sub Entries_WithUnsetColour0_ReadAsBlack()
         NewHome()
         StartProgram()
+        File.WriteAllText(DataFile("Schedule.dat"), Format(Now, "yyyy年MM月dd日") & vbTab & "資料送付" & vbTab & "0" & vbCrLf)
+        File.WriteAllLines(Path.Combine(DataFile("TimeSchedule"), Format(Now, "yyyyMMdd") & ".dat"), Enumerable.Range(0, 24).Select(Function(h) If(h = 16, "資料送付" & vbTab & "0", "")))
+        File.WriteAllText(DataFile("Memo.dat"), String.Join(vbTab, {"", "", "メモ", "0", "", "0", "", ""}) & vbCrLf)
+        Dim dlg As dlgMain = LoadMain()
+        Assert.All({dlg.dgvDateSchedule.Rows(RowOf(dlg, Now.Date)).Cells("ScheduleColumn"), dlg.dgvTimeSchedule.Rows(16).Cells("ScheduleColumn"), dlg.dgvMemo.Rows(0).Cells("MemoColumn1")},
+                   Sub(c) Assert.Equal(Color.Black, c.Style.ForeColor))
+        dlg.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub Diary_SavedMarkedAndRemovedWhenCleared()
+        NewHome()
+        Dim frm As frmMain = StartProgram()
         Settings.Instance.DiaryVisible = True
         Settings.Instance.DiaryCheckVisible = True
         Dim day As Date = Now.Date.AddDays(-1)
@@ -169,6 +182,16 @@ Public Class MainWindowCalendarTests
         Raise(dlg.txtDiary, "OnValidating", New CancelEventArgs())
         Assert.False(IO.File.Exists(file))
         Assert.Equal(Of Object)(False, dlg.dgvDateSchedule.CurrentRow.Cells("DiaryColumn").Value)
+        dlg.Dispose()
+        ' With the diary not shown, closing (children validated first, as Mono does) keeps the file.
+        Settings.Instance.DiaryVisible = False
+        IO.File.WriteAllText(file, "晴れ")
+        dlg = LoadMain()
+        pick(day)
+        dlg.Owner = frm
+        dlg.ValidateChildren()
+        Raise(dlg, "OnFormClosed", New FormClosedEventArgs(CloseReason.UserClosing))
+        Assert.Equal("晴れ", IO.File.ReadAllText(file))
         dlg.Dispose()
     End Sub
 
