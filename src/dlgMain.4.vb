@@ -249,8 +249,8 @@ Partial Public Class dlgMain
 
         Dim dgv As DataGridView = cmsMenu.Tag
 
-        ' Like paste, clear acts only on ScheduleColumn and on the MemoColumn cells.
-        If dgv.Columns(dgv.CurrentCell.ColumnIndex).Name <> "ScheduleColumn" And dgv.Columns(dgv.CurrentCell.ColumnIndex).Name.Contains("MemoColumn") = False Then Exit Sub
+        ' Clear acts only where the menu enables it: ScheduleColumn, the MemoColumn cells and the due date.
+        If dgv.Columns(dgv.CurrentCell.ColumnIndex).Name <> "ScheduleColumn" And dgv.Columns(dgv.CurrentCell.ColumnIndex).Name.Contains("MemoColumn") = False And dgv.Columns(dgv.CurrentCell.ColumnIndex).Name <> "LimitColumn" Then Exit Sub
 
         ' Cleared cells are recorded with black as the new colour.
         SetUndoTypeNone(dgv, dgv.CurrentCell.RowIndex, dgv.CurrentCell.ColumnIndex, "", Color.Black)
