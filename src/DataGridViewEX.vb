@@ -27,6 +27,9 @@ Public Class DataGridViewEX
         Me.ShowEditingIcon = False
         Me.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.Fill
         Me.MultiSelect = False
+        ' The columns fill the width, but Mono counts hidden columns as shown and scrolls sideways to a
+        ' current cell past them, up to this bar's Maximum; at 0 the date column stays in view.
+        If Type.GetType("Mono.Runtime") IsNot Nothing Then Me.HorizontalScrollBar.Maximum = 0
     End Sub
     ''' <summary>
     ''' In edit mode, Right at the end of the text and Left at its start return False, so the grid
@@ -146,6 +149,22 @@ Public Class DataGridViewEX
 
         ' Default painting is suppressed, so every cell must be fully drawn above.
         e.Handled = True
+    End Sub
+
+    Private Sub DataGridViewEX_Scroll(ByVal sender As Object, ByVal e As System.Windows.Forms.ScrollEventArgs) Handles Me.Scroll
+        ' Mono shows its last page from row Rows.Count - DisplayedRowCount(False) but leaves its scroll
+        ' bar further down, and scrolls to the next current cell counting from the bar; it is set back.
+        If Type.GetType("Mono.Runtime") Is Nothing Then Exit Sub
+        Dim top As Integer = 0
+        For i As Integer = 0 To Me.Rows.Count - Me.DisplayedRowCount(False) - 1
+            If Me.Rows(i).Visible Then top += Me.Rows(i).Height
+        Next
+        If Me.VerticalScrollBar.Value > top Then Me.VerticalScrollBar.Value = top
+    End Sub
+
+    Private Sub DataGridViewEX_RowsRemoved(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewRowsRemovedEventArgs) Handles Me.RowsRemoved
+        ' Mono's Rows.Clear shows the rows from the top again but leaves its scroll bar where it was.
+        If Type.GetType("Mono.Runtime") IsNot Nothing AndAlso Me.Rows.Count = 0 Then Me.VerticalScrollBar.Value = 0
     End Sub
 
     Private Sub DataGridViewEX_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
