@@ -255,6 +255,8 @@ Partial Public Class dlgMain
       ' Mono does not hold a form to its MinimumSize as Windows does, so the width is kept to it
       ' here; narrower, the navigation toolbar overflows.
       Me.Width = Math.Max(Settings.Instance.FormWidth, Me.MinimumSize.Width)
+      ' Mono draws no border, so the controls would cover the inner edge; a strip of the form is left there.
+      If Type.GetType("Mono.Runtime") IsNot Nothing Then Me.Padding = If(Settings.Instance.AppPlace Mod 2 = 0, New Padding(3, 0, 0, 0), New Padding(0, 0, 3, 0))
       ' The setting is a transparency percentage, so 20 gives an Opacity of 0.8.
       Me.Opacity = (100 - Settings.Instance.FormOpacity) / 100.0
 

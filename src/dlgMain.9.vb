@@ -161,10 +161,13 @@ Partial Public Class dlgMain
 	Private Function CheckSizeChangeAreaContain() As Boolean
 		Dim intWidth As Integer = 5
 		Dim pt As Point
-		Dim rect As New Rectangle(Me.Bounds.Left, Me.Bounds.Top, intWidth, Me.Bounds.Height)
+		Dim b As Rectangle = Me.Bounds
+		' Mono without a window manager shows the client area only, so its edges are the panel's.
+		If Type.GetType("Mono.Runtime") IsNot Nothing Then b = Me.RectangleToScreen(Me.ClientRectangle)
+		Dim rect As New Rectangle(b.Left, b.Top, intWidth, b.Height)
 		' The resize strip is 5 pixels wide on the left edge, or on the right edge when AppPlace
 		' is odd. For a form at Left 100 with width 300, the right strip covers x 395 to 399.
-		If Settings.Instance.AppPlace Mod 2 = 1 Then rect = New Rectangle(Me.Bounds.Right - intWidth, Me.Bounds.Top, intWidth, Me.Bounds.Height)
+		If Settings.Instance.AppPlace Mod 2 = 1 Then rect = New Rectangle(b.Right - intWidth, b.Top, intWidth, b.Height)
 		pt = Control.MousePosition
 		Return rect.Contains(pt)
 	End Function
