@@ -76,9 +76,6 @@ Public Class DataGridViewEX
     Private Sub DataGridViewEX_CellPainting(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellPaintingEventArgs) Handles Me.CellPainting
         ' Header cells keep default painting.
         If e.ColumnIndex < 0 Or e.RowIndex < 0 Then Exit Sub
-        ' Mono gives the first row a top border (no column headers), leaving its text 16 px, and draws
-        ' no line that does not fit whole. The top border is dropped there, so row 0 shows its text.
-        If Type.GetType("Mono.Runtime") IsNot Nothing Then e.AdvancedBorderStyle.Top = DataGridViewAdvancedCellBorderStyle.None
 
         If Me.Columns(e.ColumnIndex).Name = "DateColumn" Or Me.Columns(e.ColumnIndex).Name = "JapaneseLunisolarColumn" Then
             ' A date equal to the row above is painted without its text, so each date shows once.
