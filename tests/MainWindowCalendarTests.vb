@@ -95,11 +95,15 @@ Public Class MainWindowCalendarTests
             Tuple.Create(dlg.tsbtnPrevYear, New Func(Of Date, Date)(Function(d) d.AddYears(-1))), Tuple.Create(dlg.tsbtnNextMonth, New Func(Of Date, Date)(Function(d) d.AddMonths(1))),
             Tuple.Create(dlg.tsbtnNextWeek, New Func(Of Date, Date)(Function(d) d.AddDays(7))), Tuple.Create(dlg.tsbtnPrevWeek, New Func(Of Date, Date)(Function(d) d.AddDays(-7))),
             Tuple.Create(dlg.tsbtnPrevMonth, New Func(Of Date, Date)(Function(d) d.AddMonths(-1))), Tuple.Create(dlg.tsbtnToday, New Func(Of Date, Date)(Function(d) Now.Date)),
-            Tuple.Create(dlg.tsbtnPrevWeek, New Func(Of Date, Date)(Function(d) d.AddDays(-7))), Tuple.Create(dlg.tsbtnNextYear, New Func(Of Date, Date)(Function(d) d.AddYears(1)))}
+            Tuple.Create(dlg.tsbtnPrevWeek, New Func(Of Date, Date)(Function(d) d.AddDays(-7))), Tuple.Create(dlg.tsbtnNextYear, New Func(Of Date, Date)(Function(d) d.AddYears(1))),
+            Tuple.Create(dlg.tsbtnNextYear, New Func(Of Date, Date)(Function(d) Now.Date.AddYears(1).AddDays(-1))), Tuple.Create(dlg.tsbtnToday, New Func(Of Date, Date)(Function(d) Now.Date))}
         For Each s In steps
             s.Item1.PerformClick()
             expected = s.Item2(expected)
             Assert.Equal(RowOf(dlg, expected), dlg.dgvDateSchedule.CurrentRow.Index)
+            ' The selected row is on screen, from the row at the top to the last whole row shown.
+            Dim top As Integer = dlg.dgvDateSchedule.HitTest(1, 1).RowIndex
+            Assert.InRange(dlg.dgvDateSchedule.CurrentRow.Index, top, top + dlg.dgvDateSchedule.DisplayedRowCount(False) - 1)
             Assert.Equal(expected.Year & "年", dlg.tstxtYear.Text)
         Next
         dlg.Dispose()
