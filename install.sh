@@ -1,7 +1,7 @@
 #!/bin/bash
 # Installs the Debian packages that building, running and testing need (run as root; idempotent).
 set -e
-PKGS="mono-devel xvfb xauth x11-utils xdotool locales fonts-ipafont-gothic cups printer-driver-cups-pdf gcc xdg-utils"
+PKGS="mono-devel xvfb xauth x11-utils xdotool locales fonts-ipafont-gothic cups printer-driver-cups-pdf poppler-utils gcc xdg-utils"
 missing=""
 for p in $PKGS; do dpkg -s "$p" >/dev/null 2>&1 || missing="$missing $p"; done
 if [ -n "$missing" ]; then

@@ -108,10 +108,12 @@ Public Class dlgPreview
             udTerm4.Value = udTerm2.Value
         End If
 
+        ' Before the end year, every start month can be chosen again.
         If udTerm1.Value = udTerm3.Value Then
             udTerm4.Minimum = udTerm2.Value
         Else
             udTerm4.Minimum = 1
+            udTerm2.Maximum = 12
         End If
 
         SetPrintCount()
@@ -184,6 +186,14 @@ Public Class dlgPreview
     End Sub
 
     Private Sub ppcPreview_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ppcPreview.Click
+        ' While AutoZoom fits the page, Mono's Zoom keeps the value last set (0 at first), not the fitting zoom,
+        ' so the zoom that fits the paper (turned when landscape) is set first.
+        With pdDocument.DefaultPageSettings
+            If ppcPreview.AutoZoom And Type.GetType("Mono.Runtime") IsNot Nothing Then
+                ppcPreview.Zoom = Math.Min(ppcPreview.Width / If(.Landscape, .PaperSize.Height, .PaperSize.Width), ppcPreview.Height / If(.Landscape, .PaperSize.Width, .PaperSize.Height))
+            End If
+        End With
+
         If CBool(ppcPreview.Tag) Then
             ppcPreview.Zoom *= 2
         Else
@@ -216,6 +226,13 @@ Public Class dlgPreview
                 e.Cancel = True
                 Exit Sub
             End If
+        End If
+
+        ' Mono's print graphics places text in points but lines in hundredths of an inch. In points scaled by
+        ' 0.72 both are in hundredths of an inch. The preview's page image needs nothing.
+        If Type.GetType("Mono.Runtime") IsNot Nothing And Not pdDocument.PrintController.IsPreview Then
+            e.Graphics.PageUnit = GraphicsUnit.Point
+            e.Graphics.Transform = New Drawing2D.Matrix(0.72F, 0, 0, 0.72F, 0, 0)
         End If
 
         DrawData(e)
@@ -251,8 +268,10 @@ Public Class dlgPreview
         Dim PaperKind As Integer = Settings.Instance.PrintKind
         Dim ps As System.Drawing.Printing.PaperSize = Nothing
 
+        ' Mono reports the papers of a CUPS printer it does not know by size (A4, A3) as Custom, so their
+        ' name is matched to the kind's name too.
         For Each p As System.Drawing.Printing.PaperSize In pdDocument.PrinterSettings.PaperSizes
-            If CInt(p.Kind) = PaperKind Then
+            If CInt(p.Kind) = PaperKind Or (Type.GetType("Mono.Runtime") IsNot Nothing And p.PaperName = CType(PaperKind, Printing.PaperKind).ToString) Then
                 ps = p
                 Exit For
             End If
@@ -476,7 +495,15 @@ Public Class dlgPreview
         ' PreviewFlag is False only during Print, which enables the margin prompt and page
         ' advancing in PrintPage.
         PreviewFlag = False
+        ' Mono draws a landscape job on a turned page from DefaultPageSettings and also asks CUPS for landscape,
+        ' which turns the pages after the first. The job is handed the paper turned, as each page is.
+        Dim ps As PageSettings = pdDocument.DefaultPageSettings
+        If Type.GetType("Mono.Runtime") IsNot Nothing Then
+            pdDocument.DefaultPageSettings = CType(ps.Clone(), PageSettings)
+            pdDocument_QueryPageSettings(Nothing, New QueryPageSettingsEventArgs(pdDocument.DefaultPageSettings))
+        End If
         pdDocument.Print()
+        pdDocument.DefaultPageSettings = ps
         PreviewFlag = True
 
         ' Restores the page shown in the preview after printing has advanced CurrentPage.

@@ -116,6 +116,67 @@ Public Class PrintLogTests
         main.Dispose()
     End Sub
 
+    ''' <summary>Runs a program and returns what it writes to its standard output.</summary>
+    Private Shared Function Run(ByVal file As String, ByVal args As String) As String
+        Using p As Diagnostics.Process = Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo(file, args) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+            Return p.StandardOutput.ReadToEnd()
+        End Using
+    End Function
+
+    ''' <summary>
+    ''' Runs work, which prints to the CUPS PDF printer, and returns pdfinfo's page lines and pdftotext's
+    ''' text of the PDF it writes to ~/PDF in the user's home of /etc/passwd (HOME is the test's), then
+    ''' deletes the PDF.
+    ''' </summary>
+    Private Shared Function PrintedPdf(ByVal work As Action) As String
+        Dim dir As String = Path.Combine(File.ReadAllLines("/etc/passwd").Select(Function(l) l.Split(":"c)).First(Function(f) f(0) = Environment.UserName)(5), "PDF")
+        Directory.CreateDirectory(dir)
+        Dim before As String() = Directory.GetFiles(dir)
+        work()
+        For i As Integer = 1 To 120
+            Threading.Thread.Sleep(500)
+            For Each pdf As String In Directory.GetFiles(dir, "*.pdf").Except(before)
+                Dim info As String = Run("pdfinfo", "-f 1 -l 99 """ & pdf & """")
+                If Not info.Contains("Pages:") Then Continue For
+                info &= Run("pdftotext", "-layout """ & pdf & """ -")
+                File.Delete(pdf)
+                Return info
+            Next
+        Next
+        Throw New TimeoutException("no PDF in " & dir)
+    End Function
+
+    <Fact>
+    Public Sub Print_ToPdfPrinter_OnPaperOfPageSetup_GivesLandscapePages_WithEveryEntryOnItsDay()
+        NewHome()
+        StartProgram()
+        Settings.Instance.PrintTerm = 6
+        Settings.Instance.PrintViewMonth = 3
+        Dim day28 As New Date(Today.Year, Today.Month, 28)
+        File.WriteAllLines(DataFile("Schedule.dat"), Enumerable.Range(0, 6).Select(Function(n) Format(day28.AddMonths(n), "yyyy年MM月dd日") & vbTab & "Entry" & n & vbTab & "0"))
+        Dim main As dlgMain = LoadMain()
+        Open(Of dlgPreview)(main.tsbtnPreview, Sub(dlg) AnswerDialogs(Sub() dlg.btnSetup.PerformClick(), DialogResult.OK,
+                                                                    Sub(f)
+                                                                        Dim size As ComboBox = CType(f.Controls.Find("combobox_size", True)(0), ComboBox)
+                                                                        size.SelectedIndex = size.FindStringExact("A3")
+                                                                        f.AcceptButton.PerformClick()
+                                                                    End Sub))
+        ' The program starts again: a new document and the saved settings.
+        pdDocument = New PrintDocument()
+        Settings.LoadFromBinaryFile()
+        Dim pdf As String = PrintedPdf(Sub() Open(Of dlgPreview)(main.tsbtnPreview, Sub(dlg) AnswerDialogs(Sub() dlg.btnPrint.PerformClick(), DialogResult.OK, Sub(f) f.AcceptButton.PerformClick())))
+        Dim lines As String() = pdf.Split(CChar(vbLf))
+        Assert.Contains("Pages:           2", pdf)
+        Assert.Equal(2, lines.Count(Function(l) l.EndsWith(" size:  1190 x 841 pts (A3)")))
+        Assert.Equal(2, lines.Count(Function(l) l.EndsWith(" rot:   0")))
+        For Each entry As String In Enumerable.Range(0, 6).Select(Function(n) "Entry" & n)
+            Assert.Contains(lines, Function(l) l.Contains("28") And l.Contains(entry))
+        Next
+        Assert.Contains("1 / 2", pdf)
+        Assert.Contains("2 / 2", pdf)
+        main.Dispose()
+    End Sub
+
     ''' <summary>The day before the main calendar's first row, the newest day the log viewer shows.</summary>
     Private Shared Function NewestLogDay() As Date
         Return Today.AddYears(-Settings.Instance.ViewTerm1).AddDays(-1)
