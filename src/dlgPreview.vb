@@ -478,7 +478,9 @@ Public Class dlgPreview
         dlgPrint.PrinterSettings = pdDocument.PrinterSettings
         dlgPrint.AllowSomePages = True
         dlgPrint.PrintToFile = False
-        ' Pages go to the printer, not to the preview's controller.
+        ' Pages go to the printer, not to the preview's controller, which is put back after: Mono's print
+        ' dialog leaves the printer's wrapped in a status dialog controller, which Mono's preview keeps.
+        Dim pc As PrintController = pdDocument.PrintController
         pdDocument.PrintController = New StandardPrintController
 
         ' Printing starts from page 1 unless a page range overrides it.
@@ -504,6 +506,7 @@ Public Class dlgPreview
         End If
         pdDocument.Print()
         pdDocument.DefaultPageSettings = ps
+        pdDocument.PrintController = pc
         PreviewFlag = True
 
         ' Restores the page shown in the preview after printing has advanced CurrentPage.

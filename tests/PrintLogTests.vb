@@ -124,9 +124,9 @@ Public Class PrintLogTests
     End Function
 
     ''' <summary>
-    ''' Runs work, which prints to the CUPS PDF printer, and returns pdfinfo's page lines and pdftotext's
-    ''' text of the PDF it writes to ~/PDF in the user's home of /etc/passwd (HOME is the test's), then
-    ''' deletes the PDF.
+    ''' Runs work, which prints to the CUPS PDF printer, and once the print queue is empty returns pdfinfo's
+    ''' page lines and pdftotext's text of the one PDF written to ~/PDF in the user's home of /etc/passwd
+    ''' (HOME is the test's), then deletes the PDF.
     ''' </summary>
     Private Shared Function PrintedPdf(ByVal work As Action) As String
         Dim dir As String = Path.Combine(File.ReadAllLines("/etc/passwd").Select(Function(l) l.Split(":"c)).First(Function(f) f(0) = Environment.UserName)(5), "PDF")
@@ -135,13 +135,12 @@ Public Class PrintLogTests
         work()
         For i As Integer = 1 To 120
             Threading.Thread.Sleep(500)
-            For Each pdf As String In Directory.GetFiles(dir, "*.pdf").Except(before)
-                Dim info As String = Run("pdfinfo", "-f 1 -l 99 """ & pdf & """")
-                If Not info.Contains("Pages:") Then Continue For
-                info &= Run("pdftotext", "-layout """ & pdf & """ -")
-                File.Delete(pdf)
-                Return info
-            Next
+            Dim pdfs As String() = Directory.GetFiles(dir, "*.pdf").Except(before).ToArray()
+            If pdfs.Length = 0 Or Run("lpstat", "-o") <> "" Then Continue For
+            Dim info As String = Run("pdfinfo", "-f 1 -l 99 """ & Assert.Single(pdfs) & """")
+            info &= Run("pdftotext", "-layout """ & pdfs(0) & """ -")
+            File.Delete(pdfs(0))
+            Return info
         Next
         Throw New TimeoutException("no PDF in " & dir)
     End Function
@@ -164,7 +163,12 @@ Public Class PrintLogTests
         ' The program starts again: a new document and the saved settings.
         pdDocument = New PrintDocument()
         Settings.LoadFromBinaryFile()
-        Dim pdf As String = PrintedPdf(Sub() Open(Of dlgPreview)(main.tsbtnPreview, Sub(dlg) AnswerDialogs(Sub() dlg.btnPrint.PerformClick(), DialogResult.OK, Sub(f) f.AcceptButton.PerformClick())))
+        ' After the print, the preview draws another page with no message and prints nothing more.
+        Dim pdf As String = PrintedPdf(Sub() Open(Of dlgPreview)(main.tsbtnPreview, Sub(dlg) Assert.Single(AnswerDialogs(Sub()
+                                  dlg.btnPrint.PerformClick()
+                                  dlg.udPage.Value = 2
+                                  dlg.ppcPreview.Refresh()
+                              End Sub, DialogResult.OK, Sub(f) f.AcceptButton.PerformClick()))))
         Dim lines As String() = pdf.Split(CChar(vbLf))
         Assert.Contains("Pages:           2", pdf)
         Assert.Equal(2, lines.Count(Function(l) l.EndsWith(" size:  1190 x 841 pts (A3)")))
