@@ -135,6 +135,7 @@ Public Class dlgPreview
             udTerm2.Maximum = udTerm4.Value
         Else
             udTerm2.Maximum = 12
+            udTerm4.Minimum = 1
         End If
 
         SetPrintCount()
