@@ -53,9 +53,9 @@ Partial Public Class dlgMain
             For Each ExistRow As DataGridViewRow In dgvMemo.Rows
                 Dim ExistData As String = ""
                 For ColumnIndex As Integer = 0 To dgvMemo.Columns.Count - 1
-                    ' The check column is ignored, so a row with only a tick and no text counts as
-                    ' empty and is dropped.
-                    If dgvMemo.Columns("TodoCheckColumn").Index = ColumnIndex Then Continue For
+                    ' The check column and the row number are ignored, so a row with only a tick and
+                    ' no text counts as empty and is dropped.
+                    If dgvMemo.Columns("TodoCheckColumn").Index = ColumnIndex Or dgvMemo.Columns("IndexColumn").Index = ColumnIndex Then Continue For
                     ExistData += Convert.ToString(ExistRow.Cells(ColumnIndex).Value)
                 Next
                 If ExistData = "" Then Continue For

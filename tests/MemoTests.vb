@@ -123,6 +123,19 @@ Public Class MemoTests
     End Sub
 
     <Fact>
+    Public Sub Order_WithTargets_PacksRowsUp()
+        NewHome()
+        StartProgram()
+        Dim dlg As dlgMain = Open(False, True)
+        TypeIn(dlg.dgvMemo, 0, "MemoColumn1", "一")
+        TypeIn(dlg.dgvMemo, 2, "MemoColumn1", "三")
+        dlg.cmsMemoOrder.PerformClick()
+        Assert.Equal({"一", "三", ""}, Enumerable.Range(0, 3).Select(Function(r) Cell(dlg, r, "MemoColumn1")).ToArray())
+        Assert.Equal("三", Line(1)(2))
+        dlg.Dispose()
+    End Sub
+
+    <Fact>
     Public Sub Todo_RightClickOnCheckBox_DoesNotTick()
         NewHome()
         StartProgram()
