@@ -43,6 +43,15 @@ Public Class DataGridViewEX
     ''' </summary>
     Protected Overloads Overrides Function ProcessDataGridViewKey(ByVal e As KeyEventArgs) As Boolean
         Try
+            ' Mono moves End, and Right, Tab and a sideways Enter on the last shown column, into a hidden
+            ' column; they end the edit and stay on the last shown one.
+            Dim last As Integer = Me.Columns.Cast(Of DataGridViewColumn).Last(Function(c) c.Visible).Index
+            Dim onward As Boolean = e.KeyCode = Keys.Tab Or (e.KeyCode = Keys.Enter And Not Me.CellMoveVertical)
+            If Type.GetType("Mono.Runtime") IsNot Nothing AndAlso (onward Or Not Me.IsCurrentCellInEditMode) AndAlso (e.KeyCode = Keys.End Or ((e.KeyCode = Keys.Right Or onward) And Me.CurrentCell.ColumnIndex = last)) Then
+                Me.EndEdit()
+                Me.CurrentCell = Me.CurrentRow.Cells(last)
+                Return True
+            End If
             ' Behaviour depends on the control's Name, so the form must keep the name "dgvMemo"
             ' for the memo grid.
             If Me.Name = "dgvMemo" And Settings.Instance.TodoMode = True Then

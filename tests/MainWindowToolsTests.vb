@@ -75,6 +75,21 @@ Public Class MainWindowToolsTests
     End Sub
 
     <Fact>
+    Public Sub Keys_EndRightTab_StayOnShownColumns()
+        NewHome()
+        Dim dlg As dlgMain = LoadWith()
+        Dim process As MethodInfo = GetType(DataGridViewEX).GetMethod("ProcessDataGridViewKey", BindingFlags.Instance Or BindingFlags.NonPublic)
+        For Each g As DataGridView In {dlg.dgvDateSchedule, dlg.dgvMemo}
+            g.CurrentCell = g.Rows(1).Cells(g.Columns.Cast(Of DataGridViewColumn).First(Function(c) c.Visible).Index)
+            For Each k As Keys In {Keys.End, Keys.Right, Keys.Tab}
+                process.Invoke(g, {New KeyEventArgs(k)})
+                Assert.True(g.CurrentCell.OwningColumn.Visible, g.Name & " " & k.ToString())
+            Next
+        Next
+        dlg.Dispose()
+    End Sub
+
+    <Fact>
     Public Sub Search_NextAndPrevious_MoveToEntry_AndSayWhenNoMore()
         NewHome()
         Dim dlg As dlgMain = LoadWith(Day(-3) & vbTab & "歯医者", Day(2) & vbTab & "歯医者に行く", Day(5) & vbTab & "買い物")
