@@ -34,7 +34,7 @@ Public Class DataGridViewDateTimePickerCell
 
     Public Overrides Sub InitializeEditingControl(ByVal rowIndex As Integer, ByVal initialFormattedValue As Object, ByVal dataGridViewCellStyle As DataGridViewCellStyle)
         ' Mono の DataGridViewTextBoxCell はここで編集コントロールを自前のテキストボックスに差し替えるため、基底は .NET でのみ呼ぶ。
-        If Type.GetType("Mono.Runtime") Is Nothing Then MyBase.InitializeEditingControl(rowIndex, initialFormattedValue, dataGridViewCellStyle)
+        If Not IsMono Then MyBase.InitializeEditingControl(rowIndex, initialFormattedValue, dataGridViewCellStyle)
         Dim ctl As DataGridViewDateTimePickerEditingControl = CType(DataGridView.EditingControl, DataGridViewDateTimePickerEditingControl)
         If TypeOf Me.Value Is DateTime Then
             ctl.Value = CDate(Me.Value)

@@ -29,12 +29,12 @@ Public Class DataGridViewEX
         Me.MultiSelect = False
         ' The columns fill the width, but Mono counts hidden columns as shown and scrolls sideways to a
         ' current cell past them, up to this bar's Maximum; at 0 the date column stays in view.
-        If Type.GetType("Mono.Runtime") IsNot Nothing Then Me.HorizontalScrollBar.Maximum = 0
+        If IsMono Then Me.HorizontalScrollBar.Maximum = 0
     End Sub
 
     ' Mono raises CellContentClick, which ticks a check box, for any button; Windows for the left one only.
     Protected Overrides Sub OnMouseClick(ByVal e As MouseEventArgs)
-        If e.Button = MouseButtons.Left OrElse Type.GetType("Mono.Runtime") Is Nothing Then MyBase.OnMouseClick(e)
+        If e.Button = MouseButtons.Left OrElse Not IsMono Then MyBase.OnMouseClick(e)
     End Sub
     ''' <summary>
     ''' In edit mode, Right at the end of the text and Left at its start return False, so the grid
@@ -47,7 +47,7 @@ Public Class DataGridViewEX
             ' column; they end the edit and stay on the last shown one.
             Dim last As Integer = Me.Columns.Cast(Of DataGridViewColumn).Last(Function(c) c.Visible).Index
             Dim onward As Boolean = e.KeyCode = Keys.Tab Or (e.KeyCode = Keys.Enter And Not Me.CellMoveVertical)
-            If Type.GetType("Mono.Runtime") IsNot Nothing AndAlso (onward Or Not Me.IsCurrentCellInEditMode) AndAlso (e.KeyCode = Keys.End Or ((e.KeyCode = Keys.Right Or onward) And Me.CurrentCell.ColumnIndex = last)) Then
+            If IsMono AndAlso (onward Or Not Me.IsCurrentCellInEditMode) AndAlso (e.KeyCode = Keys.End Or ((e.KeyCode = Keys.Right Or onward) And Me.CurrentCell.ColumnIndex = last)) Then
                 Me.EndEdit()
                 Me.CurrentCell = Me.CurrentRow.Cells(last)
                 Return True
@@ -165,7 +165,7 @@ Public Class DataGridViewEX
     Private Sub DataGridViewEX_Scroll(ByVal sender As Object, ByVal e As System.Windows.Forms.ScrollEventArgs) Handles Me.Scroll
         ' Mono shows its last page from row Rows.Count - DisplayedRowCount(False) but leaves its scroll
         ' bar further down, and scrolls to the next current cell counting from the bar; it is set back.
-        If Type.GetType("Mono.Runtime") Is Nothing Then Exit Sub
+        If Not IsMono Then Exit Sub
         Dim top As Integer = 0
         For i As Integer = 0 To Me.Rows.Count - Me.DisplayedRowCount(False) - 1
             If Me.Rows(i).Visible Then top += Me.Rows(i).Height
@@ -175,7 +175,7 @@ Public Class DataGridViewEX
 
     Private Sub DataGridViewEX_RowsRemoved(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewRowsRemovedEventArgs) Handles Me.RowsRemoved
         ' Mono's Rows.Clear shows the rows from the top again but leaves its scroll bar where it was.
-        If Type.GetType("Mono.Runtime") IsNot Nothing AndAlso Me.Rows.Count = 0 Then Me.VerticalScrollBar.Value = 0
+        If IsMono AndAlso Me.Rows.Count = 0 Then Me.VerticalScrollBar.Value = 0
     End Sub
 
     Private Sub DataGridViewEX_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown

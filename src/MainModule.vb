@@ -12,6 +12,8 @@ Module MainModule
 	Public Const TIMER_INTERVAL As Integer = 1000
 	Public Notice As NotifyIcon
 	Public strDataPath As String
+	' Running under Mono, where the program's Mono-only mends apply.
+	Public ReadOnly IsMono As Boolean = Type.GetType("Mono.Runtime") IsNot Nothing
 	Public Sub CheckApplicationVersion()
 		Settings.FileMove()
 		Dim softwareID As Integer = Settings.Instance.SoftwareID

@@ -111,7 +111,7 @@ Module PrintModule
         ' uses.
         ' Mono reports a CUPS paper it does not know by size (A4, A3) as Custom: its name gives the kind.
         Dim kind As PaperKind = dlg.PageSettings.PaperSize.Kind
-        If kind = PaperKind.Custom And Type.GetType("Mono.Runtime") IsNot Nothing Then [Enum].TryParse(dlg.PageSettings.PaperSize.PaperName, kind)
+        If kind = PaperKind.Custom And IsMono Then [Enum].TryParse(dlg.PageSettings.PaperSize.PaperName, kind)
         Settings.Instance.PrintKind = kind
         Settings.Instance.PrintLandscape = dlg.PageSettings.Landscape
         Settings.Instance.PrintLeftMargin = dlg.PageSettings.Margins.Left

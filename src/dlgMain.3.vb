@@ -376,7 +376,7 @@ Partial Public Class dlgMain
         '移動中ではない場合、終了
         If DragFlag = False Then
             ' Mono sends no hit test for the edge, nor MouseEnter from a control; the cursor is set here.
-            If Type.GetType("Mono.Runtime") IsNot Nothing Then Me.Cursor = If(Me.Region Is Nothing AndAlso CheckSizeChangeAreaContain(), Cursors.SizeWE, Cursors.Default)
+            If IsMono Then Me.Cursor = If(Me.Region Is Nothing AndAlso CheckSizeChangeAreaContain(), Cursors.SizeWE, Cursors.Default)
             Exit Sub
         End If
 
@@ -392,7 +392,7 @@ Partial Public Class dlgMain
             Me.Width = Me.PointToScreen(e.Location).X + 1
         End If
         ' Mono does not hold the form to its MinimumSize.
-        If Type.GetType("Mono.Runtime") IsNot Nothing Then Me.Width = Math.Max(Me.Width, Me.MinimumSize.Width)
+        If IsMono Then Me.Width = Math.Max(Me.Width, Me.MinimumSize.Width)
 
         ' フォーム表示
         SetFormShowPosition()

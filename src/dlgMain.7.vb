@@ -256,7 +256,7 @@ Partial Public Class dlgMain
       ' here; narrower, the navigation toolbar overflows.
       Me.Width = Math.Max(Settings.Instance.FormWidth, Me.MinimumSize.Width)
       ' Mono draws no border, so the controls would cover the inner edge; a strip of the form is left there.
-      If Type.GetType("Mono.Runtime") IsNot Nothing Then Me.Padding = If(Settings.Instance.AppPlace Mod 2 = 0, New Padding(3, 0, 0, 0), New Padding(0, 0, 3, 0))
+      If IsMono Then Me.Padding = If(Settings.Instance.AppPlace Mod 2 = 0, New Padding(3, 0, 0, 0), New Padding(0, 0, 3, 0))
       ' The setting is a transparency percentage, so 20 gives an Opacity of 0.8.
       Me.Opacity = (100 - Settings.Instance.FormOpacity) / 100.0
 

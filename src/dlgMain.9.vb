@@ -166,7 +166,7 @@ Partial Public Class dlgMain
 		Dim pt As Point
 		Dim b As Rectangle = Me.Bounds
 		' Mono without a window manager shows the client area only, so its edges are the panel's.
-		If Type.GetType("Mono.Runtime") IsNot Nothing Then b = Me.RectangleToScreen(Me.ClientRectangle)
+		If IsMono Then b = Me.RectangleToScreen(Me.ClientRectangle)
 		Dim rect As New Rectangle(b.Left, b.Top, intWidth, b.Height)
 		' The resize strip is 5 pixels wide on the left edge, or on the right edge when AppPlace
 		' is odd. For a form at Left 100 with width 300, the right strip covers x 395 to 399.

@@ -175,7 +175,7 @@ Public Class dlgPreview
 
     ' Mono はプレビューの画像と PageBounds を用紙の縦向きの寸法で作るので、横向きは用紙を回して渡す
     Private Sub pdDocument_QueryPageSettings(ByVal sender As Object, ByVal e As QueryPageSettingsEventArgs)
-        If e.PageSettings.Landscape And Type.GetType("Mono.Runtime") IsNot Nothing Then
+        If e.PageSettings.Landscape And IsMono Then
             e.PageSettings.PaperSize = New PaperSize(e.PageSettings.PaperSize.PaperName, e.PageSettings.PaperSize.Height, e.PageSettings.PaperSize.Width)
             e.PageSettings.Landscape = False
         End If
@@ -190,7 +190,7 @@ Public Class dlgPreview
         ' While AutoZoom fits the page, Mono's Zoom keeps the value last set (0 at first), not the fitting zoom,
         ' so the zoom that fits the paper (turned when landscape) is set first.
         With pdDocument.DefaultPageSettings
-            If ppcPreview.AutoZoom And Type.GetType("Mono.Runtime") IsNot Nothing Then
+            If ppcPreview.AutoZoom And IsMono Then
                 ppcPreview.Zoom = Math.Min(ppcPreview.Width / If(.Landscape, .PaperSize.Height, .PaperSize.Width), ppcPreview.Height / If(.Landscape, .PaperSize.Width, .PaperSize.Height))
             End If
         End With
@@ -231,7 +231,7 @@ Public Class dlgPreview
 
         ' Mono's print graphics places text in points but lines in hundredths of an inch. In points scaled by
         ' 0.72 both are in hundredths of an inch. The preview's page image needs nothing.
-        If Type.GetType("Mono.Runtime") IsNot Nothing And Not pdDocument.PrintController.IsPreview Then
+        If IsMono And Not pdDocument.PrintController.IsPreview Then
             e.Graphics.PageUnit = GraphicsUnit.Point
             e.Graphics.Transform = New Drawing2D.Matrix(0.72F, 0, 0, 0.72F, 0, 0)
         End If
@@ -272,7 +272,7 @@ Public Class dlgPreview
         ' Mono reports the papers of a CUPS printer it does not know by size (A4, A3) as Custom, so their
         ' name is matched to the kind's name too.
         For Each p As System.Drawing.Printing.PaperSize In pdDocument.PrinterSettings.PaperSizes
-            If CInt(p.Kind) = PaperKind Or (Type.GetType("Mono.Runtime") IsNot Nothing And p.PaperName = CType(PaperKind, Printing.PaperKind).ToString) Then
+            If CInt(p.Kind) = PaperKind Or (IsMono And p.PaperName = CType(PaperKind, Printing.PaperKind).ToString) Then
                 ps = p
                 Exit For
             End If
@@ -501,7 +501,7 @@ Public Class dlgPreview
         ' Mono draws a landscape job on a turned page from DefaultPageSettings and also asks CUPS for landscape,
         ' which turns the pages after the first. The job is handed the paper turned, as each page is.
         Dim ps As PageSettings = pdDocument.DefaultPageSettings
-        If Type.GetType("Mono.Runtime") IsNot Nothing Then
+        If IsMono Then
             pdDocument.DefaultPageSettings = CType(ps.Clone(), PageSettings)
             pdDocument_QueryPageSettings(Nothing, New QueryPageSettingsEventArgs(pdDocument.DefaultPageSettings))
         End If

@@ -615,7 +615,7 @@ Partial Public Class dlgSetup
     ' still holds its value from before the edit, and their result is stored at CellEndEdit.
     Private Sub Grid_CellValidated(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvRegularSchedule.CellValidated, dgvAlarm.CellValidated
         Dim dgv As DataGridView = DirectCast(sender, DataGridView)
-        If Type.GetType("Mono.Runtime") Is Nothing OrElse dgv.EditingControl Is Nothing OrElse dgv.EditingControl.Text = Convert.ToString(dgv(e.ColumnIndex, e.RowIndex).Value) Then Exit Sub
+        If Not IsMono OrElse dgv.EditingControl Is Nothing OrElse dgv.EditingControl.Text = Convert.ToString(dgv(e.ColumnIndex, e.RowIndex).Value) Then Exit Sub
         Dim pe As New DataGridViewCellParsingEventArgs(e.RowIndex, e.ColumnIndex, dgv.EditingControl.Text, GetType(String), dgv(e.ColumnIndex, e.RowIndex).InheritedStyle)
         If dgv Is dgvAlarm Then dgvAlarm_CellParsing(dgv, pe) Else dgvRegularSchedule_CellParsing(dgv, pe)
         MonoParsedValue = pe.Value
