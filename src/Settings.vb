@@ -205,6 +205,7 @@ Public Class Settings
         End Property
         Private _ToolbarDock As Integer = 0
 
+        <XmlIgnore()> _
         Public Property SelectionColor() As Color
                 Get
                         Return Me._SelectionColor
@@ -214,6 +215,19 @@ Public Class Settings
                 End Set
         End Property
         Private _SelectionColor As Color = Color.Aquamarine
+        ''' <summary>
+        ''' What XmlSerializer writes in place of SelectionColor, which it cannot write or read
+        ''' itself: the colour's name, or #RRGGBB for an unnamed colour. The same goes for each
+        ''' colour and colour array below.
+        ''' </summary>
+        Public Property SelectionColorHtml() As String
+                Get
+                        Return ColorTranslator.ToHtml(Me._SelectionColor)
+                End Get
+                Set(ByVal Value As String)
+                        Me._SelectionColor = ColorTranslator.FromHtml(Value)
+                End Set
+        End Property
 
         Public Property AppPlace() As Integer
                 Get
@@ -245,6 +259,7 @@ Public Class Settings
         End Property
         Private _AppHide As Boolean = True
 
+        <XmlIgnore()> _
         Public Property HideColor() As Color
                 Get
                         Return Me._HideColor
@@ -254,6 +269,14 @@ Public Class Settings
                 End Set
         End Property
         Private _HideColor As Color = Color.Yellow
+        Public Property HideColorHtml() As String
+                Get
+                        Return ColorTranslator.ToHtml(Me._HideColor)
+                End Get
+                Set(ByVal Value As String)
+                        Me._HideColor = ColorTranslator.FromHtml(Value)
+                End Set
+        End Property
 
         Public Property FormStickOut() As Integer
                 Get
@@ -352,6 +375,7 @@ Public Class Settings
         ''' Assigning a new array replaces the whole set, and the indexed property then works within
         ''' that array's length. A file that stores a shorter array makes higher indexes throw.
         ''' </summary>
+        <XmlIgnore()> _
         Public Property WeekdayColor() As Color()
                 Get
                         Return Me._WeekdayColor
@@ -377,7 +401,16 @@ Public Class Settings
                         Me._WeekdayColor(Index) = Value
                 End Set
         End Property
+        Public Property WeekdayColorHtml() As String()
+                Get
+                        Return Array.ConvertAll(Me._WeekdayColor, AddressOf ColorTranslator.ToHtml)
+                End Get
+                Set(ByVal Value As String())
+                        Me._WeekdayColor = Array.ConvertAll(Value, AddressOf ColorTranslator.FromHtml)
+                End Set
+        End Property
 
+        <XmlIgnore()> _
         Public Property JapaneseLunisolarColor() As Color()
                 Get
                         Return Me._JapaneseLunisolarColor
@@ -399,6 +432,14 @@ Public Class Settings
                 End Get
                 Set(ByVal Value As Color)
                         Me._JapaneseLunisolarColor(Index) = Value
+                End Set
+        End Property
+        Public Property JapaneseLunisolarColorHtml() As String()
+                Get
+                        Return Array.ConvertAll(Me._JapaneseLunisolarColor, AddressOf ColorTranslator.ToHtml)
+                End Get
+                Set(ByVal Value As String())
+                        Me._JapaneseLunisolarColor = Array.ConvertAll(Value, AddressOf ColorTranslator.FromHtml)
                 End Set
         End Property
 
@@ -689,6 +730,7 @@ Public Class Settings
         End Property
         Private _ViewStyle As Integer = 0
 
+        <XmlIgnore()> _
         Public Property StringColor() As Color()
                 Get
                         Return Me._StringColor
@@ -710,6 +752,14 @@ Public Class Settings
                 End Get
                 Set(ByVal Value As Color)
                         Me._StringColor(Index) = Value
+                End Set
+        End Property
+        Public Property StringColorHtml() As String()
+                Get
+                        Return Array.ConvertAll(Me._StringColor, AddressOf ColorTranslator.ToHtml)
+                End Get
+                Set(ByVal Value As String())
+                        Me._StringColor = Array.ConvertAll(Value, AddressOf ColorTranslator.FromHtml)
                 End Set
         End Property
 
@@ -854,6 +904,7 @@ Public Class Settings
                 End Set
         End Property
 
+        <XmlIgnore()> _
         Public Property LimitColor() As Color()
                 Get
                         Return Me._LimitColor
@@ -875,6 +926,14 @@ Public Class Settings
                 End Get
                 Set(ByVal Value As Color)
                         Me._LimitColor(Index) = Value
+                End Set
+        End Property
+        Public Property LimitColorHtml() As String()
+                Get
+                        Return Array.ConvertAll(Me._LimitColor, AddressOf ColorTranslator.ToHtml)
+                End Get
+                Set(ByVal Value As String())
+                        Me._LimitColor = Array.ConvertAll(Value, AddressOf ColorTranslator.FromHtml)
                 End Set
         End Property
 

@@ -15,6 +15,26 @@ Public Class StartTests
     End Sub
 
     <Fact>
+    Public Sub Settings_SavedAsXml_ReadBackWithColours()
+        NewHome()
+        Settings.Instance.SelectionColor = Color.Gold
+        Settings.Instance.HideColor = Color.FromArgb(10, 20, 30)
+        Settings.Instance.StringColor(7) = Color.Navy
+        Settings.Instance.FormOpacity = 40
+        Settings.SaveToXmlFile()
+        Settings.LoadFromXmlFile()
+        With Settings.Instance
+            Assert.Equal(Color.Gold, .SelectionColor)
+            Assert.Equal(Color.FromArgb(10, 20, 30), .HideColor)
+            Assert.Equal({Color.Black, Color.Red, Color.Blue, Color.Green, Color.Yellow, Color.Purple, Color.Pink, Color.Navy}, .StringColor)
+            Assert.Equal({Color.Red, Color.Black, Color.Black, Color.Black, Color.Black, Color.Black, Color.Blue, Color.Red}, .WeekdayColor)
+            Assert.Equal(Color.Red, .JapaneseLunisolarColor(0))
+            Assert.Equal(Color.GreenYellow, .LimitColor(2))
+            Assert.Equal(40, .FormOpacity)
+        End With
+    End Sub
+
+    <Fact>
     Public Sub MainWindow_LoadedBehindLicence_ShowsTodayRow()
         NewHome()
         StartProgram()
