@@ -965,17 +965,16 @@ Public Class Settings
 
     'XMLファイルから読み込みます。
     Public Shared Sub LoadFromXmlFile()
-        Dim fs As FileStream
         Dim obj As Object
         Dim strPath As String = GetSettingPath()
         ' FileMode.Open throws FileNotFoundException when no config file exists yet, for example
         ' on a first start. The caller has to handle that case and keep the defaults.
-        fs = New FileStream(strPath, FileMode.Open, FileAccess.Read)
-        ' XmlSerializer creates the object through the implicit public parameterless constructor.
-        ' If a constructor with parameters is added, an explicit empty one is needed too.
-        Dim xs As New XmlSerializer(GetType(Settings))
-        obj = xs.Deserialize(fs)
-        fs.Close()
+        Using fs As New FileStream(strPath, FileMode.Open, FileAccess.Read)
+            ' XmlSerializer creates the object through the implicit public parameterless constructor.
+            ' If a constructor with parameters is added, an explicit empty one is needed too.
+            Dim xs As New XmlSerializer(GetType(Settings))
+            obj = xs.Deserialize(fs)
+        End Using
         ' Instance changes only after the file was opened and fully deserialized, so if any
         ' earlier step throws, the previous settings stay in use.
         Instance = CType(obj, Settings)
@@ -999,16 +998,15 @@ Public Class Settings
     'バイナリファイルから読み込みます。
     Public Shared Sub LoadFromBinaryFile()
         Dim bf As BinaryFormatter
-        Dim fs As FileStream
         Dim obj As Object
         Dim strPath As String = GetSettingPath()
-        fs = New FileStream(strPath, FileMode.Open, FileAccess.Read)
-        bf = New BinaryFormatter()
-        ' The binder has to be set before Deserialize, or the restriction to the types listed in
-        ' SettingsBinder does not apply to this read.
-        bf.Binder = New SettingsBinder()
-        obj = bf.Deserialize(fs)
-        fs.Close()
+        Using fs As New FileStream(strPath, FileMode.Open, FileAccess.Read)
+            bf = New BinaryFormatter()
+            ' The binder has to be set before Deserialize, or the restriction to the types listed in
+            ' SettingsBinder does not apply to this read.
+            bf.Binder = New SettingsBinder()
+            obj = bf.Deserialize(fs)
+        End Using
         Instance = CType(obj, Settings)
     End Sub
 
