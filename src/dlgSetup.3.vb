@@ -194,11 +194,13 @@ Partial Public Class dlgSetup
         End If
 
         '文字を描く
-        e.Graphics.DrawString( _
-          cbWeekday.Items.Item(e.Index), _
-          e.Font, _
-          New SolidBrush(MyColor), _
-          rctf)
+        Using br As New SolidBrush(MyColor)
+            e.Graphics.DrawString( _
+              cbWeekday.Items.Item(e.Index), _
+              e.Font, _
+              br, _
+              rctf)
+        End Using
 
         'フォーカスのある項目であれば、フォーカス枠を描く
         e.DrawFocusRectangle()
@@ -226,18 +228,22 @@ Partial Public Class dlgSetup
         ' The swatch is 30 px wide and inset 3 px. A 17 px item gives it a height of 10.
         rctJikan.Height = e.Bounds.Height - 7
 
-        e.Graphics.FillRectangle( _
-          New SolidBrush(Color.FromName(strColorName)), _
-          rctJikan.X, _
-          rctJikan.Y, _
-          rctJikan.Width, _
-          rctJikan.Height)
-        e.Graphics.DrawRectangle( _
-          New Pen(e.ForeColor), _
-          rctJikan.X, _
-          rctJikan.Y, _
-          rctJikan.Width, _
-          rctJikan.Height)
+        Using br As New SolidBrush(Color.FromName(strColorName))
+            e.Graphics.FillRectangle( _
+              br, _
+              rctJikan.X, _
+              rctJikan.Y, _
+              rctJikan.Width, _
+              rctJikan.Height)
+        End Using
+        Using pn As New Pen(e.ForeColor)
+            e.Graphics.DrawRectangle( _
+              pn, _
+              rctJikan.X, _
+              rctJikan.Y, _
+              rctJikan.Width, _
+              rctJikan.Height)
+        End Using
 
         '◇色の名前を描く
         'フォームに合わせて位置を微調整する
@@ -249,11 +255,13 @@ Partial Public Class dlgSetup
         rctName.Height = e.Bounds.Height
 
         '文字を描く
-        e.Graphics.DrawString( _
-          strColorName, _
-          e.Font, _
-          New SolidBrush(e.ForeColor), _
-          rctName)
+        Using br As New SolidBrush(e.ForeColor)
+            e.Graphics.DrawString( _
+              strColorName, _
+              e.Font, _
+              br, _
+              rctName)
+        End Using
 
         'フォーカスのある項目であれば、フォーカス枠を描く
         e.DrawFocusRectangle()
@@ -470,7 +478,9 @@ Partial Public Class dlgSetup
         ' The swatch is shrunk by 5 px on every side. For example, a 60x22 cell gives a 50x12
         ' fill.
         r.Inflate(-5, -5) ' 実際に色を塗る部分をわずかに小さくする
-        e.Graphics.FillRectangle(New SolidBrush(Color.FromName(e.FormattedValue.ToString)), r) ' 塗る色を指定
+        Using br As New SolidBrush(Color.FromName(e.FormattedValue.ToString))
+            e.Graphics.FillRectangle(br, r) ' 塗る色を指定
+        End Using
 
         ' Handled stops default painting. Since ContentForeground was left out, the colour name
         ' text is never drawn.

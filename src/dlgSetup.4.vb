@@ -398,7 +398,9 @@ Partial Public Class dlgSetup
         If e.ForeColor = SystemColors.HighlightText Then textColor = e.ForeColor
 
         '文字列を描く
-        e.Graphics.DrawString(CStr(cbJapaneseLunisolar.Items(e.Index)), e.Font, New SolidBrush(textColor), sf)
+        Using br As New SolidBrush(textColor)
+            e.Graphics.DrawString(CStr(cbJapaneseLunisolar.Items(e.Index)), e.Font, br, sf)
+        End Using
 
         'フォーカスのある項目か調べ、フォーカスがあればフォーカス枠を描画する
         e.DrawFocusRectangle()
