@@ -198,15 +198,21 @@ Partial Public Class dlgSetup
         ColorBox.Y = e.Bounds.Y + 3
         ColorBox.Width = 30
         ColorBox.Height = e.Bounds.Height - 7
-        e.Graphics.FillRectangle(New SolidBrush(Color.FromName(Str)), ColorBox.X, ColorBox.Y, ColorBox.Width, ColorBox.Height)
-        e.Graphics.DrawRectangle(New Pen(e.ForeColor), ColorBox.X, ColorBox.Y, ColorBox.Width, ColorBox.Height)
+        Using br As New SolidBrush(Color.FromName(Str))
+            e.Graphics.FillRectangle(br, ColorBox.X, ColorBox.Y, ColorBox.Width, ColorBox.Height)
+        End Using
+        Using pn As New Pen(e.ForeColor)
+            e.Graphics.DrawRectangle(pn, ColorBox.X, ColorBox.Y, ColorBox.Width, ColorBox.Height)
+        End Using
 
         StringBox.X = ColorBox.Right + 5
         StringBox.Y = e.Bounds.Y + 1
         StringBox.Width = e.Bounds.Width - ColorBox.Width
         StringBox.Height = e.Bounds.Height
 
-        e.Graphics.DrawString(Str, e.Font, New SolidBrush(e.ForeColor), StringBox)
+        Using br As New SolidBrush(e.ForeColor)
+            e.Graphics.DrawString(Str, e.Font, br, StringBox)
+        End Using
 
         e.DrawFocusRectangle()
     End Sub
