@@ -218,8 +218,14 @@ Partial Public Class dlgMain
                         srcLogLine(0) = strPrevDate
                     End If
 
-                    intCnt = Me.SetDateSchedule(srcLogLine, strDate, "", intCnt)
+                    intCnt = Me.SetDateSchedule(srcLogLine, strDate, strPrevDate, intCnt)
                     strPrevDate = srcLogLine(0)
+
+                    ' As in the loop below, strDate follows the row written, so a second line of
+                    ' the same day gets its own row after it.
+                    If intCnt < Me.dgvDateSchedule.Rows.Count Then
+                        strDate = Me.dgvDateSchedule.Rows(intCnt).Tag.ToString & Convert.ToString(Me.dgvDateSchedule.Rows(intCnt).Cells("DateColumn").Value).Split("(")(0)
+                    End If
                     ' Replace removes every copy of identical text, then closes the blank line it
                     ' leaves.
                     strLog = strLog.Replace(srcNotes(i).Trim, "").Replace(vbCrLf & vbCrLf, vbCrLf)
