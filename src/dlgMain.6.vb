@@ -299,10 +299,10 @@ Partial Public Class dlgMain
                 ' Walk back to the first row of this day.
                 While Not RowIndex = 0 AndAlso dtDate = dgvDateSchedule.Rows(RowIndex - 1).Cells("DateColumn").Value : RowIndex -= 1 : End While
                 ' Any empty schedule cell among the day's rows means a blank row is still there.
-                Do While Not RowIndex = dgvDateSchedule.Rows.Count - 1
+                Do While RowIndex < dgvDateSchedule.Rows.Count
                     If Convert.ToString(dgvDateSchedule.Rows(RowIndex).Cells("ScheduleColumn").Value) = "" Then ThereIsNoContents = False
                     RowIndex += 1
-                    If dtDate <> dgvDateSchedule.Rows(RowIndex).Cells("DateColumn").Value Then Exit Do
+                    If RowIndex = dgvDateSchedule.Rows.Count OrElse dtDate <> dgvDateSchedule.Rows(RowIndex).Cells("DateColumn").Value Then Exit Do
                 Loop
                 If ThereIsNoContents Then
                     ' The new row goes after the current row, so it is recorded at Index + 1.
