@@ -347,7 +347,7 @@ Partial Public Class dlgMain
     '時間スケジュールの幅調整イベント
     Private Sub dgvTimeSchedule_ColumnWidthChanged(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewColumnEventArgs) Handles dgvTimeSchedule.ColumnWidthChanged
         If Not InitializedFlag Then Exit Sub
-        If dgvTimeSchedule.Columns("TimeColumn").FillWeight = 0 Then Exit Sub
+        If dgvTimeSchedule.Columns("TimeColumn").Width = 0 Then Exit Sub '列を非表示にするとWidth=0でイベントが発生する
         Settings.Instance.TimeColumnWidth = dgvTimeSchedule.Columns("TimeColumn").Width
         Settings.SaveToBinaryFile()
     End Sub
@@ -402,11 +402,13 @@ Partial Public Class dlgMain
     '予定帳の幅調整イベント
     Private Sub dgvMemo_ColumnWidthChanged(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewColumnEventArgs) Handles dgvMemo.ColumnWidthChanged
         If Not InitializedFlag Then Exit Sub
-        ' A nonzero MemoColumn1 fill weight is saved in preference to the deadline column width.
+        ' MemoColumn1's fill weight is saved, and the deadline column width too unless the hidden
+        ' column reports width zero.
         If dgvMemo.Columns("MemoColumn1").FillWeight <> 0 Then
             Settings.Instance.MemoFillWeight = CInt(dgvMemo.Columns("MemoColumn1").FillWeight)
             Settings.SaveToBinaryFile()
-        ElseIf dgvMemo.Columns("LimitColumn").Width <> 0 Then
+        End If
+        If dgvMemo.Columns("LimitColumn").Width <> 0 Then
             Settings.Instance.LimitColumnWidth = dgvMemo.Columns("LimitColumn").Width
             Settings.SaveToBinaryFile()
         End If
