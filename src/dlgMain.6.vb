@@ -136,7 +136,10 @@ Partial Public Class dlgMain
 
         Dim TodolistDialog As New dlgTodo(TargetDate, CStr(dgvMemo.Rows(dgvMemo.CurrentCell.RowIndex).Cells("MemoColumn1").Value), NewIconFile)
         'キャンセルならば中断
-        If TodolistDialog.ShowDialog = Windows.Forms.DialogResult.Cancel Then Exit Sub
+        If TodolistDialog.ShowDialog = Windows.Forms.DialogResult.Cancel Then
+            TodolistDialog.Dispose()
+            Exit Sub
+        End If
 
         '目標編集---------------------------------------------------------------------------------------------------
         If Settings.Instance.TodoMode And TodolistDialog.chkLimit.Checked = False Then
@@ -198,10 +201,11 @@ Partial Public Class dlgMain
 #Region "MENU PROGRAM EVENT"
     Private Sub cmsPreview_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmsPreview.Click
         ' DialogFlag covers the whole preview. Without a printer, the dialog is not shown and the
-        ' flag is cleared straight away.
+        ' flag is cleared straight away. The dialog is disposed either way.
         DialogFlag = True
         Dim PreviewDialog As New dlgPreview(dgvDateSchedule)
         If CheckPrinter() Then PreviewDialog.ShowDialog()
+        PreviewDialog.Dispose()
         DialogFlag = False
     End Sub
     Private Sub cmsLog_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmsLog.Click
