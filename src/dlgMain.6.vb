@@ -136,7 +136,10 @@ Partial Public Class dlgMain
 
         Dim TodolistDialog As New dlgTodo(TargetDate, CStr(dgvMemo.Rows(dgvMemo.CurrentCell.RowIndex).Cells("MemoColumn1").Value), NewIconFile)
         'キャンセルならば中断
-        If TodolistDialog.ShowDialog = Windows.Forms.DialogResult.Cancel Then Exit Sub
+        If TodolistDialog.ShowDialog = Windows.Forms.DialogResult.Cancel Then
+            TodolistDialog.Dispose()
+            Exit Sub
+        End If
 
         '目標編集---------------------------------------------------------------------------------------------------
         If Settings.Instance.TodoMode And TodolistDialog.chkLimit.Checked = False Then
@@ -198,10 +201,11 @@ Partial Public Class dlgMain
 #Region "MENU PROGRAM EVENT"
     Private Sub cmsPreview_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmsPreview.Click
         ' DialogFlag covers the whole preview. Without a printer, the dialog is not shown and the
-        ' flag is cleared straight away.
+        ' flag is cleared straight away. The dialog is disposed either way.
         DialogFlag = True
         Dim PreviewDialog As New dlgPreview(dgvDateSchedule)
         If CheckPrinter() Then PreviewDialog.ShowDialog()
+        PreviewDialog.Dispose()
         DialogFlag = False
     End Sub
     Private Sub cmsLog_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmsLog.Click
@@ -299,10 +303,10 @@ Partial Public Class dlgMain
                 ' Walk back to the first row of this day.
                 While Not RowIndex = 0 AndAlso dtDate = dgvDateSchedule.Rows(RowIndex - 1).Cells("DateColumn").Value : RowIndex -= 1 : End While
                 ' Any empty schedule cell among the day's rows means a blank row is still there.
-                Do While Not RowIndex = dgvDateSchedule.Rows.Count - 1
+                Do While RowIndex < dgvDateSchedule.Rows.Count
                     If Convert.ToString(dgvDateSchedule.Rows(RowIndex).Cells("ScheduleColumn").Value) = "" Then ThereIsNoContents = False
                     RowIndex += 1
-                    If dtDate <> dgvDateSchedule.Rows(RowIndex).Cells("DateColumn").Value Then Exit Do
+                    If RowIndex = dgvDateSchedule.Rows.Count OrElse dtDate <> dgvDateSchedule.Rows(RowIndex).Cells("DateColumn").Value Then Exit Do
                 Loop
                 If ThereIsNoContents Then
                     ' The new row goes after the current row, so it is recorded at Index + 1.
@@ -347,7 +351,7 @@ Partial Public Class dlgMain
     '時間スケジュールの幅調整イベント
     Private Sub dgvTimeSchedule_ColumnWidthChanged(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewColumnEventArgs) Handles dgvTimeSchedule.ColumnWidthChanged
         If Not InitializedFlag Then Exit Sub
-        If dgvTimeSchedule.Columns("TimeColumn").FillWeight = 0 Then Exit Sub
+        If dgvTimeSchedule.Columns("TimeColumn").Width = 0 Then Exit Sub '列を非表示にするとWidth=0でイベントが発生する
         Settings.Instance.TimeColumnWidth = dgvTimeSchedule.Columns("TimeColumn").Width
         Settings.SaveToBinaryFile()
     End Sub
@@ -402,11 +406,13 @@ Partial Public Class dlgMain
     '予定帳の幅調整イベント
     Private Sub dgvMemo_ColumnWidthChanged(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewColumnEventArgs) Handles dgvMemo.ColumnWidthChanged
         If Not InitializedFlag Then Exit Sub
-        ' A nonzero MemoColumn1 fill weight is saved in preference to the deadline column width.
+        ' MemoColumn1's fill weight is saved, and the deadline column width too unless the hidden
+        ' column reports width zero.
         If dgvMemo.Columns("MemoColumn1").FillWeight <> 0 Then
             Settings.Instance.MemoFillWeight = CInt(dgvMemo.Columns("MemoColumn1").FillWeight)
             Settings.SaveToBinaryFile()
-        ElseIf dgvMemo.Columns("LimitColumn").Width <> 0 Then
+        End If
+        If dgvMemo.Columns("LimitColumn").Width <> 0 Then
             Settings.Instance.LimitColumnWidth = dgvMemo.Columns("LimitColumn").Width
             Settings.SaveToBinaryFile()
         End If

@@ -121,6 +121,11 @@ Partial Public Class dlgMain
         Me.AllowDrop = Me.dgvMemo.AllowDrop
 
     End Sub
+
+    ' Schedule.dat lines dated after the last row. ReadDateSchedule keeps them here and
+    ' WriteDateSchedule writes them back after the rows.
+    Private strAfterLastRow As String = ""
+
     Private Sub ReadDateSchedule()
         Me.lblInfo.Visible = True
         Me.pbInfo.Visible = True
@@ -218,8 +223,14 @@ Partial Public Class dlgMain
                         srcLogLine(0) = strPrevDate
                     End If
 
-                    intCnt = Me.SetDateSchedule(srcLogLine, strDate, "", intCnt)
+                    intCnt = Me.SetDateSchedule(srcLogLine, strDate, strPrevDate, intCnt)
                     strPrevDate = srcLogLine(0)
+
+                    ' As in the loop below, strDate follows the row written, so a second line of
+                    ' the same day gets its own row after it.
+                    If intCnt < Me.dgvDateSchedule.Rows.Count Then
+                        strDate = Me.dgvDateSchedule.Rows(intCnt).Tag.ToString & Convert.ToString(Me.dgvDateSchedule.Rows(intCnt).Cells("DateColumn").Value).Split("(")(0)
+                    End If
                     ' Replace removes every copy of identical text, then closes the blank line it
                     ' leaves.
                     strLog = strLog.Replace(srcNotes(i).Trim, "").Replace(vbCrLf & vbCrLf, vbCrLf)
@@ -245,6 +256,7 @@ Partial Public Class dlgMain
         Loop
 
         strPrevDate = ""
+        strAfterLastRow = ""
 
         ' Carries on from where the first loop stopped. The row index only moves forward, so lines
         ' must be in ascending date order.
@@ -258,9 +270,11 @@ Partial Public Class dlgMain
             intCnt = Me.SetDateSchedule(srcLine, strDate, strPrevDate, intCnt)
             strPrevDate = srcLine(0)
 
-            ' Past the last row, strDate is left unchanged.
+            ' Past the last row, strDate is left unchanged and the line is kept for WriteDateSchedule.
             If intCnt < Me.dgvDateSchedule.Rows.Count Then
                 strDate = Me.dgvDateSchedule.Rows(intCnt).Tag.ToString & Convert.ToString(Me.dgvDateSchedule.Rows(intCnt).Cells("DateColumn").Value).Split("(")(0)
+            Else
+                strAfterLastRow = strAfterLastRow & String.Join(vbTab, srcLine) & vbCrLf
             End If
 
             Me.pbInfo.Value += 1
@@ -331,7 +345,7 @@ Partial Public Class dlgMain
     ''' <summary>
     ''' Writes each row as date, text and color on one line. Rows sharing a date with a neighbour
     ''' are written even when empty, so the extra rows return on reload. A lone empty row is left
-    ''' out.
+    ''' out. The lines read past the last row follow the rows.
     ''' </summary>
     Private Sub WriteDateSchedule()
         Dim strLog As String = ""
@@ -362,7 +376,7 @@ Partial Public Class dlgMain
             End If
         Next
 
-        System.IO.File.WriteAllText(Path.Combine(strPath, "Schedule.dat"), strLog)
+        System.IO.File.WriteAllText(Path.Combine(strPath, "Schedule.dat"), strLog & strAfterLastRow)
 
     End Sub
 
@@ -370,6 +384,7 @@ Partial Public Class dlgMain
 
         For i As Integer = 0 To Me.dgvTimeSchedule.Rows.Count - 1
             Me.dgvTimeSchedule.Rows(i).Cells("ScheduleColumn").Value = ""
+            Me.dgvTimeSchedule.Rows(i).Tag = ""
         Next
 
         ' With no file for this day, the grid stays cleared.
@@ -395,6 +410,10 @@ Partial Public Class dlgMain
                 If Settings.Instance.ViewTimeIndex = 1 Then
                     Me.dgvTimeSchedule.Rows(i + 1).Cells("ScheduleColumn").Value = srcLine(2)
                     Me.dgvTimeSchedule.Rows(i + 1).Cells("ScheduleColumn").Style.ForeColor = GetColor(srcLine(3))
+                ElseIf srcLine(2) <> "" Then
+                    ' Hourly rows keep the second half hour in the row's Tag, so that
+                    ' WriteTimeSchedule writes it back.
+                    Me.dgvTimeSchedule.Rows(i).Tag = vbTab & srcLine(2) & vbTab & srcLine(3)
                 End If
             End If
 
@@ -415,8 +434,9 @@ Partial Public Class dlgMain
                     strLog = strLog & Convert.ToString(Me.dgvTimeSchedule.Rows(i).Cells("ScheduleColumn").Value) & vbTab & strColor & vbTab & Convert.ToString(Me.dgvTimeSchedule.Rows(i + 1).Cells("ScheduleColumn").Value) & vbTab & strColor2
                 End If
             Else
-                If Convert.ToString(Me.dgvTimeSchedule.Rows(i).Cells("ScheduleColumn").Value) <> "" Then
-                    strLog = strLog & Convert.ToString(Me.dgvTimeSchedule.Rows(i).Cells("ScheduleColumn").Value) & vbTab & strColor
+                ' The Tag adds a second half hour read from the file (see ReadTimeSchedule).
+                If Convert.ToString(Me.dgvTimeSchedule.Rows(i).Cells("ScheduleColumn").Value) & Convert.ToString(Me.dgvTimeSchedule.Rows(i).Tag) <> "" Then
+                    strLog = strLog & Convert.ToString(Me.dgvTimeSchedule.Rows(i).Cells("ScheduleColumn").Value) & vbTab & strColor & Convert.ToString(Me.dgvTimeSchedule.Rows(i).Tag)
                 End If
             End If
 
