@@ -115,7 +115,8 @@ Public Class dlgLog
 
     Private Sub cmsCopy_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmsCopy.Click
         ' セルの内容を文字列にしてクリップボードに設定する
-        If Convert.ToString(dgvDateSchedule.CurrentCell.Value) = "" Then Exit Sub
+        ' With no log lines the date grid has no rows and no current cell; the time grid still has the menu.
+        If dgvDateSchedule.CurrentCell Is Nothing OrElse Convert.ToString(dgvDateSchedule.CurrentCell.Value) = "" Then Exit Sub
         ' Index 3 is CheckColumn, by the order the constructor adds the columns.
         If dgvDateSchedule.CurrentCell.ColumnIndex = 3 Then Exit Sub
 

@@ -219,6 +219,10 @@ Public Class PrintLogTests
         Assert.Equal("打合せ", time)
         Assert.Equal("日記の本文", diary)
         Assert.Equal("最後の予定", copied)
+        ' An empty log has no rows: copy from the menu (on the time grid) copies nothing.
+        File.WriteAllText(DataFile("Log.dat"), "")
+        Open(Of dlgLog)(main.tsbtnLog, Sub(dlg) dlg.cmsCopy.PerformClick())
+        Assert.Equal("最後の予定", Clipboard.GetText())
         main.Dispose()
     End Sub
 
