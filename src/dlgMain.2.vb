@@ -24,10 +24,10 @@ Partial Public Class dlgMain
 
         MyBase.WndProc(m)
 
-        ' The raw hit-test code is saved before the remapping below turns it into the client area.
-        If m.Msg = &H84 Then
-            Me.intMsg = m.Result.ToInt32()
-        End If
+        ' Only hit-test replies are remapped; every other message keeps its reply. The raw hit-test
+        ' code is saved before the remapping below turns it into the client area.
+        If m.Msg <> &H84 Then Return
+        Me.intMsg = m.Result.ToInt32()
 
         Dim result As System.IntPtr = m.Result
         Select Case result.ToInt32()
