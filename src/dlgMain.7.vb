@@ -168,12 +168,10 @@ Partial Public Class dlgMain
       ' アラーム
       If Settings.Instance.AlarmFileFlag = True Then
          ' 音声(mp3/wav/wma/asf/aif/aac/au/flac/mid/rmi/m3u... でいけそうだがwavのみでテスト中)
+         ' If the MCI open fails, no sound is played, but the message below is still shown.
          If mciSendString("open """ + Settings.Instance.AlarmFilePath + """ alias MediaFile", Nothing, 0, IntPtr.Zero) = 0 Then
             ' 再生(バックグラウンド再生のオプションはない模様)
             mciSendString("play MediaFile", Nothing, 0, IntPtr.Zero)
-         Else
-            ' If the MCI open fails, no sound is played and no message is shown.
-            Exit Sub
          End If
       Else
          ' 音声(Resourcesに追加するだけでいけた)

@@ -42,7 +42,7 @@ Public Class AlarmBackupTests
     End Sub
 
     <Fact>
-    Public Sub Alarm_File_PlaysThroughMci_MissingFileShowsNothing()
+    Public Sub Alarm_File_PlaysThroughMci_MissingFileStillShowsMessage()
         NewHome()
         StartProgram()
         Dim wav As String = DataFile("a.wav")
@@ -54,7 +54,7 @@ Public Class AlarmBackupTests
         Assert.Equal({"アラーム:ファイル"}, RingAlarm({line}, dlg))
         dlg.Dispose()
         Settings.Instance.AlarmFilePath = wav & ".none"
-        Assert.Empty(RingAlarm({line}, dlg))
+        Assert.Equal({"アラーム:ファイル"}, RingAlarm({line}, dlg))
         dlg.Dispose()
     End Sub
 
