@@ -472,7 +472,10 @@ Partial Public Class dlgMain
          Me.Left = -1
       End If
 
+      ' The strip's region set by SetFormHidePosition is freed once the form no longer uses it.
+      Dim OldRegion As Region = Me.Region
       Me.Region = Nothing
+      If OldRegion IsNot Nothing Then OldRegion.Dispose()
 
       ' 終了日が過ぎたToDoの内容を消去
       If Settings.Instance.TodoMode = True Then
@@ -567,7 +570,11 @@ Partial Public Class dlgMain
          RegularArea.AddRectangle(New Rectangle(0, 0, FormStickOut, FormStickOut))
       End If
 
+      ' The form keeps no reference to the path or to the region it replaces, so both are freed.
+      Dim OldRegion As Region = Me.Region
       Me.Region = New Region(RegularArea)
+      RegularArea.Dispose()
+      If OldRegion IsNot Nothing Then OldRegion.Dispose()
 
       Return True
 
