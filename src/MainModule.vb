@@ -145,8 +145,12 @@ Module MainModule
 		Dim zip As ZipFile
 
 		zip = New ZipFile(strZipFile)
-		zip.ExtractAll(strFilePath)
-		zip.Close()
+		' A damaged archive throws while extracting; the file is closed all the same.
+		Try
+			zip.ExtractAll(strFilePath)
+		Finally
+			zip.Close()
+		End Try
 	End Sub
 	Public Function CheckDateSchedule(strDate As String, strName As String, strSchedule As String()) As Boolean
 		Dim scheduleDate As String
