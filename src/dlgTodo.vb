@@ -77,7 +77,10 @@ Public Class dlgTodo
         fbDialog.Description = "フォルダを選択してください。"
         'フォルダ作成ボタンを表示する
         fbDialog.ShowNewFolderButton = True
-        If (fbDialog.ShowDialog() = Windows.Forms.DialogResult.Cancel) Then Exit Sub
+        If (fbDialog.ShowDialog() = Windows.Forms.DialogResult.Cancel) Then
+            fbDialog.Dispose()
+            Exit Sub
+        End If
         Dim path As String = fbDialog.SelectedPath
         ' Folder paths always end in a backslash, e.g. C:\Work becomes C:\Work\ while a root like
         ' C:\ stays as it is.
@@ -101,6 +104,7 @@ Public Class dlgTodo
         fileDialog.CheckFileExists = True
         fileDialog.CheckPathExists = True
         If (fileDialog.ShowDialog() = Windows.Forms.DialogResult.Cancel) Then
+            fileDialog.Dispose()
             Exit Sub
         End If
         For Each target In fileDialog.FileNames
