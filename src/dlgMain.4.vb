@@ -315,8 +315,9 @@ Partial Public Class dlgMain
         Dim pos As Drawing.Point
         Dim margine As Integer
 
-        ' Each hover creates a ToolTip owned by components, so it is disposed with the form.
-        tt = New ToolTip(components)
+        ' The first hover creates the ToolTip, owned by components so it is disposed with the form;
+        ' later hovers reuse it.
+        If tt Is Nothing Then tt = New ToolTip(components)
 
         tsbtn = CType(sender, ToolStripButton)
         pos = tsInfo2.PointToClient(MousePosition)
@@ -333,7 +334,7 @@ Partial Public Class dlgMain
 
     Private Sub tsbtn_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsbtnCut.MouseLeave, tsbtnCopy.MouseLeave, tsbtnPaste.MouseLeave, tsbtnClear.MouseLeave, tsbtnUndo.MouseLeave, tsbtnRedo.MouseLeave, tsbtnHelp.MouseLeave, tsbtnDayCount.MouseLeave, tsbtnPreview.MouseLeave, tsbtnLog.MouseLeave
 
-        If tt Is Nothing = False Then tt.Hide(Me)
+        If tt Is Nothing = False Then tt.Hide(tsInfo2)
 
     End Sub
 
