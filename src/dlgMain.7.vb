@@ -168,12 +168,10 @@ Partial Public Class dlgMain
       ' アラーム
       If Settings.Instance.AlarmFileFlag = True Then
          ' 音声(mp3/wav/wma/asf/aif/aac/au/flac/mid/rmi/m3u... でいけそうだがwavのみでテスト中)
+         ' If the MCI open fails, no sound is played, but the message below is still shown.
          If mciSendString("open """ + Settings.Instance.AlarmFilePath + """ alias MediaFile", Nothing, 0, IntPtr.Zero) = 0 Then
             ' 再生(バックグラウンド再生のオプションはない模様)
             mciSendString("play MediaFile", Nothing, 0, IntPtr.Zero)
-         Else
-            ' If the MCI open fails, no sound is played and no message is shown.
-            Exit Sub
          End If
       Else
          ' 音声(Resourcesに追加するだけでいけた)
@@ -474,7 +472,10 @@ Partial Public Class dlgMain
          Me.Left = -1
       End If
 
+      ' The strip's region set by SetFormHidePosition is freed once the form no longer uses it.
+      Dim OldRegion As Region = Me.Region
       Me.Region = Nothing
+      If OldRegion IsNot Nothing Then OldRegion.Dispose()
 
       ' 終了日が過ぎたToDoの内容を消去
       If Settings.Instance.TodoMode = True Then
@@ -569,7 +570,11 @@ Partial Public Class dlgMain
          RegularArea.AddRectangle(New Rectangle(0, 0, FormStickOut, FormStickOut))
       End If
 
+      ' The form keeps no reference to the path or to the region it replaces, so both are freed.
+      Dim OldRegion As Region = Me.Region
       Me.Region = New Region(RegularArea)
+      RegularArea.Dispose()
+      If OldRegion IsNot Nothing Then OldRegion.Dispose()
 
       Return True
 
