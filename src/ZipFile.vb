@@ -17,7 +17,14 @@ Public Class ZipFile
 
     ''' <summary>既存の書庫を開きます。</summary>
     Public Sub New(ByVal fileName As String)
-        archive = New ZipArchive(New FileStream(fileName, FileMode.Open, FileAccess.Read), ZipArchiveMode.Read)
+        Dim fs As New FileStream(fileName, FileMode.Open, FileAccess.Read)
+        ' A file that is not an archive throws here; the file is closed before the error goes on.
+        Try
+            archive = New ZipArchive(fs, ZipArchiveMode.Read)
+        Catch
+            fs.Dispose()
+            Throw
+        End Try
     End Sub
 
     ''' <summary>ファイルをそのファイル名で追加します。</summary>
