@@ -341,11 +341,11 @@ Public Class dlgPreview
 
                 Do Until CStr(dgvRow.Cells("DateColumn").Value).Contains(dteTo.ToString("MM月dd日"))
 
+                    yo += 1
+
                     If dgv.Rows.Count = dgvRow.Index + 1 Then
                         Exit Do
                     End If
-
-                    yo += 1
 
                     dgvRow = dgv.Rows(dgvRow.Index + 1)
 
@@ -410,10 +410,11 @@ Public Class dlgPreview
                     Exit For
                 End If
 
-                ' Draws rows until the next month's first day or the grid's last row.
+                ' Draws rows until the next month's first day or through the grid's last row. The last row
+                ' starts a month only when it is in that month, so a month past the grid draws none.
                 Do Until CStr(dgvRow.Cells("DateColumn").Value).Contains(wkDate2.AddMonths(1).ToString("MM月dd日"))
 
-                    If dgv.Rows.Count = dgvRow.Index + 1 Then
+                    If dgv.Rows.Count = dgvRow.Index + 1 And dtlY = 1 And Not (dgvRow.Tag & CStr(dgvRow.Cells("DateColumn").Value)).Contains(wkDate2.ToString("yyyy年MM月")) Then
                         Exit Do
                     End If
 
@@ -446,6 +447,9 @@ Public Class dlgPreview
                     e.Graphics.DrawString(CStr(dgvc.Value), wkFont, New SolidBrush(drawColor), X + (dtlX + dgv.Columns("DateColumn").Width) * ScaleOld + 3, Y + dtlY * RWidth + RWidth / 2, sf)
 
                     ' Next
+                    If dgv.Rows.Count = dgvRow.Index + 1 Then
+                        Exit Do
+                    End If
                     dgvRow = dgv.Rows(dgvRow.Index + 1)
                     dtlY += 1
 

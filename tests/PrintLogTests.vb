@@ -75,6 +75,9 @@ Public Class PrintLogTests
         cell.Value = "会議"
         Dim maxPage As Decimal
         Dim shown As List(Of String) = Nothing, cleared As List(Of String) = Nothing, page2 As List(Of String) = Nothing
+        ' The calendar's last row, a year ahead less a day, is drawn in its month too.
+        Dim lastDay As Date = Today.AddYears(1).AddDays(-1), lastShown As List(Of String) = Nothing, lastCleared As List(Of String) = Nothing
+        Dim lastCell As DataGridViewCell = main.dgvDateSchedule.Rows(main.dgvDateSchedule.Rows.Count - 1).Cells("ScheduleColumn")
         Dim seen As List(Of String) = Open(Of dlgPreview)(main.tsbtnPreview, Sub(dlg)
                               maxPage = dlg.udPage.Maximum
                               shown = Sheets(Sub(c) pdDocument.Print())
@@ -83,12 +86,20 @@ Public Class PrintLogTests
                               dlg.udPage.Value = 1
                               cell.Value = ""
                               cleared = Sheets(Sub(c) pdDocument.Print())
+                              dlg.udTerm3.Value = lastDay.Year
+                              dlg.udTerm4.Value = lastDay.Month
+                              dlg.udPage.Value = dlg.udPage.Maximum
+                              lastCell.Value = "最終日"
+                              lastShown = Sheets(Sub(c) pdDocument.Print())
+                              lastCell.Value = ""
+                              lastCleared = Sheets(Sub(c) pdDocument.Print())
                           End Sub)
         Assert.Single(seen)
         Assert.Equal(3D, maxPage)
         Assert.Single(shown)
         Assert.NotEqual(shown(0), cleared(0))
         Assert.NotEqual(shown(0), page2(0))
+        Assert.NotEqual(lastShown(0), lastCleared(0))
         main.Dispose()
     End Sub
 
