@@ -28,7 +28,8 @@ Public Class LimitComparer
             prevString = Convert.ToString(right.Cells("MemoColumn1").Value)
 
             If nextString = "" Then
-                result = 1
+                ' Two rows with no memo text are equal, as a row is to itself.
+                result = If(prevString = "", 0, 1)
             ElseIf prevString = "" Then
                 result = -1
             Else

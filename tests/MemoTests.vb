@@ -260,6 +260,7 @@ Public Class MemoTests
         Assert.True(asc.Compare(rows(0), rows(1)) < 0)
         Assert.True(asc.Compare(rows(1), rows(4)) < 0)
         Assert.True(asc.Compare(rows(4), rows(0)) > 0)
+        Assert.Equal(0, asc.Compare(rows(4), rows(4)))
         Assert.True(New LimitComparer(SortOrder.Descending).Compare(rows(3), rows(2)) > 0)
         dlg.Dispose()
     End Sub
