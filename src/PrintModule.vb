@@ -152,8 +152,10 @@ Module PrintModule
             End If
 
             ' Every shrunk font uses FontType in regular style, whatever strFont's family and
-            ' style were.
-            strFont2 = New Font(FontType, strFont2.Size - 0.1)
+            ' style were. Each font shrunk here is disposed when the next replaces it.
+            Dim wkFont As Font = New Font(FontType, strFont2.Size - 0.1)
+            If strFont2 IsNot strFont Then strFont2.Dispose()
+            strFont2 = wkFont
         Loop
 
         GetFont = strFont2

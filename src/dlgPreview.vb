@@ -386,10 +386,12 @@ Public Class dlgPreview
             Next
 
             ' 見出し
-            e.Graphics.DrawString("DESKTOP SCHEDULER - " + udTerm1.Value.ToString + "年" + udTerm2.Value.ToString + "月 ～ " + udTerm3.Value.ToString + "年" + udTerm4.Value.ToString + "月", New Font("Arial", 10 * ScaleOld * 1.2F), Brushes.Black, X, Y)
+            Using titleFont As New Font("Arial", 10 * ScaleOld * 1.2F)
+                e.Graphics.DrawString("DESKTOP SCHEDULER - " + udTerm1.Value.ToString + "年" + udTerm2.Value.ToString + "月 ～ " + udTerm3.Value.ToString + "年" + udTerm4.Value.ToString + "月", titleFont, Brushes.Black, X, Y)
 
-            sf.Alignment = StringAlignment.Far
-            e.Graphics.DrawString(CurrentPage.ToString + " / " + udPage.Maximum.ToString + " ページ", New Font("Arial", 10 * ScaleOld * 1.2F), Brushes.Black, XR, Y, sf)
+                sf.Alignment = StringAlignment.Far
+                e.Graphics.DrawString(CurrentPage.ToString + " / " + udPage.Maximum.ToString + " ページ", titleFont, Brushes.Black, XR, Y, sf)
+            End Using
 
             sf.LineAlignment = StringAlignment.Center
 
@@ -430,7 +432,11 @@ Public Class dlgPreview
 
                     Dim wkFont As Font = GetFont(e, CStr(dgvc.Value), baseFont, (CInt(dgv.Columns("DateColumn").Width) * ScaleOld))
                     sf.Alignment = StringAlignment.Center
-                    e.Graphics.DrawString(CStr(dgvc.Value), wkFont, New SolidBrush(drawColor), X + dtlX * ScaleOld + dgv.Columns("DateColumn").Width * ScaleOld / 2 + 3, Y + dtlY * RWidth + RWidth / 2, sf)
+                    Using textBrush As New SolidBrush(drawColor)
+                        e.Graphics.DrawString(CStr(dgvc.Value), wkFont, textBrush, X + dtlX * ScaleOld + dgv.Columns("DateColumn").Width * ScaleOld / 2 + 3, Y + dtlY * RWidth + RWidth / 2, sf)
+                    End Using
+                    ' A font that GetFont shrank is a new one.
+                    If wkFont IsNot baseFont Then wkFont.Dispose()
 
                     ' Schedule
                     dgvc = dgvRow.Cells("ScheduleColumn")
@@ -444,7 +450,10 @@ Public Class dlgPreview
                     wkFont = GetFont(e, CStr(dgvc.Value), baseFont, (CInt(dgv.Columns("ScheduleColumn").Width) * ScaleOld))
                     sf.Alignment = StringAlignment.Near
 
-                    e.Graphics.DrawString(CStr(dgvc.Value), wkFont, New SolidBrush(drawColor), X + (dtlX + dgv.Columns("DateColumn").Width) * ScaleOld + 3, Y + dtlY * RWidth + RWidth / 2, sf)
+                    Using textBrush As New SolidBrush(drawColor)
+                        e.Graphics.DrawString(CStr(dgvc.Value), wkFont, textBrush, X + (dtlX + dgv.Columns("DateColumn").Width) * ScaleOld + 3, Y + dtlY * RWidth + RWidth / 2, sf)
+                    End Using
+                    If wkFont IsNot baseFont Then wkFont.Dispose()
 
                     ' Next
                     If dgv.Rows.Count = dgvRow.Index + 1 Then
