@@ -497,12 +497,13 @@ Public Class dlgPreview
         Dim pc As PrintController = pdDocument.PrintController
         pdDocument.PrintController = New StandardPrintController
 
-        ' Printing starts from page 1 unless a page range overrides it.
-        CurrentPage = 1
-
         If dlgPrint.ShowDialog = DialogResult.Cancel Then
             Exit Sub
         End If
+
+        ' Printing starts from page 1 unless a page range overrides it. A cancelled dialog leaves the
+        ' preview's page as it was.
+        CurrentPage = 1
 
         If dlgPrint.PrinterSettings.PrintRange = System.Drawing.Printing.PrintRange.SomePages Then
             CurrentPage = dlgPrint.PrinterSettings.FromPage
@@ -518,13 +519,17 @@ Public Class dlgPreview
             pdDocument.DefaultPageSettings = CType(ps.Clone(), PageSettings)
             pdDocument_QueryPageSettings(Nothing, New QueryPageSettingsEventArgs(pdDocument.DefaultPageSettings))
         End If
-        pdDocument.Print()
-        pdDocument.DefaultPageSettings = ps
-        pdDocument.PrintController = pc
-        PreviewFlag = True
+        ' The preview's state comes back even when printing fails, for example with no printer.
+        Try
+            pdDocument.Print()
+        Finally
+            pdDocument.DefaultPageSettings = ps
+            pdDocument.PrintController = pc
+            PreviewFlag = True
 
-        ' Restores the page shown in the preview after printing has advanced CurrentPage.
-        CurrentPage = udPage.Value
+            ' Restores the page shown in the preview after printing has advanced CurrentPage.
+            CurrentPage = udPage.Value
+        End Try
 
     End Sub
 
