@@ -102,7 +102,9 @@ Public Class DataGridViewEX
             ' When the next row has the same date, the bottom gridline is overdrawn in the back
             ' colour so the cells look merged. It stops 2 pixels short to keep the right gridline.
             If e.RowIndex < Me.Rows.Count - 1 AndAlso e.Value = Me.Rows(e.RowIndex + 1).Cells(e.ColumnIndex).Value Then
-                e.Graphics.DrawLine(New Pen(e.CellStyle.BackColor), New Point(e.CellBounds.Left, e.CellBounds.Bottom - 1), New Point(e.CellBounds.Right - 2, e.CellBounds.Bottom - 1))
+                Using linePen As New Pen(e.CellStyle.BackColor)
+                    e.Graphics.DrawLine(linePen, New Point(e.CellBounds.Left, e.CellBounds.Bottom - 1), New Point(e.CellBounds.Right - 2, e.CellBounds.Bottom - 1))
+                End Using
             End If
         Else
 
@@ -154,7 +156,9 @@ Public Class DataGridViewEX
             If e.RowIndex < Me.Rows.Count - 1 AndAlso
                     Convert.ToString(Me.Rows(e.RowIndex).Cells("DateColumn").Value).Split("月")(0) <>
                     Convert.ToString(Me.Rows(e.RowIndex + 1).Cells("DateColumn").Value).Split("月")(0) Then
-                e.Graphics.DrawLine(New Pen(Color.Black, 2), New Point(e.CellBounds.Left, e.CellBounds.Bottom - 1), New Point(e.CellBounds.Right, e.CellBounds.Bottom - 1))
+                Using linePen As New Pen(Color.Black, 2)
+                    e.Graphics.DrawLine(linePen, New Point(e.CellBounds.Left, e.CellBounds.Bottom - 1), New Point(e.CellBounds.Right, e.CellBounds.Bottom - 1))
+                End Using
             End If
         End If
 
@@ -266,6 +270,8 @@ Public Class DataGridViewIconCell
     ByRef psfi As SHFILEINFO, ByVal cbFileInfo As Integer, _
     ByVal uFlags As Integer) As IntPtr
 
+    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
+
     Private Structure SHFILEINFO
         Public hIcon As IntPtr
         Public iIcon As IntPtr
@@ -296,7 +302,12 @@ Public Class DataGridViewIconCell
                 SHGFI_ICON Or SHGFI_SMALLICON)
                 Dim MyIcon As System.Drawing.Icon = _
                 System.Drawing.Icon.FromHandle(psfi.hIcon)
-                Return MyIcon.ToBitmap
+                ' The bitmap is a copy. The icon from FromHandle does not own the shell's handle,
+                ' so the handle is destroyed here.
+                Dim bmp As Bitmap = MyIcon.ToBitmap
+                MyIcon.Dispose()
+                DestroyIcon(psfi.hIcon)
+                Return bmp
             Catch ex As Exception
                 ' Any failure, such as a zero icon handle, shows IconError.
                 Return My.Resources.IconError
