@@ -341,11 +341,11 @@ Public Class dlgPreview
 
                 Do Until CStr(dgvRow.Cells("DateColumn").Value).Contains(dteTo.ToString("MM月dd日"))
 
+                    yo += 1
+
                     If dgv.Rows.Count = dgvRow.Index + 1 Then
                         Exit Do
                     End If
-
-                    yo += 1
 
                     dgvRow = dgv.Rows(dgvRow.Index + 1)
 
@@ -386,10 +386,12 @@ Public Class dlgPreview
             Next
 
             ' 見出し
-            e.Graphics.DrawString("DESKTOP SCHEDULER - " + udTerm1.Value.ToString + "年" + udTerm2.Value.ToString + "月 ～ " + udTerm3.Value.ToString + "年" + udTerm4.Value.ToString + "月", New Font("Arial", 10 * ScaleOld * 1.2F), Brushes.Black, X, Y)
+            Using titleFont As New Font("Arial", 10 * ScaleOld * 1.2F)
+                e.Graphics.DrawString("DESKTOP SCHEDULER - " + udTerm1.Value.ToString + "年" + udTerm2.Value.ToString + "月 ～ " + udTerm3.Value.ToString + "年" + udTerm4.Value.ToString + "月", titleFont, Brushes.Black, X, Y)
 
-            sf.Alignment = StringAlignment.Far
-            e.Graphics.DrawString(CurrentPage.ToString + " / " + udPage.Maximum.ToString + " ページ", New Font("Arial", 10 * ScaleOld * 1.2F), Brushes.Black, XR, Y, sf)
+                sf.Alignment = StringAlignment.Far
+                e.Graphics.DrawString(CurrentPage.ToString + " / " + udPage.Maximum.ToString + " ページ", titleFont, Brushes.Black, XR, Y, sf)
+            End Using
 
             sf.LineAlignment = StringAlignment.Center
 
@@ -410,10 +412,11 @@ Public Class dlgPreview
                     Exit For
                 End If
 
-                ' Draws rows until the next month's first day or the grid's last row.
+                ' Draws rows until the next month's first day or through the grid's last row. The last row
+                ' starts a month only when it is in that month, so a month past the grid draws none.
                 Do Until CStr(dgvRow.Cells("DateColumn").Value).Contains(wkDate2.AddMonths(1).ToString("MM月dd日"))
 
-                    If dgv.Rows.Count = dgvRow.Index + 1 Then
+                    If dgv.Rows.Count = dgvRow.Index + 1 And dtlY = 1 And Not (dgvRow.Tag & CStr(dgvRow.Cells("DateColumn").Value)).Contains(wkDate2.ToString("yyyy年MM月")) Then
                         Exit Do
                     End If
 
@@ -429,7 +432,11 @@ Public Class dlgPreview
 
                     Dim wkFont As Font = GetFont(e, CStr(dgvc.Value), baseFont, (CInt(dgv.Columns("DateColumn").Width) * ScaleOld))
                     sf.Alignment = StringAlignment.Center
-                    e.Graphics.DrawString(CStr(dgvc.Value), wkFont, New SolidBrush(drawColor), X + dtlX * ScaleOld + dgv.Columns("DateColumn").Width * ScaleOld / 2 + 3, Y + dtlY * RWidth + RWidth / 2, sf)
+                    Using textBrush As New SolidBrush(drawColor)
+                        e.Graphics.DrawString(CStr(dgvc.Value), wkFont, textBrush, X + dtlX * ScaleOld + dgv.Columns("DateColumn").Width * ScaleOld / 2 + 3, Y + dtlY * RWidth + RWidth / 2, sf)
+                    End Using
+                    ' A font that GetFont shrank is a new one.
+                    If wkFont IsNot baseFont Then wkFont.Dispose()
 
                     ' Schedule
                     dgvc = dgvRow.Cells("ScheduleColumn")
@@ -443,9 +450,15 @@ Public Class dlgPreview
                     wkFont = GetFont(e, CStr(dgvc.Value), baseFont, (CInt(dgv.Columns("ScheduleColumn").Width) * ScaleOld))
                     sf.Alignment = StringAlignment.Near
 
-                    e.Graphics.DrawString(CStr(dgvc.Value), wkFont, New SolidBrush(drawColor), X + (dtlX + dgv.Columns("DateColumn").Width) * ScaleOld + 3, Y + dtlY * RWidth + RWidth / 2, sf)
+                    Using textBrush As New SolidBrush(drawColor)
+                        e.Graphics.DrawString(CStr(dgvc.Value), wkFont, textBrush, X + (dtlX + dgv.Columns("DateColumn").Width) * ScaleOld + 3, Y + dtlY * RWidth + RWidth / 2, sf)
+                    End Using
+                    If wkFont IsNot baseFont Then wkFont.Dispose()
 
                     ' Next
+                    If dgv.Rows.Count = dgvRow.Index + 1 Then
+                        Exit Do
+                    End If
                     dgvRow = dgv.Rows(dgvRow.Index + 1)
                     dtlY += 1
 
@@ -484,12 +497,13 @@ Public Class dlgPreview
         Dim pc As PrintController = pdDocument.PrintController
         pdDocument.PrintController = New StandardPrintController
 
-        ' Printing starts from page 1 unless a page range overrides it.
-        CurrentPage = 1
-
         If dlgPrint.ShowDialog = DialogResult.Cancel Then
             Exit Sub
         End If
+
+        ' Printing starts from page 1 unless a page range overrides it. A cancelled dialog leaves the
+        ' preview's page as it was.
+        CurrentPage = 1
 
         If dlgPrint.PrinterSettings.PrintRange = System.Drawing.Printing.PrintRange.SomePages Then
             CurrentPage = dlgPrint.PrinterSettings.FromPage
@@ -505,13 +519,17 @@ Public Class dlgPreview
             pdDocument.DefaultPageSettings = CType(ps.Clone(), PageSettings)
             pdDocument_QueryPageSettings(Nothing, New QueryPageSettingsEventArgs(pdDocument.DefaultPageSettings))
         End If
-        pdDocument.Print()
-        pdDocument.DefaultPageSettings = ps
-        pdDocument.PrintController = pc
-        PreviewFlag = True
+        ' The preview's state comes back even when printing fails, for example with no printer.
+        Try
+            pdDocument.Print()
+        Finally
+            pdDocument.DefaultPageSettings = ps
+            pdDocument.PrintController = pc
+            PreviewFlag = True
 
-        ' Restores the page shown in the preview after printing has advanced CurrentPage.
-        CurrentPage = udPage.Value
+            ' Restores the page shown in the preview after printing has advanced CurrentPage.
+            CurrentPage = udPage.Value
+        End Try
 
     End Sub
 
