@@ -232,10 +232,10 @@ Partial Public Class dlgMain
                         strDate = Me.dgvDateSchedule.Rows(intCnt).Tag.ToString & Convert.ToString(Me.dgvDateSchedule.Rows(intCnt).Cells("DateColumn").Value).Split("(")(0)
                     End If
                     ' Replace removes every copy of identical text, then closes the blank line it
-                    ' leaves.
+                    ' leaves. A blank line left at the start, where the first log line was, goes too.
                     strLog = strLog.Replace(srcNotes(i).Trim, "").Replace(vbCrLf & vbCrLf, vbCrLf)
 
-                    If strLog = vbCrLf Then strLog = ""
+                    If strLog.StartsWith(vbCrLf) Then strLog = strLog.Substring(vbCrLf.Length)
                     fLog = True
                 Next
 

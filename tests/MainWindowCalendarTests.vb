@@ -250,6 +250,11 @@ Public Class MainWindowCalendarTests
         dlg = LoadMain()
         Assert.Equal("新しい", dlg.dgvDateSchedule.Rows(6).Cells("ScheduleColumn").Value)
         dlg.Dispose()
+        ' The log's first line goes back to the grid and an older entry moves in: no blank line is left.
+        File.WriteAllText(DataFile("Log.dat"), f(first.AddDays(1)) & vbTab & "戻る" & vbTab & "Black" & vbCrLf)
+        File.WriteAllText(DataFile("Schedule.dat"), f(first.AddDays(-2)) & vbTab & "古い" & vbTab & "Black" & vbCrLf & f(first.AddDays(5)) & vbTab & "新しい" & vbTab & "Blue" & vbCrLf)
+        LoadMain().Dispose()
+        Assert.Equal({f(first.AddDays(-2)) & vbTab & "古い" & vbTab & "Black"}, File.ReadAllLines(DataFile("Log.dat")))
     End Sub
 
 End Class
