@@ -384,7 +384,6 @@ Partial Public Class dlgMain
 
         For i As Integer = 0 To Me.dgvTimeSchedule.Rows.Count - 1
             Me.dgvTimeSchedule.Rows(i).Cells("ScheduleColumn").Value = ""
-            Me.dgvTimeSchedule.Rows(i).Tag = ""
         Next
 
         ' With no file for this day, the grid stays cleared.
@@ -410,10 +409,6 @@ Partial Public Class dlgMain
                 If Settings.Instance.ViewTimeIndex = 1 Then
                     Me.dgvTimeSchedule.Rows(i + 1).Cells("ScheduleColumn").Value = srcLine(2)
                     Me.dgvTimeSchedule.Rows(i + 1).Cells("ScheduleColumn").Style.ForeColor = GetColor(srcLine(3))
-                ElseIf srcLine(2) <> "" Then
-                    ' Hourly rows keep the second half hour in the row's Tag, so that
-                    ' WriteTimeSchedule writes it back.
-                    Me.dgvTimeSchedule.Rows(i).Tag = vbTab & srcLine(2) & vbTab & srcLine(3)
                 End If
             End If
 
@@ -434,9 +429,8 @@ Partial Public Class dlgMain
                     strLog = strLog & Convert.ToString(Me.dgvTimeSchedule.Rows(i).Cells("ScheduleColumn").Value) & vbTab & strColor & vbTab & Convert.ToString(Me.dgvTimeSchedule.Rows(i + 1).Cells("ScheduleColumn").Value) & vbTab & strColor2
                 End If
             Else
-                ' The Tag adds a second half hour read from the file (see ReadTimeSchedule).
-                If Convert.ToString(Me.dgvTimeSchedule.Rows(i).Cells("ScheduleColumn").Value) & Convert.ToString(Me.dgvTimeSchedule.Rows(i).Tag) <> "" Then
-                    strLog = strLog & Convert.ToString(Me.dgvTimeSchedule.Rows(i).Cells("ScheduleColumn").Value) & vbTab & strColor & Convert.ToString(Me.dgvTimeSchedule.Rows(i).Tag)
+                If Convert.ToString(Me.dgvTimeSchedule.Rows(i).Cells("ScheduleColumn").Value) <> "" Then
+                    strLog = strLog & Convert.ToString(Me.dgvTimeSchedule.Rows(i).Cells("ScheduleColumn").Value) & vbTab & strColor
                 End If
             End If
 

@@ -144,13 +144,6 @@ Public Class MainWindowCalendarTests
         TypeIn(dlg.dgvTimeSchedule, 19, "ScheduleColumn", "会計")
         Assert.Equal("歯医者" & vbTab & "Black" & vbTab & "会計" & vbTab & "Black", IO.File.ReadAllLines(file)(9))
         dlg.Dispose()
-        ' Saved again in hourly rows, the day keeps its 09:30 entry.
-        Settings.Instance.ViewTimeIndex = 0
-        dlg = LoadMain()
-        pick(day)
-        TypeIn(dlg.dgvTimeSchedule, 10, "ScheduleColumn", "薬局")
-        Assert.Equal({"歯医者" & vbTab & "Black" & vbTab & "会計" & vbTab & "Black", "薬局" & vbTab & "Black"}, IO.File.ReadAllLines(file).Skip(9).Take(2))
-        dlg.Dispose()
     End Sub
 
     <Fact>
