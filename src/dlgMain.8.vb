@@ -121,11 +121,6 @@ Partial Public Class dlgMain
         Me.AllowDrop = Me.dgvMemo.AllowDrop
 
     End Sub
-
-    ' Schedule.dat lines dated after the last row. ReadDateSchedule keeps them here and
-    ' WriteDateSchedule writes them back after the rows.
-    Private strAfterLastRow As String = ""
-
     Private Sub ReadDateSchedule()
         Me.lblInfo.Visible = True
         Me.pbInfo.Visible = True
@@ -256,7 +251,6 @@ Partial Public Class dlgMain
         Loop
 
         strPrevDate = ""
-        strAfterLastRow = ""
 
         ' Carries on from where the first loop stopped. The row index only moves forward, so lines
         ' must be in ascending date order.
@@ -270,11 +264,9 @@ Partial Public Class dlgMain
             intCnt = Me.SetDateSchedule(srcLine, strDate, strPrevDate, intCnt)
             strPrevDate = srcLine(0)
 
-            ' Past the last row, strDate is left unchanged and the line is kept for WriteDateSchedule.
+            ' Past the last row, strDate is left unchanged.
             If intCnt < Me.dgvDateSchedule.Rows.Count Then
                 strDate = Me.dgvDateSchedule.Rows(intCnt).Tag.ToString & Convert.ToString(Me.dgvDateSchedule.Rows(intCnt).Cells("DateColumn").Value).Split("(")(0)
-            Else
-                strAfterLastRow = strAfterLastRow & String.Join(vbTab, srcLine) & vbCrLf
             End If
 
             Me.pbInfo.Value += 1
@@ -345,7 +337,7 @@ Partial Public Class dlgMain
     ''' <summary>
     ''' Writes each row as date, text and color on one line. Rows sharing a date with a neighbour
     ''' are written even when empty, so the extra rows return on reload. A lone empty row is left
-    ''' out. The lines read past the last row follow the rows.
+    ''' out.
     ''' </summary>
     Private Sub WriteDateSchedule()
         Dim strLog As String = ""
@@ -376,7 +368,7 @@ Partial Public Class dlgMain
             End If
         Next
 
-        System.IO.File.WriteAllText(Path.Combine(strPath, "Schedule.dat"), strLog & strAfterLastRow)
+        System.IO.File.WriteAllText(Path.Combine(strPath, "Schedule.dat"), strLog)
 
     End Sub
 

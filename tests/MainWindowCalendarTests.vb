@@ -231,13 +231,12 @@ Public Class MainWindowCalendarTests
         StartProgram()
         Dim first As Date = Now.Date.AddYears(-Settings.Instance.ViewTerm1)
         Dim f = Function(d As Date) Format(d, "yyyy年MM月dd日")
-        ' The last line is dated after the last row; two log lines share a day.
-        Dim later As String = f(Now.Date.AddYears(Settings.Instance.ViewTerm2 + 1)) & vbTab & "先の予定" & vbTab & "Black"
-        File.WriteAllText(DataFile("Schedule.dat"), f(first.AddDays(-2)) & vbTab & "古い" & vbTab & "Black" & vbCrLf & vbTab & "古い二" & vbTab & "Red" & vbCrLf & f(first.AddDays(5)) & vbTab & "新しい" & vbTab & "Blue" & vbCrLf & later & vbCrLf)
+        ' Two log lines share a day.
+        File.WriteAllText(DataFile("Schedule.dat"), f(first.AddDays(-2)) & vbTab & "古い" & vbTab & "Black" & vbCrLf & vbTab & "古い二" & vbTab & "Red" & vbCrLf & f(first.AddDays(5)) & vbTab & "新しい" & vbTab & "Blue" & vbCrLf)
         File.WriteAllText(DataFile("Log.dat"), f(first.AddDays(-9)) & vbTab & "昔" & vbTab & "Black" & vbCrLf & f(first.AddDays(1)) & vbTab & "戻る" & vbTab & "Black" & vbCrLf & f(first.AddDays(1)) & vbTab & "戻る二" & vbTab & "Red" & vbCrLf)
         Dim dlg As dlgMain = LoadMain()
         Assert.Equal({f(first.AddDays(-9)) & vbTab & "昔" & vbTab & "Black", f(first.AddDays(-2)) & vbTab & "古い" & vbTab & "Black", f(first.AddDays(-2)) & vbTab & "古い二" & vbTab & "Red"}, File.ReadAllLines(DataFile("Log.dat")))
-        Assert.Equal({f(first.AddDays(1)) & vbTab & "戻る" & vbTab & "Black", f(first.AddDays(1)) & vbTab & "戻る二" & vbTab & "Red", f(first.AddDays(5)) & vbTab & "新しい" & vbTab & "Blue", later}, File.ReadAllLines(DataFile("Schedule.dat")))
+        Assert.Equal({f(first.AddDays(1)) & vbTab & "戻る" & vbTab & "Black", f(first.AddDays(1)) & vbTab & "戻る二" & vbTab & "Red", f(first.AddDays(5)) & vbTab & "新しい" & vbTab & "Blue"}, File.ReadAllLines(DataFile("Schedule.dat")))
         Assert.Equal("戻る", dlg.dgvDateSchedule.Rows(1).Cells("ScheduleColumn").Value)
         dlg.Dispose()
         dlg = LoadMain()
