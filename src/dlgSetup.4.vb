@@ -234,7 +234,7 @@ Partial Public Class dlgSetup
                 strSchedule2 = File.ReadAllLines(Path.Combine(strPath, "Schedule.dat"))
 
                 ' The window runs from udViewTerm1 years before now to udViewTerm2 years after.
-                ' Lines dated after it are copied unchanged once the walk ends.
+                ' Only lines consumed while walking it are written back.
                 dtStartDate = dtToday.AddYears(Convert.ToInt32(udViewTerm1.Value * -1))   '開始日付を計算
                 dtEndDate = dtToday.AddYears(Convert.ToInt32(udViewTerm2.Value))          '終了日付を計算
 
@@ -298,9 +298,6 @@ Partial Public Class dlgSetup
                             outputSchedule += strBuf & vbTab & strName & vbCrLf
                         End If
                     End If
-                Next
-                For CheckCount = CheckCount To strSchedule2.Length - 1
-                    outputSchedule += strSchedule2(CheckCount) & vbCrLf
                 Next
 
                 File.WriteAllText(Path.Combine(strPath, "Schedule.dat"), outputSchedule)

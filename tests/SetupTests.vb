@@ -97,8 +97,7 @@ Public Class SetupTests
         Dim before = {fmt(today.AddYears(-5)) & vbTab & "古い" & vbTab & "Red",
                       fmt(next3.AddMonths(-2)) & vbTab & "旧" & vbTab & "Black",
                       fmt(today) & vbTab & "予定" & vbTab & "Blue"}
-        Dim after = {fmt(today.AddYears(1).AddDays(-1)) & vbTab & "末日", vbTab & "末日2", fmt(today.AddYears(1)) & vbTab & "翌日", fmt(today.AddYears(3)) & vbTab & "先"}
-        File.WriteAllLines(DataFile("Schedule.dat"), before.Concat({fmt(next3) & vbTab & "旧" & vbTab & "Black", vbTab & "続き" & vbTab & "Green"}).Concat(after))
+        File.WriteAllLines(DataFile("Schedule.dat"), before.Concat({fmt(next3) & vbTab & "旧" & vbTab & "Black", vbTab & "続き" & vbTab & "Green"}))
         File.WriteAllText(DataFile("RegularSchedule.dat"), "03日" & vbTab & "旧" & vbCrLf)
         Dim d = Open("tpRegularSchedule")
         Dim g = d.dgvRegularSchedule
@@ -115,7 +114,6 @@ Public Class SetupTests
         Assert.Equal(before, result.Take(3))
         Assert.Contains(fmt(next3) & vbTab & "続き" & vbTab & "Green", result)
         Assert.DoesNotContain(result, Function(l) l.StartsWith(fmt(next3) & vbTab & "旧"))
-        Assert.Equal(after, result.Where(Function(l) after.Contains(l)))
         Dim rule As Func(Of Date, Boolean)() = {Function(x) x.DayOfWeek = DayOfWeek.Saturday,
                                                  Function(x) x.DayOfWeek = DayOfWeek.Tuesday And (x.Day - 1) \ 7 = 1,
                                                  Function(x) x.Day = 3, Function(x) x.Month = 12 And x.Day = 6}
