@@ -250,7 +250,8 @@ Partial Public Class dlgMain
         Dim dgv As DataGridView = cmsMenu.Tag
 
         ' Clear acts only where the menu enables it: ScheduleColumn, the MemoColumn cells and the due date.
-        If dgv.Columns(dgv.CurrentCell.ColumnIndex).Name <> "ScheduleColumn" And dgv.Columns(dgv.CurrentCell.ColumnIndex).Name.Contains("MemoColumn") = False And dgv.Columns(dgv.CurrentCell.ColumnIndex).Name <> "LimitColumn" Then Exit Sub
+        Dim ColumnName As String = dgv.Columns(dgv.CurrentCell.ColumnIndex).Name
+        If ColumnName <> "ScheduleColumn" And ColumnName.Contains("MemoColumn") = False And ColumnName <> "LimitColumn" Then Exit Sub
 
         ' Cleared cells are recorded with black as the new colour.
         SetUndoTypeNone(dgv, dgv.CurrentCell.RowIndex, dgv.CurrentCell.ColumnIndex, "", Color.Black)

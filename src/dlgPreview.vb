@@ -416,7 +416,7 @@ Public Class dlgPreview
                 ' starts a month only when it is in that month, so a month past the grid draws none.
                 Do Until CStr(dgvRow.Cells("DateColumn").Value).Contains(wkDate2.AddMonths(1).ToString("MM月dd日"))
 
-                    If dgv.Rows.Count = dgvRow.Index + 1 And dtlY = 1 And Not (dgvRow.Tag & CStr(dgvRow.Cells("DateColumn").Value)).Contains(wkDate2.ToString("yyyy年MM月")) Then
+                    If dgv.Rows.Count = dgvRow.Index + 1 And Not (dgvRow.Tag & CStr(dgvRow.Cells("DateColumn").Value)).Contains(wkDate2.ToString("yyyy年MM月")) Then
                         Exit Do
                     End If
 
