@@ -688,7 +688,7 @@ Public Class Settings
                         Me._WindowTitle = Value
                 End Set
         End Property
-        Private _WindowTitle As String = "DAYカウンター"
+        Private _WindowTitle As String = DAYCOUNT_TITLE
 
         Public Property WindowTitleFlag() As Boolean
                 Get
@@ -791,7 +791,7 @@ Public Class Settings
                         Me._PrintKind = Value
                 End Set
         End Property
-        Private _PrintKind As Integer = 9
+        Private _PrintKind As Integer = System.Drawing.Printing.PaperKind.A4
 
         Public Property PrintLandscape() As Boolean
                 Get

@@ -221,7 +221,7 @@ Public Class dlgLog
             ' 月日+曜日を編集
             strMonth = Format(dtmTarget, "MM月dd日")
             ' Weekday gives 1 for Sunday through 7 for Saturday. The value 8 is used below for a
-            ' holiday, so it indexes "日月火水木金土祝" and DayOfTheWeekColor at value minus 1.
+            ' holiday, so it indexes WEEKDAY_STRING and WeekdayColor at value minus 1.
             intWeekOfDay = Weekday(dtmTarget)
 
             ' 祝日の有無を検出する
@@ -238,15 +238,15 @@ Public Class dlgLog
 
             ' The "(曜)" suffix is parsed elsewhere with Split("("c), and "(日)"/"(祝)" are checked
             ' below, so the label format must stay.
-            dgvDateSchedule.Rows(intRow).Cells("DateColumn").Value = strMonth & "(" & "日月火水木金土祝".Substring(intWeekOfDay - 1, 1) & ")"
+            dgvDateSchedule.Rows(intRow).Cells("DateColumn").Value = strMonth & "(" & WEEKDAY_STRING.Substring(intWeekOfDay - 1, 1) & ")"
 
             '旧暦を定数から取得し、設定する
             Dim intJapaneseLunisolarIndex As Integer = GetJapaneseLunisolarIndex(dtmTarget)
             If Settings.Instance.JapaneseLunisolarVisible = 1 Then
                 ' The index must be 0 to 5 to pick one of the six labels.
-                dgvDateSchedule.Rows(intRow).Cells("DateColumn").ToolTipText = "大安 赤口 先勝 友引 先負 仏滅".Split(" "c)(intJapaneseLunisolarIndex)
+                dgvDateSchedule.Rows(intRow).Cells("DateColumn").ToolTipText = JAPANESE_LUNISOLAR.Split(" "c)(intJapaneseLunisolarIndex)
             ElseIf Settings.Instance.JapaneseLunisolarVisible = 2 Then
-                dgvDateSchedule.Rows(intRow).Cells("JapaneseLunisolarColumn").Value = "大安 赤口 先勝 友引 先負 仏滅".Split(" "c)(intJapaneseLunisolarIndex)
+                dgvDateSchedule.Rows(intRow).Cells("JapaneseLunisolarColumn").Value = JAPANESE_LUNISOLAR.Split(" "c)(intJapaneseLunisolarIndex)
                 dgvDateSchedule.Rows(intRow).Cells("JapaneseLunisolarColumn").Style.ForeColor = Settings.Instance.JapaneseLunisolarColor(intJapaneseLunisolarIndex)
             End If
 

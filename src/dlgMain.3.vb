@@ -177,7 +177,7 @@ Partial Public Class dlgMain
         Me.Top = -1
 
         '最低幅設定
-        Me.MinimumSize = New Size(290, 0)
+        Me.MinimumSize = New Size(MINIMIZED_WIDTH, 0)
 
         '初期表示処理
         AppInitialized()

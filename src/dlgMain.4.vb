@@ -271,7 +271,7 @@ Partial Public Class dlgMain
     Private Sub tsbtnDayCount_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsbtnDayCount.Click
 
         Dim msg As String
-        Dim title As String = "DAYカウンター"
+        Dim title As String = DAYCOUNT_TITLE
 
         ' DialogFlag stays True only while the day counter dialog is open.
         DialogFlag = True

@@ -221,18 +221,18 @@ Partial Public Class dlgMain
 
 #Region "DATAGRIDVIEWEX EVENT"
     Private Sub DataGridViewEX_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles dgvDateSchedule.KeyDown, dgvTimeSchedule.KeyDown, dgvMemo.KeyDown
-        ' KeyCode 90 is Z. Ctrl+Shift+Z has to be tested first, because the Ctrl+Z test also
+        ' Ctrl+Shift+Z has to be tested first, because the Ctrl+Z test also
         ' matches when Shift is held. Mono's grid begins an edit on the Z key before this event, and
         ' again on its key up, even with Ctrl held; both are ended so no editor keeps the old text.
-        If (e.Modifiers And Keys.Control) = Keys.Control And e.KeyCode = 90 Then sender.EndEdit()
-        If (e.Modifiers And Keys.Shift) = Keys.Shift And (e.Modifiers And Keys.Control) = Keys.Control And e.KeyCode = 90 Then
+        If (e.Modifiers And Keys.Control) = Keys.Control And e.KeyCode = Keys.Z Then sender.EndEdit()
+        If (e.Modifiers And Keys.Shift) = Keys.Shift And (e.Modifiers And Keys.Control) = Keys.Control And e.KeyCode = Keys.Z Then
             tsbtnRedo.PerformClick()
-        ElseIf (e.Modifiers And Keys.Control) = Keys.Control And e.KeyCode = 90 Then
+        ElseIf (e.Modifiers And Keys.Control) = Keys.Control And e.KeyCode = Keys.Z Then
             tsbtnUndo.PerformClick()
         End If
     End Sub
     Private Sub DataGridViewEX_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles dgvDateSchedule.KeyUp, dgvTimeSchedule.KeyUp, dgvMemo.KeyUp
-        If e.KeyCode = 90 Then sender.EndEdit()
+        If e.KeyCode = Keys.Z Then sender.EndEdit()
     End Sub
 #End Region
 

@@ -154,10 +154,10 @@ Partial Public Class dlgMain
 
       ' Any interval other than 1000 marks a test request. The match is to the minute while ticks
       ' come every second, so the alarm minute can match on many ticks.
-      If tmAlarm.Interval <> 1000 OrElse _
+      If tmAlarm.Interval <> TIMER_INTERVAL OrElse _
          Now.ToString("yyyy/MM/dd HH:mm") <> dtAlarm.ToString("yyyy/MM/dd HH:mm") Then
          ' テスト要求時もしくは指定時刻と異なればアラーム処理キャンセル
-         tmAlarm.Interval = 1000
+         tmAlarm.Interval = TIMER_INTERVAL
          tmAlarm.Start()
          Exit Sub
       End If
@@ -652,7 +652,7 @@ Partial Public Class dlgMain
 
          ' Weekday gives 1 for Sunday through 7 for Saturday, and 8 is used for holidays. iWeek -
          ' 1 indexes this eight-character label string, so Monday (2) picks the second character.
-         dgvDateSchedule.Rows(iRow).Cells("DateColumn").Value = strDate + "(" + "日月火水木金土祝".Substring(iWeek - 1, 1) + ")"
+         dgvDateSchedule.Rows(iRow).Cells("DateColumn").Value = strDate + "(" + WEEKDAY_STRING.Substring(iWeek - 1, 1) + ")"
 
          ' 旧暦
          Dim iJapaneseLunisolarIndex As Integer = GetJapaneseLunisolarIndex(dtDateTime)
@@ -661,10 +661,10 @@ Partial Public Class dlgMain
             ' 1 shows the label as a tooltip, 2 shows it in its own column, and any other value
             ' shows nothing.
             dgvDateSchedule.Rows(iRow).Cells("DateColumn").ToolTipText = _
-            "大安 赤口 先勝 友引 先負 仏滅".Split(" "c)(iJapaneseLunisolarIndex)
+            JAPANESE_LUNISOLAR.Split(" "c)(iJapaneseLunisolarIndex)
          ElseIf Settings.Instance.JapaneseLunisolarVisible = 2 Then
             dgvDateSchedule.Rows(iRow).Cells("JapaneseLunisolarColumn").Value = _
-            "大安 赤口 先勝 友引 先負 仏滅".Split(" "c)(iJapaneseLunisolarIndex)
+            JAPANESE_LUNISOLAR.Split(" "c)(iJapaneseLunisolarIndex)
             dgvDateSchedule.Rows(iRow).Cells("JapaneseLunisolarColumn").Style.ForeColor = Settings.Instance.JapaneseLunisolarColor(iJapaneseLunisolarIndex)
          End If
 

@@ -308,7 +308,7 @@ Partial Public Class dlgMain
 				' at 0. On a Wednesday (4), a 月 entry (1) moves by 1 - 4 + 1 = -2, to this week's
 				' Monday.
 				intWeek = Weekday(dtDate, FirstDayOfWeek.Sunday)
-				intIndex = "日月火水木金土祝".IndexOf(strItem(0).Replace("曜日", ""))
+				intIndex = WEEKDAY_STRING.IndexOf(strItem(0).Replace("曜日", ""))
 				dtDate = dtDate.AddDays(intIndex - intWeek + 1)
 				dtDate = DateTime.Parse(dtDate.ToString("yyyy/MM/dd") & " " & strItem(1) & ":00")
 				' A time at or before now moves one week ahead, so the alarm is always in the
@@ -336,7 +336,7 @@ Partial Public Class dlgMain
 		' With an empty Alarm.dat no time is found and the timer is not started.
 		If DateTime.Compare(dtAlarm, DateTime.MinValue) <> 0 Then
 			If DateTime.Compare(Now, dtAlarm.AddDays(1)) < 0 Then
-				tmAlarm.Interval = 1000
+				tmAlarm.Interval = TIMER_INTERVAL
 			Else
 				' 86,400,000 ms is 24 hours, and 1000 ms is one second.
 				tmAlarm.Interval = 86400000

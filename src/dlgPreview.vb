@@ -308,7 +308,7 @@ Public Class dlgPreview
             ScaleOld = 1
         End If
 
-        Using baseFont As New Font("Arial", 10 * ScaleOld)
+        Using baseFont As New Font(FontType, FontBaseSize * ScaleOld)
 
             ' DataGridView - Column Info
             ' --------------------------------------------------------
@@ -361,18 +361,18 @@ Public Class dlgPreview
 
             ' One extra row is reserved for the heading. A margin height of 1000 with 31 rows
             ' gives 31.25, capped at 2.5 font heights.
-            Dim RWidth As Single = CSng((e.MarginBounds.Height / (wkSchedule + 1)))
+            Dim RWidth As Single = CSng((e.MarginBounds.Height / (wkSchedule + InfoRowCount)))
             If RWidth > baseFont.Height * 2.5F Then
                 RWidth = baseFont.Height * 2.5F
             End If
 
             ' 横罫線
-            For no As Integer = 1 To wkSchedule + 1
+            For no As Integer = InfoRowCount To wkSchedule + InfoRowCount
                 e.Graphics.DrawLine(Pens.Black, New PointF(X, Y + no * RWidth), New PointF(X + MonthWidth * ScaleOld, Y + no * RWidth))
             Next
 
             ' 縦罫線
-            e.Graphics.DrawLine(Pens.Black, New PointF(X, Y + 1 * RWidth), New PointF(X, Y + (wkSchedule + 1) * RWidth))
+            e.Graphics.DrawLine(Pens.Black, New PointF(X, Y + InfoRowCount * RWidth), New PointF(X, Y + (wkSchedule + InfoRowCount) * RWidth))
 
             For no As Integer = 1 To CInt(udViewMonth.Value)
 
@@ -380,13 +380,13 @@ Public Class dlgPreview
                 ' divider between date and schedule.
                 Dim wkscheduleno As Integer = (CType(dgv.Columns("DateColumn"), DataGridViewColumn).Width + CType(dgv.Columns("ScheduleColumn"), DataGridViewColumn).Width) * no
 
-                e.Graphics.DrawLine(Pens.Black, New PointF(X + wkscheduleno * ScaleOld, Y + 1 * RWidth), New PointF(X + wkscheduleno * ScaleOld, Y + (wkSchedule + 1) * RWidth))
-                e.Graphics.DrawLine(Pens.Black, New PointF(X + (wkscheduleno - CType(dgv.Columns("ScheduleColumn"), DataGridViewColumn).Width) * ScaleOld, Y + 1 * RWidth), New PointF(X + (wkscheduleno - CType(dgv.Columns("ScheduleColumn"), DataGridViewColumn).Width) * ScaleOld, Y + (wkSchedule + 1) * RWidth))
+                e.Graphics.DrawLine(Pens.Black, New PointF(X + wkscheduleno * ScaleOld, Y + InfoRowCount * RWidth), New PointF(X + wkscheduleno * ScaleOld, Y + (wkSchedule + InfoRowCount) * RWidth))
+                e.Graphics.DrawLine(Pens.Black, New PointF(X + (wkscheduleno - CType(dgv.Columns("ScheduleColumn"), DataGridViewColumn).Width) * ScaleOld, Y + InfoRowCount * RWidth), New PointF(X + (wkscheduleno - CType(dgv.Columns("ScheduleColumn"), DataGridViewColumn).Width) * ScaleOld, Y + (wkSchedule + InfoRowCount) * RWidth))
 
             Next
 
             ' 見出し
-            Using titleFont As New Font("Arial", 10 * ScaleOld * 1.2F)
+            Using titleFont As New Font(FontType, FontBaseSize * ScaleOld * TitlePower)
                 e.Graphics.DrawString("DESKTOP SCHEDULER - " + udTerm1.Value.ToString + "年" + udTerm2.Value.ToString + "月 ～ " + udTerm3.Value.ToString + "年" + udTerm4.Value.ToString + "月", titleFont, Brushes.Black, X, Y)
 
                 sf.Alignment = StringAlignment.Far
@@ -402,7 +402,7 @@ Public Class dlgPreview
             For no As Integer = 0 To CInt(udViewMonth.Value - 1)
 
                 Dim dtlX As Integer = (CInt(CType(dgv.Columns("DateColumn"), DataGridViewColumn).Width + CType(dgv.Columns("ScheduleColumn"), DataGridViewColumn).Width)) * no
-                Dim dtlY As Integer = 1
+                Dim dtlY As Integer = InfoRowCount
 
                 Dim wkDate As DateTime = New DateTime(CInt(udTerm1.Value), CInt(udTerm2.Value), 1)
                 Dim wkDate2 As DateTime = wkDate.AddMonths(CInt(no + (udViewMonth.Value * (CurrentPage - 1))))
@@ -433,7 +433,7 @@ Public Class dlgPreview
                     Dim wkFont As Font = GetFont(e, CStr(dgvc.Value), baseFont, (CInt(dgv.Columns("DateColumn").Width) * ScaleOld))
                     sf.Alignment = StringAlignment.Center
                     Using textBrush As New SolidBrush(drawColor)
-                        e.Graphics.DrawString(CStr(dgvc.Value), wkFont, textBrush, X + dtlX * ScaleOld + dgv.Columns("DateColumn").Width * ScaleOld / 2 + 3, Y + dtlY * RWidth + RWidth / 2, sf)
+                        e.Graphics.DrawString(CStr(dgvc.Value), wkFont, textBrush, X + dtlX * ScaleOld + dgv.Columns("DateColumn").Width * ScaleOld / 2 + CellInnerMargin, Y + dtlY * RWidth + RWidth / 2, sf)
                     End Using
                     ' A font that GetFont shrank is a new one.
                     If wkFont IsNot baseFont Then wkFont.Dispose()
@@ -451,7 +451,7 @@ Public Class dlgPreview
                     sf.Alignment = StringAlignment.Near
 
                     Using textBrush As New SolidBrush(drawColor)
-                        e.Graphics.DrawString(CStr(dgvc.Value), wkFont, textBrush, X + (dtlX + dgv.Columns("DateColumn").Width) * ScaleOld + 3, Y + dtlY * RWidth + RWidth / 2, sf)
+                        e.Graphics.DrawString(CStr(dgvc.Value), wkFont, textBrush, X + (dtlX + dgv.Columns("DateColumn").Width) * ScaleOld + CellInnerMargin, Y + dtlY * RWidth + RWidth / 2, sf)
                     End Using
                     If wkFont IsNot baseFont Then wkFont.Dispose()
 

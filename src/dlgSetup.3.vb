@@ -354,8 +354,8 @@ Partial Public Class dlgSetup
         ' The loop stops at Length - 2 so the last character is not used. This gives seven weekday
         ' items at indexes 0-6, and "祝日" becomes index 7. WeekdayColor is indexed with these same
         ' 0-7 positions.
-        For i As Integer = 0 To "日月火水木金土祝".Length - 2
-            cbWeekday.Items.Add("日月火水木金土祝".Substring(i, 1) + "曜日")
+        For i As Integer = 0 To WEEKDAY_STRING.Length - 2
+            cbWeekday.Items.Add(WEEKDAY_STRING.Substring(i, 1) + "曜日")
         Next
         cbWeekday.Items.Add("祝日")
         cbWeekday.SelectedIndex = 0

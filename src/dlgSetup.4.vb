@@ -454,7 +454,7 @@ Partial Public Class dlgSetup
         cbJapaneseLunisolar.Items.Clear()
         ' This order is the index into JapaneseLunisolarColor, so the colour array needs at least
         ' six entries in the same order.
-        strJapaneseLunisolar = "大安 赤口 先勝 友引 先負 仏滅".Split(" "c)   '六曜
+        strJapaneseLunisolar = JAPANESE_LUNISOLAR.Split(" "c)   '六曜
         For Each strBuf As String In strJapaneseLunisolar
             cbJapaneseLunisolar.Items.Add(strBuf)
         Next

@@ -137,7 +137,7 @@ Partial Public Class dlgSetup
     End Sub
 
     Private Sub btnPreview_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPreview.Click
-        Dim Title As String = "DAYカウンター"
+        Dim Title As String = DAYCOUNT_TITLE
         If chkWindowTitle.Checked Then Title = txtWindowTitle.Text
 
         ' The preview uses the values in the dialog, not the saved settings.
