@@ -324,10 +324,10 @@ Partial Public Class dlgMain
         pos = tsInfo2.PointToClient(MousePosition)
 
         ' The tip is drawn 20 px below the pointer, or 20 px above it when the toolbar is docked
-        ' at the top, and shown for 5000 ms.
+        ' at the bottom (ToolbarDock 1), and shown for 5000 ms.
         margine = 20
 
-        If Settings.Instance.ToolbarDock = DockStyle.Top Then margine *= -1
+        If Settings.Instance.ToolbarDock = 1 Then margine *= -1
 
         tt.Show(tsbtn.Text, tsInfo2, pos.X, pos.Y + margine, 5000)
 
