@@ -1027,8 +1027,7 @@ Public Class Settings
     Public Shared Function GetSettingPath() As String
         ' This is the single file name used by both formats and by FileMove: ProductName plus
         ' ".config" inside strDataPath. For a product named "X" the name is "X.config".
-        Dim strPath As String = System.IO.Path.Combine(strDataPath, Application.ProductName & ".config")
-        Return strPath
+        Return System.IO.Path.Combine(strDataPath, Application.ProductName & ".config")
     End Function
 
     '旧バージョン以下で作成された構成ファイルを使用する時のパスの移動メソッドです。

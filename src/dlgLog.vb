@@ -179,7 +179,7 @@ Public Class dlgLog
         dgvDateSchedule.Columns("ScheduleColumn").FillWeight = 100.0F
 
         ' 旧暦データ列の可視制御
-        dgvDateSchedule.Columns("JapaneseLunisolarColumn").Visible = Convert.ToBoolean(Settings.Instance.JapaneseLunisolarVisible = 2)
+        dgvDateSchedule.Columns("JapaneseLunisolarColumn").Visible = (Settings.Instance.JapaneseLunisolarVisible = 2)
         dgvDateSchedule.Columns("CheckColumn").Visible = True
 
 
@@ -329,12 +329,12 @@ Public Class dlgLog
 
         ' Hides hours before ViewTime1. For example, ViewTime1 = 8 in half-hour mode hides rows 0
         ' to 15.
-        For intRow As Integer = 0 To CInt(Settings.Instance.ViewTime1 * (Settings.Instance.ViewTimeIndex + 1) - 1)
+        For intRow As Integer = 0 To Settings.Instance.ViewTime1 * (Settings.Instance.ViewTimeIndex + 1) - 1
             dgvTimeSchedule.Rows(intRow).Visible = False
         Next
         ' Hides hours from ViewTime2 on. For example, ViewTime2 = 20 in half-hour mode hides rows
         ' 40 to 47.
-        For intRow As Integer = CInt(Settings.Instance.ViewTime2 * (Settings.Instance.ViewTimeIndex + 1)) To 24 * (Settings.Instance.ViewTimeIndex + 1) - 1
+        For intRow As Integer = Settings.Instance.ViewTime2 * (Settings.Instance.ViewTimeIndex + 1) To 24 * (Settings.Instance.ViewTimeIndex + 1) - 1
             dgvTimeSchedule.Rows(intRow).Visible = False
         Next
         Dim dtmNow As DateTime = Now
@@ -346,7 +346,7 @@ Public Class dlgLog
             End If
         Else
             ' Setting CurrentCell to a hidden row throws, so ViewTime1 must be below ViewTime2.
-            dgvTimeSchedule.CurrentCell = dgvTimeSchedule.Rows(CInt(Settings.Instance.ViewTime1 * (Settings.Instance.ViewTimeIndex + 1))).Cells("TimeColumn")
+            dgvTimeSchedule.CurrentCell = dgvTimeSchedule.Rows(Settings.Instance.ViewTime1 * (Settings.Instance.ViewTimeIndex + 1)).Cells("TimeColumn")
         End If
         dgvTimeSchedule.FirstDisplayedScrollingRowIndex = dgvTimeSchedule.CurrentCell.RowIndex
 
@@ -426,12 +426,11 @@ Public Class dlgLog
         intRow = 0
         Dim strTimeScheduleFileName As String = dgvDateSchedule.Rows(intRow).Tag.ToString() & Convert.ToString(dgvDateSchedule.Rows(intRow).Cells("DateColumn").Value).Split("("c)(0)
         Dim strLogs() As String = System.IO.File.ReadAllLines(System.IO.Path.Combine(MainModule.strPath, "Log.dat"))
-        Dim intDuplicationRow As Integer = 0
         Dim strDuplication As String = ""
         ' The row cursor only moves forward, so Log.dat lines must be in ascending date order. A
         ' date not found at or after the cursor pushes the cursor past the last row, and every
         ' later line is then skipped.
-        For intLogs As Integer = intDuplicationRow To strLogs.Length - 1
+        For intLogs As Integer = 0 To strLogs.Length - 1
             ' Logファイルの内容を展開する
             Dim strSeparate() As String = strLogs(intLogs).Split(vbTab)
 

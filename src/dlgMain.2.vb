@@ -13,10 +13,9 @@ Partial Public Class dlgMain
                 Me.Close()
             End If
         ElseIf m.Msg = &H112 Then
-            Dim wParam As System.IntPtr = m.WParam
             ' The low four bits of the system command are used by the system, so they are masked
             ' off before matching the move command.
-            If (wParam.ToInt32() And &HFFF0) = &HF010 Then
+            If (m.WParam.ToInt32() And &HFFF0) = &HF010 Then
                 m.Result = System.IntPtr.Zero
                 Return
             End If
@@ -29,8 +28,7 @@ Partial Public Class dlgMain
         If m.Msg <> &H84 Then Return
         Me.intMsg = m.Result.ToInt32()
 
-        Dim result As System.IntPtr = m.Result
-        Select Case result.ToInt32()
+        Select Case m.Result.ToInt32()
             Case &H14
                 m.Result = New System.IntPtr(1)
             Case &H1

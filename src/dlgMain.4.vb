@@ -375,11 +375,11 @@ Partial Public Class dlgMain
 
         If dgv Is dgvDateSchedule Then
             '日付スケジュール
-            cmsCut.Enabled = Convert.ToBoolean(dgv.Columns(dgv.CurrentCell.ColumnIndex).Name = "ScheduleColumn")
+            cmsCut.Enabled = (dgv.Columns(dgv.CurrentCell.ColumnIndex).Name = "ScheduleColumn")
             ' Only the first three columns of the date grid are copyable, by index rather than by
             ' name.
-            cmsCopy.Enabled = Convert.ToBoolean(dgv.CurrentCell.ColumnIndex < 3)
-            cmsPaste.Enabled = Clipboard.ContainsText And Convert.ToBoolean(dgv.Columns(dgv.CurrentCell.ColumnIndex).Name = "ScheduleColumn")
+            cmsCopy.Enabled = (dgv.CurrentCell.ColumnIndex < 3)
+            cmsPaste.Enabled = Clipboard.ContainsText And (dgv.Columns(dgv.CurrentCell.ColumnIndex).Name = "ScheduleColumn")
             cmsSearch.Visible = True
             cmsColor.Enabled = cmsCut.Enabled
             cmsClear.Enabled = cmsCut.Enabled
@@ -406,9 +406,9 @@ Partial Public Class dlgMain
 
         ElseIf dgv Is dgvTimeSchedule Then
             '時間別スケジュール
-            cmsCut.Enabled = Convert.ToBoolean(dgv.Columns(dgv.CurrentCell.ColumnIndex).Name = "ScheduleColumn")
+            cmsCut.Enabled = (dgv.Columns(dgv.CurrentCell.ColumnIndex).Name = "ScheduleColumn")
             cmsCopy.Enabled = True
-            cmsPaste.Enabled = Clipboard.ContainsText And Convert.ToBoolean(dgv.Columns(dgv.CurrentCell.ColumnIndex).Name = "ScheduleColumn")
+            cmsPaste.Enabled = Clipboard.ContainsText And (dgv.Columns(dgv.CurrentCell.ColumnIndex).Name = "ScheduleColumn")
             cmsSearch.Visible = False
             cmsColor.Enabled = cmsCut.Enabled
             cmsClear.Enabled = cmsCut.Enabled
@@ -425,18 +425,18 @@ Partial Public Class dlgMain
 
         ElseIf dgv Is dgvMemo Then
 
-            cmsCut.Enabled = Convert.ToBoolean(dgv.CurrentCell.ColumnIndex = dgv.Columns("MemoColumn1").Index) Or Convert.ToBoolean(dgv.CurrentCell.ColumnIndex = dgv.Columns("MemoColumn2").Index) Or Convert.ToBoolean(dgv.CurrentCell.ColumnIndex = dgv.Columns("LimitColumn").Index)
-            cmsCopy.Enabled = Convert.ToBoolean(dgv.CurrentCell.ColumnIndex <> dgv.Columns("TodoCheckColumn").Index) And Convert.ToBoolean(dgv.CurrentCell.ColumnIndex <> dgv.Columns("IconColumn").Index)
-            cmsPaste.Enabled = Clipboard.ContainsText And Convert.ToBoolean(dgv.Columns(dgv.CurrentCell.ColumnIndex).Name.Contains("MemoColumn"))
+            cmsCut.Enabled = (dgv.CurrentCell.ColumnIndex = dgv.Columns("MemoColumn1").Index) Or (dgv.CurrentCell.ColumnIndex = dgv.Columns("MemoColumn2").Index) Or (dgv.CurrentCell.ColumnIndex = dgv.Columns("LimitColumn").Index)
+            cmsCopy.Enabled = (dgv.CurrentCell.ColumnIndex <> dgv.Columns("TodoCheckColumn").Index) And (dgv.CurrentCell.ColumnIndex <> dgv.Columns("IconColumn").Index)
+            cmsPaste.Enabled = Clipboard.ContainsText And (dgv.Columns(dgv.CurrentCell.ColumnIndex).Name.Contains("MemoColumn"))
             cmsSearch.Visible = False
             cmsColor.Enabled = (dgv.CurrentCell.ColumnIndex = dgv.Columns("MemoColumn1").Index) Or (dgv.CurrentCell.ColumnIndex = dgv.Columns("MemoColumn2").Index)
             cmsClear.Enabled = cmsCut.Enabled
 
 
             cmsUp.Visible = True
-            cmsUp.Enabled = Convert.ToBoolean(dgv.CurrentCell.RowIndex <> 0)
+            cmsUp.Enabled = (dgv.CurrentCell.RowIndex <> 0)
             cmsDown.Visible = True
-            cmsDown.Enabled = Convert.ToBoolean(dgv.CurrentCell.RowIndex <> dgv.Rows.Count - 1)
+            cmsDown.Enabled = (dgv.CurrentCell.RowIndex <> dgv.Rows.Count - 1)
             cmsRowInsert.Visible = Settings.Instance.TodoMode Or Settings.Instance.ShowTarget
             cmsRowDelete.Visible = Settings.Instance.TodoMode Or Settings.Instance.ShowTarget
             cmsRowDelete.Enabled = True

@@ -151,7 +151,7 @@ Partial Public Class dlgMain
         End If
 
         '予定------------------------------------------------------------------------------------------------------
-        SetUndoTypeNone(dgvType, dgvType.CurrentCell.RowIndex, dgvType.Columns("MemoColumn1").Index, CStr(TodolistDialog.txtTodo.Text), dgvType.CurrentRow.Cells("MemoColumn1").Style.ForeColor)
+        SetUndoTypeNone(dgvType, dgvType.CurrentCell.RowIndex, dgvType.Columns("MemoColumn1").Index, TodolistDialog.txtTodo.Text, dgvType.CurrentRow.Cells("MemoColumn1").Style.ForeColor)
         dgvMemo.Rows(dgvMemo.CurrentCell.RowIndex).Cells("MemoColumn1").Value = TodolistDialog.txtTodo.Text
 
         'アイコン---------------------------------------------------------------------------------------------------
@@ -336,7 +336,7 @@ Partial Public Class dlgMain
         Dim NewString As String = TextBoxEditingControl.Text
 
         '変更チェック
-        ChangeFlag = CBool(OldString <> NewString)
+        ChangeFlag = (OldString <> NewString)
 
         '変更が無ければ中断
         If Not ChangeFlag Then Exit Sub
@@ -391,7 +391,7 @@ Partial Public Class dlgMain
         Dim NewString As String = TextBoxEditingControl.Text
 
         '変更チェック
-        ChangeFlag = CBool(OldString <> NewString)
+        ChangeFlag = (OldString <> NewString)
 
         '変更が無ければ中断
         If Not ChangeFlag Then Exit Sub
@@ -443,7 +443,7 @@ Partial Public Class dlgMain
             Dim NewString As String = TextBoxEditingControl.Text
 
             '変更チェック
-            ChangeFlag = CBool(OldString <> NewString)
+            ChangeFlag = (OldString <> NewString)
 
             '変更が無ければ中断
             If Not ChangeFlag Then Exit Sub
@@ -464,7 +464,7 @@ Partial Public Class dlgMain
             Dim NewString As Date = DateTimePickerEditingControl.Value
 
             '変更チェック
-            ChangeFlag = CBool(OldString <> NewString) Or ChangeFlag
+            ChangeFlag = (OldString <> NewString) Or ChangeFlag
 
             '変更が無ければ中断
             If Not ChangeFlag Then Exit Sub
@@ -491,7 +491,7 @@ Partial Public Class dlgMain
                 e.CellStyle.SelectionBackColor = e.CellStyle.BackColor
 
                 Dim Today As Date = Date.Now.Date
-                For ColorIndex As Integer = 0 To CInt(Settings.Instance.LimitDay.Length) - 1
+                For ColorIndex As Integer = 0 To Settings.Instance.LimitDay.Length - 1
                     If Today.AddDays(Settings.Instance.LimitDay(ColorIndex)) >= CDate(dgvMemo.Rows(e.RowIndex).Cells("LimitColumn").Value).Date Then
                         e.CellStyle.BackColor = Settings.Instance.LimitColor(ColorIndex)
                         e.CellStyle.SelectionBackColor = e.CellStyle.BackColor

@@ -87,7 +87,7 @@ Partial Public Class dlgMain
    ''' </summary>
    Private Sub txtDiary_Validating(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles txtDiary.Validating
 
-      Dim blnDiary As Boolean = Convert.ToBoolean(txtDiary.Text <> "")
+      Dim blnDiary As Boolean = (txtDiary.Text <> "")
 
       For i As Integer = dgvDateSchedule.CurrentRow.Index To 0 Step -1
          ' 選択行より上にある同一日付の日記有無列を更新
@@ -268,13 +268,13 @@ Partial Public Class dlgMain
       If Settings.Instance.SplitterDistance1 <= 0 Then
          scView1.SplitterDistance = CInt(scView1.Height * 1 / 2)
       Else
-         scView1.SplitterDistance = CInt(Settings.Instance.SplitterDistance1)
+         scView1.SplitterDistance = Settings.Instance.SplitterDistance1
       End If
 
       If Settings.Instance.SplitterDistance2 <= 0 Then
          scView2.SplitterDistance = CInt(scView2.Height * 1 / 2)
       Else
-         scView2.SplitterDistance = CInt(Settings.Instance.SplitterDistance2)
+         scView2.SplitterDistance = Settings.Instance.SplitterDistance2
       End If
 
       scView1.Panel2Collapsed = Not (Settings.Instance.TimeScheduleVisible Or Settings.Instance.MemoVisible)
@@ -328,10 +328,10 @@ Partial Public Class dlgMain
       tsInfo1.Items.Clear()
 
       ' ツールストリップ配置設定
-      tstxtYear.Alignment = Math.Abs(Convert.ToInt32(Convert.ToBoolean(Settings.Instance.AppPlace Mod 2 = 0)))
+      tstxtYear.Alignment = Convert.ToInt32(Settings.Instance.AppPlace Mod 2 = 0)
       ' Convert.ToInt32(True) is 1 and Math.Abs also covers -1, so the result is always 0 (Left)
       ' or 1 (Right).
-      tsbtnPrevYear.Alignment = Math.Abs(Convert.ToInt32(Convert.ToBoolean(Settings.Instance.AppPlace Mod 2 = 1)))
+      tsbtnPrevYear.Alignment = Convert.ToInt32(Settings.Instance.AppPlace Mod 2 = 1)
       tsbtnPrevMonth.Alignment = tsbtnPrevYear.Alignment
       tsbtnPrevWeek.Alignment = tsbtnPrevYear.Alignment
       tsbtnToday.Alignment = tsbtnPrevYear.Alignment
@@ -404,7 +404,7 @@ Partial Public Class dlgMain
       ' StringColor must hold at least eight entries.
       For iColor As Integer = 0 To 7
          MenuItem = New ToolStripMenuItem()
-         MenuItem.Text = Settings.Instance.StringColor(iColor).Name.ToString()
+         MenuItem.Text = Settings.Instance.StringColor(iColor).Name
          MenuItem.Size = New Size(152, 22)
          MenuItem.Image = My.Resources.ColorIcon
          MenuItem.ImageScaling = ToolStripItemImageScaling.None
@@ -603,7 +603,7 @@ Partial Public Class dlgMain
       dgvDateSchedule.Columns("ScheduleColumn").FillWeight = 100
 
       ' 旧暦表示
-      dgvDateSchedule.Columns("JapaneseLunisolarColumn").Visible = Convert.ToBoolean(Settings.Instance.JapaneseLunisolarVisible = 2)
+      dgvDateSchedule.Columns("JapaneseLunisolarColumn").Visible = (Settings.Instance.JapaneseLunisolarVisible = 2)
 
       ' 時間比較表示
       dgvDateSchedule.Columns("CheckColumn").Visible = Settings.Instance.TimeCheckVisible

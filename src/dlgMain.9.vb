@@ -154,7 +154,7 @@ Partial Public Class dlgMain
 				' has schedule text.
 				strSchedule = strSchedule & row.Cells("ScheduleColumn").Value
 			Next
-			Return Convert.ToBoolean(strSchedule <> "")
+			Return strSchedule <> ""
 		End If
 	End Function
 
@@ -238,12 +238,10 @@ Partial Public Class dlgMain
 				' Each regular schedule line needs at least two tab-separated fields, or this
 				' index throws.
 				Dim strText As String = strRegular(l).Split(ControlChars.Tab)(1)
-				Dim blnExist As Boolean = False
 				If CheckDateSchedule(strTerm, strText, New String() {strDate, ""}) Then
 					' If the date text already appears anywhere in the file, the entry is appended
 					' with an empty date field instead of repeating the date.
-					If strSchedule.Contains(strDate) Then blnExist = True
-					If blnExist Then
+					If strSchedule.Contains(strDate) Then
 						strSchedule = strSchedule & vbTab & strText & vbCrLf
 					Else
 						strSchedule = strSchedule & strDate & vbTab & strText & vbCrLf

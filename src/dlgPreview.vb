@@ -296,10 +296,7 @@ Public Class dlgPreview
         Dim Y As Single = e.MarginBounds.Top
         Dim YB As Single = e.MarginBounds.Bottom
 
-        ' ｶｽﾀﾑ ﾍﾝｿｳ
-        Dim vsHenso As String = StrDup(10, " ")
-
-        Dim MonthWidth As Integer = CInt(CType(dgv.Columns("DateColumn"), DataGridViewColumn).Width + CType(dgv.Columns("ScheduleColumn"), DataGridViewColumn).Width) * udViewMonth.Value
+        Dim MonthWidth As Integer = (dgv.Columns("DateColumn").Width + dgv.Columns("ScheduleColumn").Width) * udViewMonth.Value
 
         ' Converts grid pixel width to page width, capped at 1 so output never enlarges. For
         ' example, (80 + 200) * 6 = 1680 against a margin width of 1000 gives about 0.595.
@@ -378,10 +375,10 @@ Public Class dlgPreview
 
                 ' This is the right edge of month no. Subtracting the schedule width gives the
                 ' divider between date and schedule.
-                Dim wkscheduleno As Integer = (CType(dgv.Columns("DateColumn"), DataGridViewColumn).Width + CType(dgv.Columns("ScheduleColumn"), DataGridViewColumn).Width) * no
+                Dim wkscheduleno As Integer = (dgv.Columns("DateColumn").Width + dgv.Columns("ScheduleColumn").Width) * no
 
                 e.Graphics.DrawLine(Pens.Black, New PointF(X + wkscheduleno * ScaleOld, Y + InfoRowCount * RWidth), New PointF(X + wkscheduleno * ScaleOld, Y + (wkSchedule + InfoRowCount) * RWidth))
-                e.Graphics.DrawLine(Pens.Black, New PointF(X + (wkscheduleno - CType(dgv.Columns("ScheduleColumn"), DataGridViewColumn).Width) * ScaleOld, Y + InfoRowCount * RWidth), New PointF(X + (wkscheduleno - CType(dgv.Columns("ScheduleColumn"), DataGridViewColumn).Width) * ScaleOld, Y + (wkSchedule + InfoRowCount) * RWidth))
+                e.Graphics.DrawLine(Pens.Black, New PointF(X + (wkscheduleno - dgv.Columns("ScheduleColumn").Width) * ScaleOld, Y + InfoRowCount * RWidth), New PointF(X + (wkscheduleno - dgv.Columns("ScheduleColumn").Width) * ScaleOld, Y + (wkSchedule + InfoRowCount) * RWidth))
 
             Next
 
@@ -401,7 +398,7 @@ Public Class dlgPreview
 
             For no As Integer = 0 To CInt(udViewMonth.Value - 1)
 
-                Dim dtlX As Integer = (CInt(CType(dgv.Columns("DateColumn"), DataGridViewColumn).Width + CType(dgv.Columns("ScheduleColumn"), DataGridViewColumn).Width)) * no
+                Dim dtlX As Integer = (dgv.Columns("DateColumn").Width + dgv.Columns("ScheduleColumn").Width) * no
                 Dim dtlY As Integer = InfoRowCount
 
                 Dim wkDate As DateTime = New DateTime(CInt(udTerm1.Value), CInt(udTerm2.Value), 1)
@@ -430,7 +427,7 @@ Public Class dlgPreview
                         drawColor = Color.Black
                     End If
 
-                    Dim wkFont As Font = GetFont(e, CStr(dgvc.Value), baseFont, (CInt(dgv.Columns("DateColumn").Width) * ScaleOld))
+                    Dim wkFont As Font = GetFont(e, CStr(dgvc.Value), baseFont, (dgv.Columns("DateColumn").Width * ScaleOld))
                     sf.Alignment = StringAlignment.Center
                     Using textBrush As New SolidBrush(drawColor)
                         e.Graphics.DrawString(CStr(dgvc.Value), wkFont, textBrush, X + dtlX * ScaleOld + dgv.Columns("DateColumn").Width * ScaleOld / 2 + CellInnerMargin, Y + dtlY * RWidth + RWidth / 2, sf)
@@ -447,7 +444,7 @@ Public Class dlgPreview
                         drawColor = Color.Black
                     End If
 
-                    wkFont = GetFont(e, CStr(dgvc.Value), baseFont, (CInt(dgv.Columns("ScheduleColumn").Width) * ScaleOld))
+                    wkFont = GetFont(e, CStr(dgvc.Value), baseFont, (dgv.Columns("ScheduleColumn").Width * ScaleOld))
                     sf.Alignment = StringAlignment.Near
 
                     Using textBrush As New SolidBrush(drawColor)

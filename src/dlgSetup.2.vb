@@ -17,8 +17,6 @@ Partial Public Class dlgSetup
 
         RestoreFlag = False
 
-        InitializedFlag = False
-
         InitializedFlag = True
 
         ' この呼び出しは、Windows フォーム デザイナで必要です。
@@ -145,8 +143,6 @@ Partial Public Class dlgSetup
 
         Me.dgvAlarm.ShowEditingIcon = False
 
-        Me.dgvAlarm.ColumnHeadersHeightSizeMode = DataGridViewColumnHeadersHeightSizeMode.DisableResizing
-
         Me.dgvAlarm.SelectionMode = DataGridViewSelectionMode.FullRowSelect
 
         Me.dgvAlarm.DefaultCellStyle.SelectionForeColor = GetForeColor()
@@ -244,7 +240,7 @@ Partial Public Class dlgSetup
         Settings.Instance.FormStickOut = Convert.ToInt32(udFormStickOut.Value)
 
         ' Stores 1 when rbShowWay2 is checked, otherwise 0.
-        Settings.Instance.ShowWay = Math.Abs(If(rbShowWay2.Checked, 1, 0))
+        Settings.Instance.ShowWay = If(rbShowWay2.Checked, 1, 0)
 
         Settings.Instance.ShowIdleTime = udShowIdelTime.Value
 

@@ -249,7 +249,7 @@ Partial Public Class dlgSetup
         'フォームに合わせて位置を微調整する
         Dim rctName As New RectangleF
         ' The name starts 5 px right of the swatch.
-        rctName.X = CType(rctJikan.Right + 5, Single)
+        rctName.X = rctJikan.Right + 5
         rctName.Y = e.Bounds.Y + 1
         rctName.Width = e.Bounds.Width - rctJikan.Width
         rctName.Height = e.Bounds.Height
@@ -438,7 +438,7 @@ Partial Public Class dlgSetup
     End Sub
 
     Private Sub CheckBox_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkTodoMode.CheckedChanged, chkShowTarget.CheckedChanged
-        chkMultiColumns.Enabled = Not CBool(chkShowTarget.Checked Or chkTodoMode.Checked)
+        chkMultiColumns.Enabled = Not (chkShowTarget.Checked Or chkTodoMode.Checked)
         dgvLimit.Enabled = chkTodoMode.Checked
         ' DataGridView does not grey its text when disabled, so the grey and black fore colours
         ' give it that look here.
@@ -496,7 +496,7 @@ Partial Public Class dlgSetup
 
         ' EditingControl is Nothing when the cell is not in edit mode, so there is nothing to
         ' check.
-        If CType(ctrlTextBox Is Nothing, Boolean) = True Then
+        If ctrlTextBox Is Nothing Then
             '編集コントロールなし
             Exit Sub
         End If
@@ -532,7 +532,7 @@ Partial Public Class dlgSetup
 
         chkShowTarget.Enabled = Not chkMultiColumns.Checked
         chkTodoMode.Enabled = Not chkMultiColumns.Checked
-        chkMultiColumns.Enabled = Not CBool(chkShowTarget.Checked Or chkTodoMode.Checked)
+        chkMultiColumns.Enabled = Not (chkShowTarget.Checked Or chkTodoMode.Checked)
 
         btnLimitAdd.Enabled = False
         btnLimitDelete.Enabled = False

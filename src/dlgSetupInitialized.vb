@@ -228,9 +228,7 @@ Partial Public Class dlgSetup
 
     Private Sub SettpStringColor()
         lbColor.Items.Clear()
-        Dim ColorList As System.Reflection.MemberInfo() = GetType(Color).GetProperties()
-
-        For Each PropInfo As System.Reflection.MemberInfo In ColorList
+        For Each PropInfo As System.Reflection.MemberInfo In GetType(Color).GetProperties()
             Dim Clr As Color = Color.FromName(PropInfo.Name)
             ' Color.FromName on a non-color property of Color (such as Name or IsEmpty) yields
             ' all-zero ARGB, so this filter keeps only the named colors.
