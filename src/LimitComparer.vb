@@ -19,18 +19,18 @@ Public Class LimitComparer
 
         ' Emptiness is judged on the displayed text, but two present limits compare by their
         ' underlying Value.
-        Dim nextString As String = CStr(left.Cells("LimitColumn").FormattedValue)
-        Dim prevString As String = CStr(right.Cells("LimitColumn").FormattedValue)
+        Dim leftString As String = CStr(left.Cells("LimitColumn").FormattedValue)
+        Dim rightString As String = CStr(right.Cells("LimitColumn").FormattedValue)
 
-        Dim bothEmpty As Boolean = nextString = "" And prevString = ""
+        Dim bothEmpty As Boolean = leftString = "" And rightString = ""
         If bothEmpty Then
-            nextString = Convert.ToString(left.Cells("MemoColumn1").Value)
-            prevString = Convert.ToString(right.Cells("MemoColumn1").Value)
+            leftString = Convert.ToString(left.Cells("MemoColumn1").Value)
+            rightString = Convert.ToString(right.Cells("MemoColumn1").Value)
 
-            If nextString = "" Then
+            If leftString = "" Then
                 ' Two rows with no memo text are equal, as a row is to itself.
-                result = If(prevString = "", 0, 1)
-            ElseIf prevString = "" Then
+                result = If(rightString = "", 0, 1)
+            ElseIf rightString = "" Then
                 result = -1
             Else
                 ' Convert.ToInt16 throws on an index above 32767 or a non-numeric value.
@@ -39,9 +39,9 @@ Public Class LimitComparer
             End If
 
         Else
-            If nextString = "" Then
+            If leftString = "" Then
                 result = 1
-            ElseIf prevString = "" Then
+            ElseIf rightString = "" Then
                 result = -1
             Else
                 result = cultureComparer.Compare(left.Cells("LimitColumn").Value, right.Cells("LimitColumn").Value)

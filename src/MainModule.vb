@@ -153,17 +153,17 @@ Module MainModule
 		End Try
 	End Sub
 	Public Function CheckDateSchedule(strDate As String, strName As String, strSchedule As String()) As Boolean
-		Dim scheduleDate As String
-		Dim startDate As String
+		Dim scheduleWeekday As String
+		Dim startWeekday As String
 
 		' The "第n" pattern is tested before the plain weekday pattern, which would also match it.
 		If Regex.IsMatch(strDate, "第[1-5][日月火水木金土]曜日") Then
 			' strSchedule(0) must parse with CDate; the day of month is read from characters 8-9,
 			' so dates are expected as yyyy/MM/dd.
-			scheduleDate = WEEKDAY_STRING.Substring(Weekday(CDate(strSchedule(0)), FirstDayOfWeek.Sunday) - 1, 1)
+			scheduleWeekday = WEEKDAY_STRING.Substring(Weekday(CDate(strSchedule(0)), FirstDayOfWeek.Sunday) - 1, 1)
 			' (day - 1) \ 7 gives the week of the month counted from zero; day 15 gives 2,
 			' matching "第3".
-			If scheduleDate = strDate.Substring(2, 1) _
+			If scheduleWeekday = strDate.Substring(2, 1) _
 				AndAlso (((CInt(strSchedule(0).Substring(8, 2)) - 1) \ 7) = (CInt(strDate.Substring(1, 1)) - 1)) Then
 				' An empty name in strSchedule(1) matches every name.
 				If strSchedule(1) = "" Or strSchedule(1) = strName Then
@@ -171,8 +171,8 @@ Module MainModule
 				End If
 			End If
 		ElseIf Regex.IsMatch(strDate, "[日月火水木金土]曜日") Then
-			startDate = WEEKDAY_STRING.Substring(Weekday(CDate(strSchedule(0)), FirstDayOfWeek.Sunday) - 1, 1)
-			If startDate = strDate.Substring(0, 1) Then
+			startWeekday = WEEKDAY_STRING.Substring(Weekday(CDate(strSchedule(0)), FirstDayOfWeek.Sunday) - 1, 1)
+			If startWeekday = strDate.Substring(0, 1) Then
 				If strSchedule(1) = "" Or strSchedule(1) = strName Then
 					Return True
 				End If
@@ -249,7 +249,7 @@ Module MainModule
 	End Function
 	Public Function GetHolidayName(strHoliday() As String, strDate As String, intWeekday As Integer, intYear As Integer) As String
 		Dim strField() As String
-		Dim SpringDay, WeekNo, Week As Integer
+		Dim SpringDay, WeekNo, DayOfMonth As Integer
 		Dim FallDay As Integer
 		For i As Integer = 0 To strHoliday.Length - 1
 			If strHoliday(i).Contains(strDate) Then
@@ -258,8 +258,8 @@ Module MainModule
 				Return strField(1)
 			ElseIf strHoliday(i).Contains("第") And strHoliday(i).Contains(strDate.Substring(0, 3)) And intWeekday = 2 Then
 				WeekNo = CInt(strHoliday(i).Substring(4, 1))
-				Week = CInt(strDate.Substring(3, 2))
-				If ((WeekNo * 7) >= Week And ((WeekNo - 1) * 7) < Week) Then
+				DayOfMonth = CInt(strDate.Substring(3, 2))
+				If ((WeekNo * 7) >= DayOfMonth And ((WeekNo - 1) * 7) < DayOfMonth) Then
 					strField = strHoliday(i).Split(Chr(Keys.Tab))
 					Return strField(1)
 				End If

@@ -46,8 +46,8 @@ Module PrintModule
         Dim Ret As New PrintMargin
         Dim wmm As Int32
         Dim hmm As Int32
-        Dim wdpi As Single
-        Dim hdpi As Single
+        Dim wdpmm As Single
+        Dim hdpmm As Single
         Dim wd As Int32
         Dim hd As Int32
 
@@ -56,22 +56,22 @@ Module PrintModule
         hmm = GetDeviceCaps(handle, VERTSIZE)
         w = GetDeviceCaps(handle, HORZRES)
         h = GetDeviceCaps(handle, VERTRES)
-        ' This is pixels per millimetre, not per inch. For example, 4800 px over 203 mm gives
-        ' about 23.6, so every later division yields millimetres.
-        wdpi = CSng(w / wmm)
-        hdpi = CSng(h / hmm)
+        ' Pixels per millimetre: for example, 4800 px over 203 mm gives about 23.6, so every later
+        ' division yields millimetres.
+        wdpmm = CSng(w / wmm)
+        hdpmm = CSng(h / hmm)
 
         ' ページの左・上の余白
         Ret.Left = GetDeviceCaps(handle, PHYSICALOFFSETX)
         Ret.Top = GetDeviceCaps(handle, PHYSICALOFFSETY)
-        Ret.Left = CInt(Ret.Left / wdpi)
-        Ret.Top = CInt(Ret.Top / hdpi)
+        Ret.Left = CInt(Ret.Left / wdpmm)
+        Ret.Top = CInt(Ret.Top / hdpmm)
 
         ' ページの縦・横サイズ
         wd = GetDeviceCaps(handle, PHYSICALWIDTH)
         hd = GetDeviceCaps(handle, PHYSICALHEIGHT)
-        Ret.PaperWidth = CInt(wd / wdpi)
-        Ret.PaperHeight = CInt(hd / hdpi)
+        Ret.PaperWidth = CInt(wd / wdpmm)
+        Ret.PaperHeight = CInt(hd / hdpmm)
 
         ' ページの右・下の余白
         Ret.Right = Ret.PaperWidth - Ret.Left - wmm
@@ -138,26 +138,26 @@ Module PrintModule
     End Function
 
     '文字数に会わせてフォントサイズを小さくする'
-    Public Function GetFont(ByVal e As PrintPageEventArgs, ByVal pString As String, ByVal strFont As Font, ByVal Width As Single) As Font
-        Dim strFont2 As Font = strFont
+    Public Function GetFont(ByVal e As PrintPageEventArgs, ByVal pString As String, ByVal baseFont As Font, ByVal Width As Single) As Font
+        Dim fitFont As Font = baseFont
 
         ' Shrinks by 0.1 pt until the text plus the inner margin on both sides fits. For example,
-        ' a 100-wide cell holds text measuring up to 94. Returns strFont itself when it already
+        ' a 100-wide cell holds text measuring up to 94. Returns baseFont itself when it already
         ' fits.
-        Do While Width < e.Graphics.MeasureString(pString, strFont2).Width + (CellInnerMargin * 2)
+        Do While Width < e.Graphics.MeasureString(pString, fitFont).Width + (CellInnerMargin * 2)
             ' Stops before the size would drop below zero, returning the last font even if the
             ' text still overflows.
-            If strFont2.Size - 0.1 < 0 Then
+            If fitFont.Size - 0.1 < 0 Then
                 Exit Do
             End If
 
-            ' Every shrunk font uses FontType in regular style, whatever strFont's family and
+            ' Every shrunk font uses FontType in regular style, whatever baseFont's family and
             ' style were. Each font shrunk here is disposed when the next replaces it.
-            Dim wkFont As Font = New Font(FontType, strFont2.Size - 0.1)
-            If strFont2 IsNot strFont Then strFont2.Dispose()
-            strFont2 = wkFont
+            Dim wkFont As Font = New Font(FontType, fitFont.Size - 0.1)
+            If fitFont IsNot baseFont Then fitFont.Dispose()
+            fitFont = wkFont
         Loop
 
-        GetFont = strFont2
+        GetFont = fitFont
     End Function
 End Module

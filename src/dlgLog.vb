@@ -424,7 +424,7 @@ Public Class dlgLog
 
 
         intRow = 0
-        Dim strTimeScheduleFileName As String = dgvDateSchedule.Rows(intRow).Tag.ToString() & Convert.ToString(dgvDateSchedule.Rows(intRow).Cells("DateColumn").Value).Split("("c)(0)
+        Dim strRowDate As String = dgvDateSchedule.Rows(intRow).Tag.ToString() & Convert.ToString(dgvDateSchedule.Rows(intRow).Cells("DateColumn").Value).Split("("c)(0)
         Dim strLogs() As String = System.IO.File.ReadAllLines(System.IO.Path.Combine(MainModule.strPath, "Log.dat"))
         Dim strDuplication As String = ""
         ' The row cursor only moves forward, so Log.dat lines must be in ascending date order. A
@@ -442,7 +442,7 @@ Public Class dlgLog
             End If
 
             ' 同一日付の行まで移動する
-            Do While Date.Parse(strSeparate(0)) <> Date.Parse(strTimeScheduleFileName)
+            Do While Date.Parse(strSeparate(0)) <> Date.Parse(strRowDate)
                 ' 次の行へ
                 intRow += 1
 
@@ -452,13 +452,13 @@ Public Class dlgLog
                     Continue For
                 End If
 
-                strTimeScheduleFileName = dgvDateSchedule.Rows(intRow).Tag.ToString() & Convert.ToString(dgvDateSchedule.Rows(intRow).Cells("DateColumn").Value).Split("("c)(0)
+                strRowDate = dgvDateSchedule.Rows(intRow).Tag.ToString() & Convert.ToString(dgvDateSchedule.Rows(intRow).Cells("DateColumn").Value).Split("("c)(0)
             Loop
 
             ' 同一日付の最終行まで移動する
             Do While intRow < dgvDateSchedule.Rows.Count - 1
-                strTimeScheduleFileName = dgvDateSchedule.Rows(intRow + 1).Tag.ToString() & Convert.ToString(dgvDateSchedule.Rows(intRow + 1).Cells("DateColumn").Value).Split("("c)(0)
-                If Date.Parse(strSeparate(0)) <> Date.Parse(strTimeScheduleFileName) Then
+                strRowDate = dgvDateSchedule.Rows(intRow + 1).Tag.ToString() & Convert.ToString(dgvDateSchedule.Rows(intRow + 1).Cells("DateColumn").Value).Split("("c)(0)
+                If Date.Parse(strSeparate(0)) <> Date.Parse(strRowDate) Then
                     Exit Do
                 End If
                 intRow += 1
@@ -496,7 +496,7 @@ Public Class dlgLog
             strDuplication = strSeparate(0)
 
             If intRow < dgvDateSchedule.Rows.Count Then
-                strTimeScheduleFileName = dgvDateSchedule.Rows(intRow).Tag.ToString() & Convert.ToString(dgvDateSchedule.Rows(intRow).Cells("DateColumn").Value).Split("("c)(0)
+                strRowDate = dgvDateSchedule.Rows(intRow).Tag.ToString() & Convert.ToString(dgvDateSchedule.Rows(intRow).Cells("DateColumn").Value).Split("("c)(0)
             End If
         Next
     End Sub

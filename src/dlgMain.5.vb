@@ -19,7 +19,7 @@ Partial Public Class dlgMain
             Exit Sub
         End If
         If Settings.Instance.TodoMode Or Settings.Instance.ShowTarget Then
-            Dim backcolor As Color
+            Dim tempcolor As Color
             Dim tempval As String
             For i As Integer = 0 To dgv.Columns.Count - 1
                 tempval = Convert.ToString(dgv.Rows(dgv.CurrentCell.RowIndex).Cells(i).Value)
@@ -28,34 +28,34 @@ Partial Public Class dlgMain
                     ' the text "True" or "False". This is the same form used when blanking rows.
                     tempval = Convert.ToString(dgv.Rows(dgv.CurrentCell.RowIndex).Cells(i).FormattedValue)
                 End If
-                backcolor = dgv.Rows(dgv.CurrentCell.RowIndex).Cells(i).Style.ForeColor
+                tempcolor = dgv.Rows(dgv.CurrentCell.RowIndex).Cells(i).Style.ForeColor
                 ' Undo is recorded before each write and carries the value and color the cell is
                 ' about to receive.
                 SetUndoTypeNone(dgv, dgv.CurrentCell.RowIndex, i, CStr(dgv.Rows(dgv.CurrentCell.RowIndex - 1).Cells(i).Value), dgv.Rows(dgv.CurrentCell.RowIndex - 1).Cells(i).Style.ForeColor)
                 dgv.Rows(dgv.CurrentCell.RowIndex).Cells(i).Value = dgv.Rows(dgv.CurrentCell.RowIndex - 1).Cells(i).Value
                 dgv.Rows(dgv.CurrentCell.RowIndex).Cells(i).Style.ForeColor = dgv.Rows(dgv.CurrentCell.RowIndex - 1).Cells(i).Style.ForeColor
 
-                ' tempval and backcolor were captured before the current row was overwritten.
+                ' tempval and tempcolor were captured before the current row was overwritten.
                 ' Reading the current row here would instead copy the row above into both rows.
-                SetUndoTypeNone(dgv, dgv.CurrentCell.RowIndex - 1, i, tempval, backcolor)
+                SetUndoTypeNone(dgv, dgv.CurrentCell.RowIndex - 1, i, tempval, tempcolor)
                 dgv.Rows(dgv.CurrentCell.RowIndex - 1).Cells(i).Value = tempval
-                dgv.Rows(dgv.CurrentCell.RowIndex - 1).Cells(i).Style.ForeColor = backcolor
+                dgv.Rows(dgv.CurrentCell.RowIndex - 1).Cells(i).Style.ForeColor = tempcolor
             Next
             ' The selection follows the moved entry. It may change only after the loop, because
             ' every step indexes through CurrentCell.RowIndex.
             dgv.CurrentCell = dgv.Rows(dgv.CurrentCell.RowIndex - 1).Cells(dgv.CurrentCell.ColumnIndex)
         Else
             Dim tempval As String
-            Dim backcolor As Color
+            Dim tempcolor As Color
             tempval = Convert.ToString(dgv.CurrentCell.Value)
-            backcolor = dgv.CurrentCell.Style.ForeColor
+            tempcolor = dgv.CurrentCell.Style.ForeColor
             SetUndoTypeNone(dgv, dgv.CurrentCell.RowIndex, dgv.CurrentCell.ColumnIndex, CStr(dgv.Rows(dgv.CurrentCell.RowIndex - 1).Cells(dgv.CurrentCell.ColumnIndex).Value), dgv.Rows(dgv.CurrentCell.RowIndex - 1).Cells(dgv.CurrentCell.ColumnIndex).Style.ForeColor)
             dgv.CurrentCell.Value = dgv.Rows(dgv.CurrentCell.RowIndex - 1).Cells(dgv.CurrentCell.ColumnIndex).Value
             dgv.CurrentCell.Style.ForeColor = dgv.Rows(dgv.CurrentCell.RowIndex - 1).Cells(dgv.CurrentCell.ColumnIndex).Style.ForeColor
 
-            SetUndoTypeNone(dgv, dgv.CurrentCell.RowIndex - 1, dgv.CurrentCell.ColumnIndex, tempval, backcolor)
+            SetUndoTypeNone(dgv, dgv.CurrentCell.RowIndex - 1, dgv.CurrentCell.ColumnIndex, tempval, tempcolor)
             dgv.Rows(dgv.CurrentCell.RowIndex - 1).Cells(dgv.CurrentCell.ColumnIndex).Value = tempval
-            dgv.Rows(dgv.CurrentCell.RowIndex - 1).Cells(dgv.CurrentCell.ColumnIndex).Style.ForeColor = backcolor
+            dgv.Rows(dgv.CurrentCell.RowIndex - 1).Cells(dgv.CurrentCell.ColumnIndex).Style.ForeColor = tempcolor
 
             dgv.CurrentCell = dgv.Rows(dgv.CurrentCell.RowIndex - 1).Cells(dgv.CurrentCell.ColumnIndex)
         End If
@@ -82,35 +82,35 @@ Partial Public Class dlgMain
         End If
 
         If Settings.Instance.TodoMode Or Settings.Instance.ShowTarget Then
-            Dim backcolor As Color
+            Dim tempcolor As Color
             Dim tempval As String
             For i As Integer = 0 To dgv.Columns.Count - 1
                 tempval = Convert.ToString(dgv.Rows(dgv.CurrentCell.RowIndex).Cells(i).Value)
                 If i = dgv.Columns("TodoCheckColumn").Index Then
                     tempval = Convert.ToString(dgv.Rows(dgv.CurrentCell.RowIndex).Cells(i).FormattedValue)
                 End If
-                backcolor = dgv.Rows(dgv.CurrentCell.RowIndex).Cells(i).Style.ForeColor
+                tempcolor = dgv.Rows(dgv.CurrentCell.RowIndex).Cells(i).Style.ForeColor
                 SetUndoTypeNone(dgv, dgv.CurrentCell.RowIndex, i, CStr(dgv.Rows(dgv.CurrentCell.RowIndex + 1).Cells(i).Value), dgv.Rows(dgv.CurrentCell.RowIndex + 1).Cells(i).Style.ForeColor)
                 dgv.Rows(dgv.CurrentCell.RowIndex).Cells(i).Value = dgv.Rows(dgv.CurrentCell.RowIndex + 1).Cells(i).Value
                 dgv.Rows(dgv.CurrentCell.RowIndex).Cells(i).Style.ForeColor = dgv.Rows(dgv.CurrentCell.RowIndex + 1).Cells(i).Style.ForeColor
 
-                SetUndoTypeNone(dgv, dgv.CurrentCell.RowIndex + 1, i, tempval, backcolor)
+                SetUndoTypeNone(dgv, dgv.CurrentCell.RowIndex + 1, i, tempval, tempcolor)
                 dgv.Rows(dgv.CurrentCell.RowIndex + 1).Cells(i).Value = tempval
-                dgv.Rows(dgv.CurrentCell.RowIndex + 1).Cells(i).Style.ForeColor = backcolor
+                dgv.Rows(dgv.CurrentCell.RowIndex + 1).Cells(i).Style.ForeColor = tempcolor
             Next
             dgv.CurrentCell = dgv.Rows(dgv.CurrentCell.RowIndex + 1).Cells(dgv.CurrentCell.ColumnIndex)
         Else
             Dim tempval As String
-            Dim backcolor As Color
+            Dim tempcolor As Color
             tempval = Convert.ToString(dgv.CurrentCell.Value)
-            backcolor = dgv.CurrentCell.Style.ForeColor
+            tempcolor = dgv.CurrentCell.Style.ForeColor
             SetUndoTypeNone(dgv, dgv.CurrentCell.RowIndex, dgv.CurrentCell.ColumnIndex, CStr(dgv.Rows(dgv.CurrentCell.RowIndex + 1).Cells(dgv.CurrentCell.ColumnIndex).Value), dgv.Rows(dgv.CurrentCell.RowIndex + 1).Cells(dgv.CurrentCell.ColumnIndex).Style.ForeColor)
             dgv.CurrentCell.Value = dgv.Rows(dgv.CurrentCell.RowIndex + 1).Cells(dgv.CurrentCell.ColumnIndex).Value
             dgv.CurrentCell.Style.ForeColor = dgv.Rows(dgv.CurrentCell.RowIndex + 1).Cells(dgv.CurrentCell.ColumnIndex).Style.ForeColor
 
-            SetUndoTypeNone(dgv, dgv.CurrentCell.RowIndex + 1, dgv.CurrentCell.ColumnIndex, tempval, backcolor)
+            SetUndoTypeNone(dgv, dgv.CurrentCell.RowIndex + 1, dgv.CurrentCell.ColumnIndex, tempval, tempcolor)
             dgv.Rows(dgv.CurrentCell.RowIndex + 1).Cells(dgv.CurrentCell.ColumnIndex).Value = tempval
-            dgv.Rows(dgv.CurrentCell.RowIndex + 1).Cells(dgv.CurrentCell.ColumnIndex).Style.ForeColor = backcolor
+            dgv.Rows(dgv.CurrentCell.RowIndex + 1).Cells(dgv.CurrentCell.ColumnIndex).Style.ForeColor = tempcolor
 
             dgv.CurrentCell = dgv.Rows(dgv.CurrentCell.RowIndex + 1).Cells(dgv.CurrentCell.ColumnIndex)
         End If
@@ -216,13 +216,13 @@ Partial Public Class dlgMain
                     Exit Sub
                 End If
             End If
-            Dim rowcount As Integer = 1
+            Dim referenceIndex As Integer = 1
             ' The undo record gets -1 instead of 1 when the deleted row has the same date as the
             ' row directly above it. Row 0 has no row above, so it always records 1.
             If dgv.CurrentRow.Index <> 0 AndAlso dgv.CurrentRow.Cells("DateColumn").Value = dgv.Rows(dgv.CurrentRow.Index - 1).Cells("DateColumn").Value Then
-                rowcount = -1
+                referenceIndex = -1
             End If
-            SetUndoTypeAddRemove(dgv, UndoRedoEX.RowEditType.Remove, dgv.CurrentRow.Index, rowcount)
+            SetUndoTypeAddRemove(dgv, UndoRedoEX.RowEditType.Remove, dgv.CurrentRow.Index, referenceIndex)
             dgv.Rows.RemoveAt(dgv.CurrentRow.Index)
             dgv.Refresh()
             WriteDateSchedule()
@@ -266,12 +266,12 @@ Partial Public Class dlgMain
                 If i > dgv.CurrentRow.Index Then
                     For i2 As Integer = i - 1 To dgv.CurrentCell.RowIndex Step -1
                         Dim tempval As String
-                        Dim backcolor As Color
+                        Dim tempcolor As Color
                         tempval = CStr(dgv.Rows(i2).Cells(dgv.CurrentCell.ColumnIndex).Value)
-                        backcolor = dgv.Rows(i2).Cells(dgv.CurrentCell.ColumnIndex).Style.ForeColor
-                        SetUndoTypeNone(dgv, i2 + 1, dgv.CurrentCell.ColumnIndex, tempval, backcolor)
+                        tempcolor = dgv.Rows(i2).Cells(dgv.CurrentCell.ColumnIndex).Style.ForeColor
+                        SetUndoTypeNone(dgv, i2 + 1, dgv.CurrentCell.ColumnIndex, tempval, tempcolor)
                         dgv.Rows(i2 + 1).Cells(dgv.CurrentCell.ColumnIndex).Value = tempval
-                        dgv.Rows(i2 + 1).Cells(dgv.CurrentCell.ColumnIndex).Style.ForeColor = backcolor
+                        dgv.Rows(i2 + 1).Cells(dgv.CurrentCell.ColumnIndex).Style.ForeColor = tempcolor
                     Next
                     SetUndoTypeNone(dgv, dgv.CurrentCell.RowIndex, dgv.CurrentCell.ColumnIndex, "", Color.Black)
 
@@ -283,12 +283,12 @@ Partial Public Class dlgMain
                 Else
                     For i2 As Integer = i + 1 To dgv.CurrentCell.RowIndex
                         Dim tempval As String
-                        Dim backcolor As Color
+                        Dim tempcolor As Color
                         tempval = CStr(dgv.Rows(i2).Cells(dgv.CurrentCell.ColumnIndex).Value)
-                        backcolor = dgv.Rows(i2).Cells(dgv.CurrentCell.ColumnIndex).Style.ForeColor
-                        SetUndoTypeNone(dgv, i2 - 1, dgv.CurrentCell.ColumnIndex, tempval, backcolor)
+                        tempcolor = dgv.Rows(i2).Cells(dgv.CurrentCell.ColumnIndex).Style.ForeColor
+                        SetUndoTypeNone(dgv, i2 - 1, dgv.CurrentCell.ColumnIndex, tempval, tempcolor)
                         dgv.Rows(i2 - 1).Cells(dgv.CurrentCell.ColumnIndex).Value = tempval
-                        dgv.Rows(i2 - 1).Cells(dgv.CurrentCell.ColumnIndex).Style.ForeColor = backcolor
+                        dgv.Rows(i2 - 1).Cells(dgv.CurrentCell.ColumnIndex).Style.ForeColor = tempcolor
                     Next
                     SetUndoTypeNone(dgv, dgv.CurrentCell.RowIndex, dgv.CurrentCell.ColumnIndex, "", Color.Black)
 
@@ -311,12 +311,12 @@ Partial Public Class dlgMain
         ' cleared, so the column keeps its length.
         For i As Integer = dgv.CurrentRow.Index To dgv.Rows.Count - 2
             Dim tempval As String
-            Dim backcolor As Color
+            Dim tempcolor As Color
             tempval = CStr(dgv.Rows(i + 1).Cells(dgv.CurrentCell.ColumnIndex).Value)
-            backcolor = dgv.Rows(i + 1).Cells(dgv.CurrentCell.ColumnIndex).Style.ForeColor
-            SetUndoTypeNone(dgv, i, dgv.CurrentCell.ColumnIndex, tempval, backcolor)
+            tempcolor = dgv.Rows(i + 1).Cells(dgv.CurrentCell.ColumnIndex).Style.ForeColor
+            SetUndoTypeNone(dgv, i, dgv.CurrentCell.ColumnIndex, tempval, tempcolor)
             dgv.Rows(i).Cells(dgv.CurrentCell.ColumnIndex).Value = tempval
-            dgv.Rows(i).Cells(dgv.CurrentCell.ColumnIndex).Style.ForeColor = backcolor
+            dgv.Rows(i).Cells(dgv.CurrentCell.ColumnIndex).Style.ForeColor = tempcolor
         Next
         SetUndoTypeNone(dgv, dgv.Rows.Count - 1, dgv.CurrentCell.ColumnIndex, "", Color.Black)
         dgv.Rows(dgv.Rows.Count - 1).Cells(dgv.CurrentCell.ColumnIndex).Value = ""

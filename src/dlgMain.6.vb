@@ -253,13 +253,13 @@ Partial Public Class dlgMain
         ' Rows without a year in Tag cannot name a day file and are skipped.
         If dgvDateSchedule.CurrentRow Is Nothing OrElse dgvDateSchedule.CurrentRow.Tag Is Nothing Then Exit Sub
         tstxtYear.Text = CStr(dgvDateSchedule.CurrentRow.Tag)
-        Dim RetStr As String = Convert.ToString(dgvDateSchedule.CurrentRow.Cells("DateColumn").Value)
+        Dim strDayFile As String = Convert.ToString(dgvDateSchedule.CurrentRow.Cells("DateColumn").Value)
         ' The text before the first "(" in DateColumn is joined to the year and parsed. The day's
         ' file is named as eight digits, year, month and day, plus ".dat".
-        RetStr = Format(Convert.ToDateTime(tstxtYear.Text & RetStr.Split("(")(0)), "yyyyMMdd") & ".dat"
+        strDayFile = Format(Convert.ToDateTime(tstxtYear.Text & strDayFile.Split("(")(0)), "yyyyMMdd") & ".dat"
         ' Moving between rows of the same day does not reread the time schedule or diary.
-        If strFileName = RetStr Then Exit Sub
-        strFileName = RetStr
+        If strFileName = strDayFile Then Exit Sub
+        strFileName = strDayFile
         If Settings.Instance.TimeScheduleVisible Then ReadTimeSchedule()
         If Settings.Instance.DiaryVisible Then ReadDiary()
     End Sub
@@ -297,18 +297,18 @@ Partial Public Class dlgMain
                 dgvDateSchedule.Rows.RemoveAt(e.RowIndex)
                 SetUndoTypeAddRemove(dgvDateSchedule, UndoRedoEX.RowEditType.Remove, e.RowIndex, EnterRow)
             Else
-                Dim ThereIsNoContents As Boolean = True
+                Dim NoBlankRow As Boolean = True
                 Dim RowIndex As Integer = dgvDateSchedule.CurrentRow.Index
                 Dim dtDate As Object = dgvDateSchedule.Rows(RowIndex).Cells("DateColumn").Value
                 ' Walk back to the first row of this day.
                 While Not RowIndex = 0 AndAlso dtDate = dgvDateSchedule.Rows(RowIndex - 1).Cells("DateColumn").Value : RowIndex -= 1 : End While
                 ' Any empty schedule cell among the day's rows means a blank row is still there.
                 Do While RowIndex < dgvDateSchedule.Rows.Count
-                    If Convert.ToString(dgvDateSchedule.Rows(RowIndex).Cells("ScheduleColumn").Value) = "" Then ThereIsNoContents = False
+                    If Convert.ToString(dgvDateSchedule.Rows(RowIndex).Cells("ScheduleColumn").Value) = "" Then NoBlankRow = False
                     RowIndex += 1
                     If RowIndex = dgvDateSchedule.Rows.Count OrElse dtDate <> dgvDateSchedule.Rows(RowIndex).Cells("DateColumn").Value Then Exit Do
                 Loop
-                If ThereIsNoContents Then
+                If NoBlankRow Then
                     ' The new row goes after the current row, so it is recorded at Index + 1.
                     SetRowAdd(dgvDateSchedule.CurrentRow.Index)
                     SetUndoTypeAddRemove(dgvDateSchedule, UndoRedoEX.RowEditType.Add, dgvDateSchedule.CurrentRow.Index + 1, -1)
@@ -456,15 +456,15 @@ Partial Public Class dlgMain
             '------------------------------------日付の場合-----------------------------------------------------------
 
             '編集前のセルの日時を取得
-            Dim OldString As Date = CDate(dgvMemo.CurrentCell.Value)
+            Dim OldDate As Date = CDate(dgvMemo.CurrentCell.Value)
 
             '編集後の日時を取得
             Dim DateTimePickerEditingControl As DateTimePicker = CType(dgvMemo.EditingControl, DateTimePicker)
             If DateTimePickerEditingControl Is Nothing Then Exit Sub
-            Dim NewString As Date = DateTimePickerEditingControl.Value
+            Dim NewDate As Date = DateTimePickerEditingControl.Value
 
             '変更チェック
-            ChangeFlag = (OldString <> NewString) Or ChangeFlag
+            ChangeFlag = (OldDate <> NewDate) Or ChangeFlag
 
             '変更が無ければ中断
             If Not ChangeFlag Then Exit Sub

@@ -196,22 +196,22 @@ Partial Public Class dlgMain
             ' back into the grid and are cut from the log text. Exit Do skips the increment, so
             ' the next loop handles this line. Without such a line the log is never merged.
             If Date.Parse(srcLine(0)) >= Date.Parse(strDate) Then
-                Dim srcNotes As String() = System.IO.File.ReadAllLines(Path.Combine(strPath, "Log.dat"))
+                Dim srcLogLines As String() = System.IO.File.ReadAllLines(Path.Combine(strPath, "Log.dat"))
                 Dim intCntB As Integer = 0
 
                 ' Scans back from the end for the last log line dated before the first shown date.
                 ' This assumes the log is in ascending date order. If no line is earlier, intCntB
                 ' ends at -1 and every log line is merged.
-                For intCntB = srcNotes.Length - 1 To 0 Step -1
+                For intCntB = srcLogLines.Length - 1 To 0 Step -1
 
-                    If Date.Parse(srcNotes(intCntB).Split(vbTab)(0)) < Date.Parse(strDate) Then
+                    If Date.Parse(srcLogLines(intCntB).Split(vbTab)(0)) < Date.Parse(strDate) Then
                         Exit For
                     End If
 
                 Next
 
-                For i As Integer = intCntB + 1 To srcNotes.Length - 1
-                    Dim srcLogLine As String() = srcNotes(i).Split(vbTab)
+                For i As Integer = intCntB + 1 To srcLogLines.Length - 1
+                    Dim srcLogLine As String() = srcLogLines(i).Split(vbTab)
 
                     ' A blank date field continues the date of the line before.
                     If srcLogLine(0) = "" Then
@@ -228,7 +228,7 @@ Partial Public Class dlgMain
                     End If
                     ' Replace removes every copy of identical text, then closes the blank line it
                     ' leaves. A blank line left at the start, where the first log line was, goes too.
-                    strLog = strLog.Replace(srcNotes(i).Trim, "").Replace(vbCrLf & vbCrLf, vbCrLf)
+                    strLog = strLog.Replace(srcLogLines(i).Trim, "").Replace(vbCrLf & vbCrLf, vbCrLf)
 
                     If strLog.StartsWith(vbCrLf) Then strLog = strLog.Substring(vbCrLf.Length)
                     fLog = True
@@ -340,7 +340,7 @@ Partial Public Class dlgMain
     ''' out.
     ''' </summary>
     Private Sub WriteDateSchedule()
-        Dim strLog As String = ""
+        Dim strData As String = ""
 
         For Each dr As DataGridViewRow In Me.dgvDateSchedule.Rows
             Dim strSchedule As String = Convert.ToString(dr.Cells("ScheduleColumn").Value)
@@ -364,11 +364,11 @@ Partial Public Class dlgMain
             If fWriteDefault Then
                 strColor = GetColorName(dr.Cells("ScheduleColumn").Style.ForeColor)
 
-                strLog = strLog & strDate & vbTab & strSchedule & vbTab & strColor & vbCrLf
+                strData = strData & strDate & vbTab & strSchedule & vbTab & strColor & vbCrLf
             End If
         Next
 
-        System.IO.File.WriteAllText(Path.Combine(strPath, "Schedule.dat"), strLog)
+        System.IO.File.WriteAllText(Path.Combine(strPath, "Schedule.dat"), strData)
 
     End Sub
 
@@ -408,7 +408,7 @@ Partial Public Class dlgMain
 
     End Sub
     Private Sub WriteTimeSchedule()
-        Dim strLog As String = ""
+        Dim strData As String = ""
         ' Step is 1 for 24 hourly rows and 2 for 48 half-hour rows.
         Dim intCnt As Integer = CInt(Me.dgvTimeSchedule.Rows.Count / 24)
 
@@ -418,17 +418,17 @@ Partial Public Class dlgMain
             If Settings.Instance.ViewTimeIndex = 1 Then
                 Dim strColor2 As String = GetColorName(Me.dgvTimeSchedule.Rows(i + 1).Cells("ScheduleColumn").Style.ForeColor)
                 If Convert.ToString(Me.dgvTimeSchedule.Rows(i).Cells("ScheduleColumn").Value) & Convert.ToString(Me.dgvTimeSchedule.Rows(i + 1).Cells("ScheduleColumn").Value) <> "" Then
-                    strLog = strLog & Convert.ToString(Me.dgvTimeSchedule.Rows(i).Cells("ScheduleColumn").Value) & vbTab & strColor & vbTab & Convert.ToString(Me.dgvTimeSchedule.Rows(i + 1).Cells("ScheduleColumn").Value) & vbTab & strColor2
+                    strData = strData & Convert.ToString(Me.dgvTimeSchedule.Rows(i).Cells("ScheduleColumn").Value) & vbTab & strColor & vbTab & Convert.ToString(Me.dgvTimeSchedule.Rows(i + 1).Cells("ScheduleColumn").Value) & vbTab & strColor2
                 End If
             Else
                 If Convert.ToString(Me.dgvTimeSchedule.Rows(i).Cells("ScheduleColumn").Value) <> "" Then
-                    strLog = strLog & Convert.ToString(Me.dgvTimeSchedule.Rows(i).Cells("ScheduleColumn").Value) & vbTab & strColor
+                    strData = strData & Convert.ToString(Me.dgvTimeSchedule.Rows(i).Cells("ScheduleColumn").Value) & vbTab & strColor
                 End If
             End If
 
             ' Every hour writes a line, even an empty one, so the file always has 24 lines and
             ' line position means the hour.
-            strLog = strLog & vbCrLf
+            strData = strData & vbCrLf
 
         Next
 
@@ -436,13 +436,13 @@ Partial Public Class dlgMain
 
         ' 24 empty hours give 24 CRLF pairs, which is 48 characters. The file is then deleted
         ' instead of written.
-        If strLog.Length = 0 Or strLog.Length = 48 Then
+        If strData.Length = 0 Or strData.Length = 48 Then
             If System.IO.File.Exists(strFilePath) Then
 
                 System.IO.File.Delete(strFilePath)
             End If
         Else
-            System.IO.File.WriteAllText(strFilePath, strLog)
+            System.IO.File.WriteAllText(strFilePath, strData)
         End If
 
     End Sub

@@ -212,14 +212,14 @@ Public Class dlgPreview
         ' The division by 0.254 treats PrintMargin values as millimetres and converts them to the
         ' hundredths of an inch used by MarginBounds and PageBounds. For example, 5 mm becomes
         ' 19.7, then 20.
-        Dim li As PrintMargin = GetPrtMargin(e)
+        Dim prtMargin As PrintMargin = GetPrtMargin(e)
 
         ' 印刷範囲外に余白が設定されているか
         If PreviewFlag = False And _
-            (CInt(li.Left / 0.254) > e.MarginBounds.Left Or _
-            CInt(li.Right / 0.254) > (e.PageBounds.Width - e.MarginBounds.Right) Or _
-            CInt(li.Top / 0.254) > e.MarginBounds.Top Or _
-            CInt(li.Bottom / 0.254) > (e.PageBounds.Height - e.MarginBounds.Bottom)) Then
+            (CInt(prtMargin.Left / 0.254) > e.MarginBounds.Left Or _
+            CInt(prtMargin.Right / 0.254) > (e.PageBounds.Width - e.MarginBounds.Right) Or _
+            CInt(prtMargin.Top / 0.254) > e.MarginBounds.Top Or _
+            CInt(prtMargin.Bottom / 0.254) > (e.PageBounds.Height - e.MarginBounds.Bottom)) Then
 
             ' This runs on every printed page, so the prompt can repeat. Answering No cancels the
             ' whole job.
@@ -242,20 +242,20 @@ Public Class dlgPreview
 
             ' In preview only, this paints white over the unprintable strips after DrawData, so
             ' the preview hides what the printer cannot reach.
-            If CInt(li.Left / 0.254) > e.MarginBounds.Left Then
-                e.Graphics.FillRectangle(Brushes.White, New RectangleF(0, 0, CSng(li.Left / 0.254), CSng(e.PageBounds.Height)))
+            If CInt(prtMargin.Left / 0.254) > e.MarginBounds.Left Then
+                e.Graphics.FillRectangle(Brushes.White, New RectangleF(0, 0, CSng(prtMargin.Left / 0.254), CSng(e.PageBounds.Height)))
             End If
 
-            If CInt(li.Right / 0.254) > (e.PageBounds.Width - e.MarginBounds.Right) Then
-                e.Graphics.FillRectangle(Brushes.White, New RectangleF(CSng(e.PageBounds.Width - li.Right / 0.254), 0, CSng(li.Right / 0.254), CSng(e.PageBounds.Height)))
+            If CInt(prtMargin.Right / 0.254) > (e.PageBounds.Width - e.MarginBounds.Right) Then
+                e.Graphics.FillRectangle(Brushes.White, New RectangleF(CSng(e.PageBounds.Width - prtMargin.Right / 0.254), 0, CSng(prtMargin.Right / 0.254), CSng(e.PageBounds.Height)))
             End If
 
-            If CInt(li.Top / 0.254) > e.MarginBounds.Top Then
-                e.Graphics.FillRectangle(Brushes.White, New RectangleF(0, 0, CSng(e.PageBounds.Width), CSng(li.Top / 0.254)))
+            If CInt(prtMargin.Top / 0.254) > e.MarginBounds.Top Then
+                e.Graphics.FillRectangle(Brushes.White, New RectangleF(0, 0, CSng(e.PageBounds.Width), CSng(prtMargin.Top / 0.254)))
             End If
 
-            If CInt(li.Bottom / 0.254) > (e.PageBounds.Height - e.MarginBounds.Bottom) Then
-                e.Graphics.FillRectangle(Brushes.White, New RectangleF(0, CSng(e.PageBounds.Height - li.Bottom / 0.254), CSng(e.PageBounds.Width), CSng(li.Bottom / 0.254)))
+            If CInt(prtMargin.Bottom / 0.254) > (e.PageBounds.Height - e.MarginBounds.Bottom) Then
+                e.Graphics.FillRectangle(Brushes.White, New RectangleF(0, CSng(e.PageBounds.Height - prtMargin.Bottom / 0.254), CSng(e.PageBounds.Width), CSng(prtMargin.Bottom / 0.254)))
             End If
 
         End If
@@ -316,12 +316,12 @@ Public Class dlgPreview
             Dim dteStart As DateTime = New DateTime(CInt(udTerm1.Value), CInt(udTerm2.Value), 1)
             ' This is the first month of the current page. Starting in January with 6 months per
             ' page, page 2 begins in July.
-            Dim dteEnd As DateTime = dteStart.AddMonths(CInt((CurrentPage - 1) * udViewMonth.Value))
+            Dim dtePageStart As DateTime = dteStart.AddMonths(CInt((CurrentPage - 1) * udViewMonth.Value))
 
             Dim dgvRow As New DataGridViewRow
             For Each dgvRow In dgv.Rows
                 ' If no row matches, dgvRow is left on the last row that was enumerated.
-                If (dgvRow.Tag & CStr(dgvRow.Cells("DateColumn").Value)).ToString.Contains(dteEnd.ToString("yyyy年MM月")) Then
+                If (dgvRow.Tag & CStr(dgvRow.Cells("DateColumn").Value)).ToString.Contains(dtePageStart.ToString("yyyy年MM月")) Then
                     Exit For
                 End If
             Next
@@ -333,12 +333,12 @@ Public Class dlgPreview
 
                 ' The scan continues from where the previous month stopped, counting rows until
                 ' the row with the next month's first day.
-                Dim dteTo As DateTime = dteEnd.AddMonths(no + 1)
-                Dim yo As Integer = 0
+                Dim dteTo As DateTime = dtePageStart.AddMonths(no + 1)
+                Dim intRows As Integer = 0
 
                 Do Until CStr(dgvRow.Cells("DateColumn").Value).Contains(dteTo.ToString("MM月dd日"))
 
-                    yo += 1
+                    intRows += 1
 
                     If dgv.Rows.Count = dgvRow.Index + 1 Then
                         Exit Do
@@ -350,8 +350,8 @@ Public Class dlgPreview
 
                 ' Keeps the largest month's row count, never fewer than 31, so every month shares
                 ' one grid height.
-                If wkSchedule < yo Then
-                    wkSchedule = yo
+                If wkSchedule < intRows Then
+                    wkSchedule = intRows
                 End If
 
             Next

@@ -221,37 +221,37 @@ Partial Public Class dlgSetup
 
         '◇色を表す四角形を描く
         'コンボボックス上の座標を指定
-        Dim rctJikan As New RectangleF
-        rctJikan.X = e.Bounds.X + 3
-        rctJikan.Y = e.Bounds.Y + 3
-        rctJikan.Width = 30
+        Dim rctColor As New RectangleF
+        rctColor.X = e.Bounds.X + 3
+        rctColor.Y = e.Bounds.Y + 3
+        rctColor.Width = 30
         ' The swatch is 30 px wide and inset 3 px. A 17 px item gives it a height of 10.
-        rctJikan.Height = e.Bounds.Height - 7
+        rctColor.Height = e.Bounds.Height - 7
 
         Using br As New SolidBrush(Color.FromName(strColorName))
             e.Graphics.FillRectangle( _
               br, _
-              rctJikan.X, _
-              rctJikan.Y, _
-              rctJikan.Width, _
-              rctJikan.Height)
+              rctColor.X, _
+              rctColor.Y, _
+              rctColor.Width, _
+              rctColor.Height)
         End Using
         Using pn As New Pen(e.ForeColor)
             e.Graphics.DrawRectangle( _
               pn, _
-              rctJikan.X, _
-              rctJikan.Y, _
-              rctJikan.Width, _
-              rctJikan.Height)
+              rctColor.X, _
+              rctColor.Y, _
+              rctColor.Width, _
+              rctColor.Height)
         End Using
 
         '◇色の名前を描く
         'フォームに合わせて位置を微調整する
         Dim rctName As New RectangleF
         ' The name starts 5 px right of the swatch.
-        rctName.X = rctJikan.Right + 5
+        rctName.X = rctColor.Right + 5
         rctName.Y = e.Bounds.Y + 1
-        rctName.Width = e.Bounds.Width - rctJikan.Width
+        rctName.Width = e.Bounds.Width - rctColor.Width
         rctName.Height = e.Bounds.Height
 
         '文字を描く

@@ -168,7 +168,7 @@ Partial Public Class dlgSetup
         Dim dtToday As Date                                     '現在の日時
         Dim CheckDate As Date                                   '処理中の日付
         Dim dtStartDate, dtEndDate As Date                      '開始日付、終了日付
-        Dim CheckCount, CellCount, DateCount As Integer         'ループカウンタ、日数
+        Dim CheckCount, DayCount, DateCount As Integer          'ループカウンタ、日数
         Dim AddStyleFlag As Integer                             '予定追加時のスタイル判定フラグ
 
         For Each gdr As DataGridViewRow In dgvRegularSchedule.Rows
@@ -242,12 +242,12 @@ Partial Public Class dlgSetup
 
                 ' With one year each way this is about 730 days. The loop stops one day short of
                 ' dtEndDate.
-                CellCount = DateDiff(DateInterval.Day, dtStartDate, dtEndDate)      '開始日付から終了日付までの日数
+                DayCount = DateDiff(DateInterval.Day, dtStartDate, dtEndDate)       '開始日付から終了日付までの日数
 
                 Dim outputSchedule As String = ""
                 ' Past days are still walked so their existing lines are copied into the output.
                 ' Only new entries are limited to today onward.
-                For DateCount = 0 To CellCount - 1
+                For DateCount = 0 To DayCount - 1
                     CheckDate = dtStartDate.AddDays(DateCount)
                     strBuf = CheckDate.ToString("yyyy年MM月dd日")      'DateCount回目の処理における日付
                     ' 0 means no entry yet on this day, 1 means other entries exist, and 2 means
@@ -382,11 +382,11 @@ Partial Public Class dlgSetup
         e.DrawBackground()
 
         'テキストの描画位置とフォーマットを指定する
-        Dim sf As New RectangleF
-        sf.X = 3
-        sf.Y = e.Bounds.Y + 1
-        sf.Width = e.Bounds.Width
-        sf.Height = e.Bounds.Height
+        Dim rctf As New RectangleF
+        rctf.X = 3
+        rctf.Y = e.Bounds.Y + 1
+        rctf.Width = e.Bounds.Width
+        rctf.Height = e.Bounds.Height
 
         '項目の色を設定する
         Dim textColor As Color = JapaneseLunisolarColor(e.Index)
@@ -396,7 +396,7 @@ Partial Public Class dlgSetup
 
         '文字列を描く
         Using br As New SolidBrush(textColor)
-            e.Graphics.DrawString(CStr(cbJapaneseLunisolar.Items(e.Index)), e.Font, br, sf)
+            e.Graphics.DrawString(CStr(cbJapaneseLunisolar.Items(e.Index)), e.Font, br, rctf)
         End Using
 
         'フォーカスのある項目か調べ、フォーカスがあればフォーカス枠を描画する
