@@ -1,9 +1,6 @@
 Partial Public Class dlgMain
     Inherits System.Windows.Forms.Form
 
-    ''' <summary>
-    ''' DragFlag is true only between a MouseDown on the resize edge and the following MouseUp.
-    ''' </summary>
     Dim acSource As New AutoCompleteStringCollection
     Dim tmIdle As New Timer
     Dim tmAlarm As New Timer

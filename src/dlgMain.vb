@@ -40,6 +40,9 @@ Partial Public Class dlgMain
 	Private strAlarmInfo As String											'アラーム内容
 
 	Private strFileName As String												'ファイル名
+	''' <summary>
+	''' DragFlag is true only between a MouseDown on the resize edge and the following MouseUp.
+	''' </summary>
 	Private DragFlag As Boolean												'現在ドラッグ中であるフラグ
 
 	''' <summary>
